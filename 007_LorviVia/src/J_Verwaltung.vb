@@ -177,7 +177,7 @@ Public Class J_Verwaltung
         ' An empty list skips the loop, and the function returns False with strWert left at the
         ' default.
         Do While arlListe.Count > 0
-            arlString = CStr(arlListe.Item(intPositionsMerker)).Split(CType("=", Char))
+            arlString = CStr(arlListe.Item(intPositionsMerker)).Split(New Char() {"="c}, 2)
             ' When a name occurs more than once, the first copy at or after the marker wins, so
             ' repeated keys are read back in the order they were saved.
             If arlString(0) = strName Then
