@@ -34,7 +34,12 @@ Namespace Driver
     Private Declare Function Get_Known_Deviceno Lib "alrevia32.dll" (<[In], Out> ByVal adressen() As Short, ByRef Anzahl As Integer) As UShort
     Private Declare Function Get_Processor_Info Lib "alrevia32.dll" (ByRef maxMem As Integer, ByRef processorId As Integer, ByVal DeviceNo As Short) As Integer
     Private Declare Function Get_Memory_DSP Lib "alrevia32.dll" (ByVal address As Integer, ByVal count As Integer, ByRef arr As Integer, ByVal DeviceNo As Short) As Short
-    Private Declare Function DebugMode_On Lib "alrevia32.dll" (ByVal path As String, ByVal maxSize As Integer) As Integer
+    ''' <summary>
+    ''' DllImport rather than Declare: path may be Nothing, which Declare's string passing refuses under Mono.
+    ''' </summary>
+    <DllImport("alrevia32.dll", CharSet:=CharSet.Ansi)> _
+    Private Shared Function DebugMode_On(ByVal path As String, ByVal maxSize As Integer) As Integer
+    End Function
     Private Declare Sub DebugMode_Off Lib "alrevia32.dll" ()
     Private Declare Function Get_Reference_Count Lib "alrevia32.dll" () As Integer
 
