@@ -88,7 +88,7 @@ Namespace Driver
       Dim buffer(Math.Max(count, 1) - 1) As Integer
       Get_Memory_DSP(address, count, buffer(0), DeviceNo)
       err = ADGetErrorCode()
-      Array.Copy(buffer, 0, pcArray, index, count)
+      If err = 0 Then Array.Copy(buffer, 0, pcArray, index, count)
     End Sub
 
     Friend Function GetPar(ByVal index As Integer, ByRef err As Integer) As Integer
