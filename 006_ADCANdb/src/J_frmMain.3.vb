@@ -5,7 +5,7 @@ Partial Public Class J_frmMain
     ''' Builds the four linked tables and the selection table, binds them to the grids, then
     ''' restores paths, number format and current ids from the setup file in the start folder.
     ''' </summary>
-    Private Sub BUBU_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BUBU_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         InitializeDataGrids()
         Me.Text = "ADcandb - CANdb configurator for AlreVia-Systems         " & Me.Text & strSetupDatei
@@ -152,7 +152,8 @@ Partial Public Class J_frmMain
         dgSelection.CaptionText = "Selected Signals"
 
         Setup.Dateiname = strAnfangspfad & "\init.set"
-        Setup.LadeEinstellungen("", False)
+        IdLabelsSchreiben(Nothing, Setup, Nothing)
+        If System.IO.File.Exists(Setup.Dateiname) Then Setup.LadeEinstellungen("", False)
 
         If J_lblSetupPfadMerker.Text = "" Then
             Setup.InitialDirectory = Setup.Dateiname

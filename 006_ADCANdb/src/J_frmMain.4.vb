@@ -254,7 +254,7 @@ Partial Public Class J_frmMain
             Case Spaltentyp._Integer
                 tcol = New DataColumn(strColName, GetType(Int32))
                 tcol.ReadOnly = False
-            Case Spaltentyp._float
+            Case Spaltentyp._Single
                 tcol = New DataColumn(strColName, GetType(System.Single))
                 tcol.ReadOnly = False
 
@@ -306,7 +306,7 @@ Partial Public Class J_frmMain
                     tT_Col.ReadOnly = True
                     tT_Col.HeaderText = strHeadertext
                     sStyle.GridColumnStyles.Add(tT_Col)
-                Case Spaltentyp._float
+                Case Spaltentyp._Single
                     Dim tT_Col As New DataGridTextBoxColumn
                     tT_Col.MappingName = strColName
                     tT_Col.HeaderText = strColName
@@ -560,7 +560,7 @@ Partial Public Class J_frmMain
 
     End Sub
 
-    Private Sub dgSelection_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub dgSelection_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgSelection.MouseDown
 
         Dim strTest As String
         Try

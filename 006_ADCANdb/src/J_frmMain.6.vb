@@ -876,7 +876,7 @@ Partial Public Class J_frmMain
         SpeichereEinstellungen(J_lblSetupPfadMerker.Text, False)
     End Sub
 
-    Private Sub dgSelection_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgSelection_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgSelection.CurrentCellChanged
 
         Dim strtext As String
         Try
@@ -896,7 +896,7 @@ Partial Public Class J_frmMain
         End Try
     End Sub
 
-    Private Sub dgSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dgSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgSelection.Click
 
         Dim strtext As String
         Try

@@ -2,7 +2,6 @@ Option Strict On
 Option Explicit On
 
 Imports System.math
-Imports LorviVia.J_Objekt
 Imports LorviVia.tools
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
@@ -16,6 +15,9 @@ Partial Public Class J_frmMain
     Sub New()
         ' Dieser Aufruf ist für den Windows Form-Designer erforderlich.
         InitializeComponent()
+        AddHandler Setup.NachLade, AddressOf BUBU_NachLade
+        AddHandler Setup.VorSpeichere, AddressOf BUBU_VorSpeichere
+        mnuEinstellungen.MenuItems.Add("Calculation process...", AddressOf mnuCalculationProcess_Click)
     End Sub
 
     'Form overrides dispose to clean up the component list.

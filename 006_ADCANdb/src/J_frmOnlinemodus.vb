@@ -40,7 +40,7 @@ Public Class J_frmOnlinemodus
         End If
     End Sub
 
-    Private Sub J_ChbOnlineZulassen_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub J_ChbOnlineZulassen_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles J_ChbOnlineZulassen.CheckedChanged
         Dim intAntwort As MsgBoxResult = MsgBoxResult.Yes
         ' The warning is shown only when this form is active. A change made while it is inactive
         ' keeps the answer Yes and is accepted silently.

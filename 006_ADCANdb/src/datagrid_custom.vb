@@ -18,3 +18,10 @@ Public Class datagrid_custom
 
     End Function
 End Class
+
+''' <summary>
+''' Spaltenstil der Auswahl-Häkchen im CANdb-Grid (AddColumn).
+''' </summary>
+Public Class DataGridBoolColumnInherit
+    Inherits DataGridBoolColumn
+End Class

@@ -6,6 +6,12 @@ Module main
     Public frmMain As J_frmMain = New J_frmMain
     Public frmAlreVia As J_frmAlreVia = New J_frmAlreVia
     Public frmOnlineModus As J_frmOnlinemodus = New J_frmOnlinemodus
+    Public frmCalculationProcess As J_frmCalculationProcess = New J_frmCalculationProcess
+
+    <STAThread>
+    Sub Main()
+        StartApplication()
+    End Sub
 
     <STAThread>
     Sub StartApplication()
