@@ -34,6 +34,7 @@ Public Class FProjectSettings
         Next
         Dim PostbuildAlt As String = TBPostBuild.Text
 
+        FHauptform.Hilfefenster_Schliessen_bis_Dialog_geoeffnet(Me)
         If Me.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Projekteinstellungen.StoreDeviceNo = CBDeviceNo.Checked
             Projekteinstellungen.StoreAlreViaSystem = CBADwinSystem.Checked
