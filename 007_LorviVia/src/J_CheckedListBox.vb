@@ -311,7 +311,7 @@ Public Class J_CheckedListBox
 
     Private Sub ClearChecked()
         Dim iNr As Integer
-        For Each iNr In MyBase.CheckedIndices
+        For Each iNr In New ArrayList(MyBase.CheckedIndices)
             MyBase.SetItemChecked(iNr, False)
         Next
     End Sub

@@ -187,6 +187,14 @@ Public Class J_Form
         ButtonsAnordnen()
     End Sub
 
+    ''' <summary>
+    ''' Nach dem automatischen Skalieren beim Laden stehen die Buttons wieder unten rechts.
+    ''' </summary>
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        MyBase.OnLoad(e)
+        ButtonsAnordnen()
+    End Sub
+
     Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
         MyBase.OnVisibleChanged(e)
         If Visible Then claSetup.MerkeAktuelleWerte(Me)

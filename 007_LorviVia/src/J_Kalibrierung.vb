@@ -489,12 +489,9 @@ Public Class J_Kalibrierung
         End Try
     End Function
 
-    ''' <summary>
-    ''' This uses the same conversion as WertNachDigit for the given channel.
-    ''' </summary>
     Public Function AmplitudeNachDigit(ByVal Kanalnummer As Integer, ByVal wert As Double) As Integer
         Try
-            Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).WertNachDigit(wert)
+            Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).AmplitudeNachDigit(wert)
         Catch ex As Exception
             MsgBox(strDieKanalnummerLiegtAuserhalbDesGültigenBereichs & vbNewLine & _
                     strDieKleinsteKanalnummerIst1 & vbNewLine & _
@@ -504,7 +501,7 @@ Public Class J_Kalibrierung
 
     Public Function AmplitudeNachDigit(ByVal Kanalnummer As Integer, ByVal wert As Integer) As Integer
         Try
-            Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).WertNachDigit(wert)
+            Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).AmplitudeNachDigit(wert)
         Catch ex As Exception
             MsgBox(strDieKanalnummerLiegtAuserhalbDesGültigenBereichs & vbNewLine & _
                     strDieKleinsteKanalnummerIst1 & vbNewLine & _
@@ -514,7 +511,7 @@ Public Class J_Kalibrierung
 
     Public Function DigitNachAmplitude(ByVal Kanalnummer As Integer, ByVal digit As Integer) As Integer
         Try
-            Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).WertNachDigit(digit)
+            Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).DigitNachAmplitude(digit)
         Catch ex As Exception
             MsgBox(strDieKanalnummerLiegtAuserhalbDesGültigenBereichs & vbNewLine & _
                     strDieKleinsteKanalnummerIst1 & vbNewLine & _
@@ -524,7 +521,7 @@ Public Class J_Kalibrierung
 
     Public Function DigitNachAmplitude(ByVal Kanalnummer As Integer, ByVal digit As Double) As Integer
         Try
-            Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).WertNachDigit(digit)
+            Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).DigitNachAmplitude(digit)
         Catch ex As Exception
             MsgBox(strDieKanalnummerLiegtAuserhalbDesGültigenBereichs & vbNewLine & _
                     strDieKleinsteKanalnummerIst1 & vbNewLine & _

@@ -151,6 +151,7 @@ Imports System.Windows.Forms
                 Dim intTempJ As Integer = 0
                 Dim strSchluessel As String = ""
                 Dim strWert As String = ""
+                Items.Clear()
                 ' Reading starts at Item0, and loading stops at the first missing Item key.
                 Dim blnWert As Boolean = Verwaltung.LeseWertAusInt(strSchluessel, "", "Item" & intTempI.ToString)
                 Do While blnWert
@@ -176,16 +177,42 @@ Imports System.Windows.Forms
     End Sub
 
 
+    ''' <summary>
+    ''' Compares the items and their sub-item texts with the snapshot from MerkeAktuelleWerte.
+    ''' </summary>
     Friend Function EinstellungWurdeGeaendert() As Boolean Implements J_Objekt.EinstellungWurdeGeaendert
         If blnMerken Then
-
+            If Items.Count <> _ListviewMerker.Items.Count Then Return True
+            For i As Integer = 0 To Items.Count - 1
+                If Items(i).SubItems.Count <> _ListviewMerker.Items(i).SubItems.Count Then Return True
+                For j As Integer = 0 To Items(i).SubItems.Count - 1
+                    If Items(i).SubItems(j).Text <> _ListviewMerker.Items(i).SubItems(j).Text Then Return True
+                Next
+            Next
         End If
 
     End Function
 
+    ''' <summary>
+    ''' Reads the stored keys the way LadeEinstellungen does and compares them with the items.
+    ''' </summary>
     Friend Function SetupWurdeGeaendert(ByVal Verwaltung As LorviVia.J_Verwaltung) As Boolean Implements J_Objekt.SetupWurdeGeaendert
         If blnSpeichern Then
-
+            Dim intTempI As Integer = 0, intTempJ As Integer = 0, intSub As Integer
+            Dim strWert As String = ""
+            Do While Verwaltung.LeseWertAusInt(strWert, "", "Item" & intTempI.ToString)
+                If intTempI >= Items.Count OrElse strWert <> Items(intTempI).Text Then Return True
+                intTempI = intTempI + 1
+                intTempJ = intTempJ + 1
+                intSub = 1
+                Do While Verwaltung.LeseWertAusInt(strWert, "", "Item" & intTempI.ToString & "Subitem" & intTempJ.ToString)
+                    If intSub >= Items(intTempI - 1).SubItems.Count OrElse strWert <> Items(intTempI - 1).SubItems(intSub).Text Then Return True
+                    intSub = intSub + 1
+                    intTempJ = intTempJ + 1
+                Loop
+                If intSub <> Items(intTempI - 1).SubItems.Count Then Return True
+            Loop
+            If Items.Count <> intTempI Then Return True
         End If
 
     End Function

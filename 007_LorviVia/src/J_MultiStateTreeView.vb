@@ -221,8 +221,21 @@ Public Class J_MultiStateTreeView
         End If
     End Sub
 
+    ''' <summary>
+    ''' Leaves the tree as loading a setup without entries for it does: no structure when
+    ''' Baumstruktur is on, every node in the first state of its level, nothing checked, everything
+    ''' collapsed.
+    ''' </summary>
     Friend Sub SetzeStandardWerte()
         If blnStandardSetzen Then
+            If blnBaumstruktur Then
+                Dim blnCheck As Boolean = CheckBoxes
+                Me.Nodes.Clear()
+                CheckBoxes = blnCheck
+            End If
+            Me.SetBasicLevel(Me.Nodes)
+            Me.clearAllCheckboxes(Me)
+            Me.CollapsAll(Me)
         End If
     End Sub
     Private Sub J_Objekt_SetzeStandardWerte() Implements J_Objekt.SetzeStandardWerte
@@ -419,7 +432,7 @@ Public Class J_MultiStateTreeView
             Dim arrPfadTemp As New ArrayList
             Dim i As Integer
             arrPfadTemp.Clear()
-            arrPfadTemp = FullPathes(Me)
+            If blnBaumstruktur Then arrPfadTemp = FullPathes(Me)
             If (arrPfadTemp.Count <> arrPathMerker.Count) Then
                 Return True
             Else
@@ -505,13 +518,13 @@ DieFunktionSpringt:
             Rets = Verwaltung.LeseWertAusInt(tempPath, "", "CheckedPath" + i.ToString)
             While Rets
                 i += 1
-                Rets = Verwaltung.LeseWertAusInt(tempPath, "", "CheckedPath" + i.ToString)
                 If Rets Then
                     If Not (Me.NodeOfPath(tempPath) Is Nothing) AndAlso Not (Me.NodeOfPath(tempPath).Checked) Then
                         SetupWurdeGeaendert = True
                         GoTo WasHierMachenNoetig2
                     End If
                 End If
+                Rets = Verwaltung.LeseWertAusInt(tempPath, "", "CheckedPath" + i.ToString)
             End While
 
 
@@ -520,14 +533,14 @@ DieFunktionSpringt:
             While Rets
                 i += 1
 
-                Rets = Verwaltung.LeseWertAusInt(tempPath, "", "ExpandedPath" + i.ToString)
-
                 If Rets Then
                     If Not (Me.NodeOfPath(tempPath) Is Nothing) AndAlso Not (Me.NodeOfPath(tempPath).IsExpanded) Then
                         SetupWurdeGeaendert = True
                         GoTo WasHierMachenNoetig2
                     End If
                 End If
+
+                Rets = Verwaltung.LeseWertAusInt(tempPath, "", "ExpandedPath" + i.ToString)
 
             End While
 

@@ -258,9 +258,19 @@ Public Class J_TreeView
 
     End Sub
 
+    ''' <summary>
+    ''' Leaves the tree as loading a setup without entries for it does: no structure when
+    ''' Baumstruktur is on, nothing checked, everything collapsed.
+    ''' </summary>
     Friend Sub SetzeStandardWerte() Implements J_Objekt.SetzeStandardWerte
         If blnStandardSetzen Then
-
+            If blnBaumstruktur Then
+                Dim Cbmerker As Boolean = Me.CheckBoxes
+                Me.Nodes.Clear()
+                Me.CheckBoxes = Cbmerker
+            End If
+            clearAllCheckboxes(Me)
+            CollapsAll(Me)
         End If
     End Sub
 

@@ -330,11 +330,11 @@ Public Class J_Verwaltung
             ' Later checks override earlier ones. The major part decides when it differs, then the
             ' minor part, then the patch part. Example: setup "1.2.5" against minimum "1.3.0" is a
             ' conflict because 2 is below 3, even though 5 is above 0.
-            If arlSetup(2) < arlSoftware(2) Then IstVersionKonflikt = True
-            If arlSetup(1) < arlSoftware(1) Then IstVersionKonflikt = True
-            If arlSetup(1) > arlSoftware(1) Then IstVersionKonflikt = False
-            If arlSetup(0) < arlSoftware(0) Then IstVersionKonflikt = True
-            If arlSetup(0) > arlSoftware(0) Then IstVersionKonflikt = False
+            If Val(arlSetup(2)) < Val(arlSoftware(2)) Then IstVersionKonflikt = True
+            If Val(arlSetup(1)) < Val(arlSoftware(1)) Then IstVersionKonflikt = True
+            If Val(arlSetup(1)) > Val(arlSoftware(1)) Then IstVersionKonflikt = False
+            If Val(arlSetup(0)) < Val(arlSoftware(0)) Then IstVersionKonflikt = True
+            If Val(arlSetup(0)) > Val(arlSoftware(0)) Then IstVersionKonflikt = False
         Catch
             ' A version with fewer than three parts fails the index access and counts as no
             ' conflict.
@@ -1102,6 +1102,7 @@ Public Class J_Verwaltung
         Else
             Try
                 wert = CType(strTemp, Integer)
+                Return True
             Catch
                 wert = 0
                 Return True
@@ -1206,6 +1207,7 @@ Public Class J_Verwaltung
         Else
             Try
                 wert = CType(strTemp, Boolean)
+                Return True
             Catch
                 wert = CBool(False)
                 Return True
@@ -1324,7 +1326,7 @@ Public Class J_Verwaltung
                 openlang.Filter = "Languagefile *." & SprachExtention & "| *." & SprachExtention
                 openlang.Title = "Select a language"
                 openlang.Multiselect = False
-                openlang.ShowDialog()
+                If openlang.ShowDialog() <> DialogResult.OK Then Exit Sub
                 strSprachdatei = openlang.FileName
             Else
                 savelang = New SaveFileDialog
@@ -1333,7 +1335,7 @@ Public Class J_Verwaltung
                 savelang.Title = "Enter a language"
                 savelang.CheckFileExists = False
                 savelang.OverwritePrompt = False
-                savelang.ShowDialog()
+                If savelang.ShowDialog() <> DialogResult.OK Then Exit Sub
                 strSprachdatei = savelang.FileName
             End If
         End If
