@@ -12,6 +12,7 @@
  *    each running process adds 10 % workload.
  *  - Every memory type of the processor has 1 MiB; loaded processes take from the program memory.
  *  - The last error code (ADGetErrorCode) and its text; debug mode logs each call to a file.
+ *  - Boot and process file names may be Windows paths: backslashes are read as slashes.
  * Only the functions that ADCANdb and the AlreVia library call are exported, with their signatures.
  */
 #include <stdio.h>
@@ -78,6 +79,15 @@ static void begin(const char *name, int deviceno)
 }
 
 static int fail(int code) { last_error = code; return -1; }
+
+/* Opens a boot or process file; the programs build these names with backslashes. */
+static FILE *open_file(const char *filename)
+{
+  char path[4096], *p;
+  snprintf(path, sizeof path, "%s", filename);
+  for (p = path; *p; p++) if (*p == '\\') *p = '/';
+  return fopen(path, "rb");
+}
 
 /* The configured device numbers from ALREVIA_DEVICES. */
 static int known_numbers(short *numbers)
@@ -187,7 +197,7 @@ int ADboot(const char *filename, short DeviceNo, int iboardsize, short msg)
   int processor, i;
   begin("ADboot", DeviceNo);
   if (!(d = find(DeviceNo))) return 0;
-  if (!filename || !(f = fopen(filename, "rb"))) return fail(E_BOOTFILE), 0;
+  if (!filename || !(f = open_file(filename))) return fail(E_BOOTFILE), 0;
   fclose(f);
   if (!(processor = processor_of(filename))) return fail(E_PROCESSOR), 0;
   for (i = 0; i <= MAX_DATA; i++) free(d->data[i]);
@@ -301,7 +311,7 @@ short ADBload(const char *filename, short DeviceNo, short msg)
   else if (last == '0') np = 10;
   else if ((last | 0x20) >= 'a' && (last | 0x20) <= 'f') np = (last | 0x20) - 'a' + 11;
   if (!np) return fail(E_PROCESSNO);
-  if (!(f = fopen(filename, "rb"))) return fail(E_PROCESSFILE);
+  if (!(f = open_file(filename))) return fail(E_PROCESSFILE);
   fseek(f, 0, SEEK_END);
   size = ftell(f);
   rewind(f);

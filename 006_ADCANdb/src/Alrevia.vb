@@ -45,8 +45,8 @@ Module AlreVia
     Private Declare Function ADGetErrorText Lib "alrevia32.dll" (ByVal ErrorCode As Integer, ByRef text As String, ByVal length As Integer) As Integer
     Private Declare Function Get_ADBPar Lib "alrevia32.dll" (ByVal np As Short, ByVal DeviceNo As Short) As Integer
     Private Declare Function ADSetLanguage Lib "alrevia32.dll" (ByVal Language As Integer) As Integer
-    Private Declare Function ADboot Lib "alrevia32.dll" (ByRef filename As String, ByVal DeviceNo As Short, ByVal iboardsize As Integer, ByVal msg As Short) As Integer
-    Private Declare Function ADBload96 Lib "alrevia32.dll" Alias "ADBload" (ByRef filename As String, ByVal DeviceNo As Short, ByVal msg As Short) As Short
+    Private Declare Function ADboot Lib "alrevia32.dll" (ByVal filename As String, ByVal DeviceNo As Short, ByVal iboardsize As Integer, ByVal msg As Short) As Integer
+    Private Declare Function ADBload96 Lib "alrevia32.dll" Alias "ADBload" (ByVal filename As String, ByVal DeviceNo As Short, ByVal msg As Short) As Short
     Private Declare Function ADTest_Version Lib "alrevia32.dll" (ByVal DeviceNo As Short, ByVal msg As Short) As Short
     Private Declare Function ADProzessorTyp Lib "alrevia32.dll" (ByVal DeviceNo As Short) As Short
     Private Declare Function AD_Auslastung Lib "alrevia32.dll" (ByVal DeviceNo As Short) As Short

@@ -158,7 +158,7 @@ Partial Public Class J_frmMain
                         mySystem = " /SPII "
                     End If
 
-                    Ans = "/M /LG /" & strProzessor & mySystem & Application.StartupPath & _
+                    Ans = "/M /LG /" & strProzessor & mySystem & """" & Application.StartupPath & _
                           "\Intern_msgadmin.BAS"" /ET /O1 /PN1 /PH /PD3000 /V1"
 
                     Process.Start(myKompiliererDatei, Ans)
