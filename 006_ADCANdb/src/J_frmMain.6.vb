@@ -405,6 +405,9 @@ Partial Public Class J_frmMain
 
             Next
 
+            ' Mono's DataGrid does not repaint when a row's value changes.
+            dgSelection.Invalidate()
+
         End If
 
     End Sub
