@@ -87,13 +87,35 @@ Public Class FHauptform
     End Sub
 
 #Region "Prozessfenster"
+    ''' <summary>
+    ''' Das Gerät mit der Device No. aus Compiler Options.
+    ''' </summary>
+    Private Function Geraet() As AlreVia.Driver.AlreViaSystem
+        Return New AlreVia.Driver.AlreViaSystem(FCompilerOptions.shtDeviceNo)
+    End Function
+
     Private Sub Prozess_Starten(ByVal ProcessNo As Integer)
+        Try
+            AlreViaProzesse.Prozess_Starten(Geraet, ProcessNo)
+        Catch ex As Exception
+            Fehlermeldung(ex, Me)
+        End Try
     End Sub
 
     Private Sub Prozess_Stoppen(ByVal ProcessNo As Integer)
+        Try
+            AlreViaProzesse.Prozess_Stoppen(Geraet, ProcessNo)
+        Catch ex As Exception
+            Fehlermeldung(ex, Me)
+        End Try
     End Sub
 
     Private Sub Prozess_Delay_Setzen(ByVal ProcessNo As Integer, ByVal value As Integer)
+        Try
+            AlreViaProzesse.Prozess_Delay_Setzen(Geraet, ProcessNo, value)
+        Catch ex As Exception
+            Fehlermeldung(ex, Me)
+        End Try
     End Sub
 #End Region
 End Class
