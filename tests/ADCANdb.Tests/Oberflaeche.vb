@@ -1,0 +1,103 @@
+Imports System.Threading
+
+''' <summary>
+''' Alle Tests laufen auf einem Thread mit Nachrichtenschleife, auf dem das Hauptfenster des
+''' Programms einmal hinter der Lizenzprüfung gestartet wird (erster Start ohne init.set).
+''' </summary>
+Friend Module Oberflaeche
+    Private ReadOnly Marshaller As Control
+
+    Sub New()
+        Dim bereit As New ManualResetEvent(False)
+        Dim ctl As Control = Nothing
+        Dim t As New Thread(Sub()
+                                ctl = New Control
+                                ctl.CreateControl()
+                                Dim h As IntPtr = ctl.Handle
+                                bereit.Set()
+                                Application.Run()
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        bereit.WaitOne()
+        Marshaller = ctl
+        Ausfuehren(Sub()
+                       File.Delete(Path.Combine(Application.StartupPath, "init.set"))
+                       Variablen.blnLicenseOK = True
+                       Global.ADCANdb.main.frmMain.Show()
+                   End Sub)
+    End Sub
+
+    ''' <summary>Führt aktion auf dem Oberflächen-Thread aus; Ausnahmen kommen beim Aufrufer an.</summary>
+    Sub Ausfuehren(ByVal aktion As Action)
+        Dim fehler As Exception = Nothing
+        Marshaller.Invoke(Sub()
+                              Try
+                                  aktion()
+                              Catch ex As Exception
+                                  fehler = ex
+                              End Try
+                          End Sub)
+        If fehler IsNot Nothing Then Throw New Exception(fehler.Message, fehler)
+    End Sub
+
+    Function Haupt() As J_frmMain
+        Return Global.ADCANdb.main.frmMain
+    End Function
+
+    ''' <summary>Ein neuer Ordner mit einer Kopie der Test-CANdb.</summary>
+    Function Ordner() As String
+        Dim strOrdner As String = Path.Combine(Path.GetTempPath(), "adcandb_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(strOrdner)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Daten", "Fahrzeug.dbc"), Path.Combine(strOrdner, "Fahrzeug.dbc"))
+        Return strOrdner
+    End Function
+End Module
+
+''' <summary>
+''' Beantwortet die modalen Fenster (Meldungen, Datei-Dialoge, Dialoge), die eine Aktion öffnet,
+''' der Reihe nach: eine Antwort ist die Aufschrift des Buttons, "" der AcceptButton. Die Titel
+''' der beantworteten Fenster stehen danach in Titel.
+''' </summary>
+Friend Class Antworten
+    Public ReadOnly Titel As New List(Of String)
+    Private ReadOnly Offen As Queue(Of String)
+    Private WithEvents Uhr As New System.Windows.Forms.Timer With {.Interval = 200}
+
+    Private Sub New(ByVal ParamArray antworten() As String)
+        Offen = New Queue(Of String)(antworten)
+    End Sub
+
+    ''' <summary>Führt aktion auf dem Oberflächen-Thread aus und beantwortet dabei die Fenster.</summary>
+    Shared Function Bei(ByVal aktion As Action, ByVal ParamArray antworten() As String) As List(Of String)
+        Dim a As Antworten = Nothing
+        Ausfuehren(Sub()
+                       a = New Antworten(antworten)
+                       a.Uhr.Start()
+                       aktion()
+                       a.Uhr.Stop()
+                   End Sub)
+        Assert.Empty(a.Offen)
+        Return a.Titel
+    End Function
+
+    Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
+        Dim fenster As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        If fenster Is Nothing OrElse Offen.Count = 0 Then Return
+        Titel.Add(fenster.Text)
+        Dim strAntwort As String = Offen.Dequeue
+        Dim knopf As IButtonControl = fenster.AcceptButton
+        If strAntwort <> "" Then knopf = Knoepfe(fenster).FirstOrDefault(Function(b) b.Text.Replace("&", "") = strAntwort)
+        If knopf Is Nothing Then fenster.Close() Else knopf.PerformClick()
+    End Sub
+
+    Private Shared Iterator Function Knoepfe(ByVal c As Control) As IEnumerable(Of Button)
+        For Each k As Control In c.Controls
+            If TypeOf k Is Button Then Yield CType(k, Button)
+            For Each b In Knoepfe(k)
+                Yield b
+            Next
+        Next
+    End Function
+End Class
