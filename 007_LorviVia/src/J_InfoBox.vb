@@ -135,7 +135,7 @@ Partial Public Class J_InfoBox
             FMain = MainForm
             intVersionsstellen = Versionsstellen
 
-            Me.rtbVersionsverwaltung.Lines = Versionsverwaltung
+            If Versionsverwaltung IsNot Nothing Then Me.rtbVersionsverwaltung.Lines = Versionsverwaltung
 
             ' An empty or missing history hides its group box. The form then shrinks to 222 so no
             ' blank area is left.

@@ -741,8 +741,10 @@ WasHierMachenNoetig2:
                 ' state belongs to; the node's own Level is not consulted. With {4, 4, 4, 4},
                 ' state 7 steps to 8, which lies in level 2, so it wraps back to 4, the first
                 ' state of level 1.
-                e.Node.StateImageIndex += 1
-                newid = e.Node.StateImageIndex
+                ' An index past the image list is never set (Mono's TreeNode refuses it), so a
+                ' state past the last image goes to 0 at once.
+                newid = oldid + 1
+                e.Node.StateImageIndex = If(newid < _imagelist.Images.Count, newid, 0)
                 ' Without per-level counts, the state cycles through all images and wraps to 0
                 ' after the last one.
                 If Me.ZustandsListenLaengen.Length = 0 Then

@@ -14,6 +14,7 @@ Friend Class Dialogantwort
     Private WithEvents Uhr As New Timer With {.Interval = 50}
     Private ReadOnly Antwort As Action(Of Form)
     Public ReadOnly Titel As New List(Of String)
+    Private ReadOnly Beantwortet As New HashSet(Of Form)
 
     Public Sub New(Optional ByVal Antwort As Action(Of Form) = Nothing)
         Me.Antwort = Antwort
@@ -23,12 +24,17 @@ Friend Class Dialogantwort
 
     Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+            If Beantwortet.Contains(f) Then Continue For
+            Beantwortet.Add(f)
             Titel.Add(f.Text)
-            Try
-                If Antwort Is Nothing Then f.Close() Else Antwort(f)
-            Catch
-                f.Close()
-            End Try
+            ' Answered from the message queue, so that a window the answer opens is answered too.
+            f.BeginInvoke(New Action(Sub()
+                                         Try
+                                             If Antwort Is Nothing Then f.Close() Else Antwort(f)
+                                         Catch
+                                             f.Close()
+                                         End Try
+                                     End Sub))
         Next
     End Sub
 
