@@ -194,6 +194,7 @@ Public Class ADbasic6Tests
         Assert.Equal(0S, ADBload(Path.Combine(Ordner, "test.TB1"), &H150, 0))
         Using H As New FHauptform
             Dim Zeilen = H.Controls.OfType(Of FlowLayoutPanel).Single.Controls.OfType(Of UCProcess).ToList
+            Assert.All(Zeilen, Sub(Z) Assert.True(Z.Enabled))
             Assert.Equal({"The process is not loaded."}, Meldungen_bei(AddressOf Zeilen(1).ToolStripButtonStart.PerformClick))
             Assert.Equal(0, Geraet.Workload)
             Zeilen(0).ToolStripButtonStart.PerformClick()
@@ -213,6 +214,14 @@ Public Class ADbasic6Tests
                 Aktiv.Add(Z.ActriveLostEvents)
             Next
             Assert.Equal({True, False, True}, Aktiv)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Help_says_so_when_there_is_no_help_file()
+        Using H As New FHauptform
+            Assert.Contains("ADbasic.chm is missing, so help topic 131211 cannot be shown.",
+                            Meldungen_bei(Sub() H.FensterHilfe_Aufrufen(131211)).Single)
         End Using
     End Sub
 End Class
