@@ -6,9 +6,11 @@
  *    decimal or 0x-hex, e.g. ALREVIA_DEVICES=1,0x150.
  *  - Boot: the boot file must exist; the digits before its extension give the processor
  *    (alrevia11.btl: T11, adwins9.btl: T9, alrevia121.btl: T12.1). Booting clears the device.
- *  - Par_1..Par_80; Data_1..Data_255 as arrays whose length grows with Set_Data.
+ *  - Par_1..Par_80, and at Par index -90 + n the delay of process n; Data_1..Data_255 as arrays
+ *    whose length grows with Set_Data.
  *  - Processes: ADBload copies the file into the program memory (process number from the last
- *    character of the file name: 1..9, 0 = 10, A..F = 11..16), ADB_Start starts a loaded one;
+ *    character of the file name: 1..9, 0 = 10, A..F = 11..16), ADB_Start starts a loaded one,
+ *    ADB_Stop stops it;
  *    each running process adds 10 % workload.
  *  - Every memory type of the processor has 1 MiB; loaded processes take from the program memory.
  *  - The last error code (ADGetErrorCode) and its text; debug mode logs each call to a file.
@@ -51,6 +53,7 @@ typedef struct {
   short number;                  /* device number; 0: slot free */
   int processor;                 /* processor code as ADProzessorTyp returns it; 0: not booted */
   int par[MAX_PAR + 1];
+  int delay[MAX_PROCESS + 1];    /* process delays, Par index -90 + process number */
   double *data[MAX_DATA + 1];
   int data_length[MAX_DATA + 1];
   char loaded[MAX_PROCESS + 1], running[MAX_PROCESS + 1];
@@ -278,22 +281,32 @@ short Get_Memory_DSP(int address, int count, int *arr, short DeviceNo)
   return 0;
 }
 
+/* The Par slot of index np: Par_1..Par_80, or the delay of process np + 90. */
+static int *par_slot(device *d, short np)
+{
+  if (np >= 1 && np <= MAX_PAR) return &d->par[np];
+  if (np + 90 >= 1 && np + 90 <= MAX_PROCESS) return &d->delay[np + 90];
+  return NULL;
+}
+
 int Get_ADBPar(short np, short DeviceNo)
 {
   device *d;
+  int *slot;
   begin("Get_ADBPar", DeviceNo);
   if (!(d = booted(DeviceNo))) return 0;
-  if (np < 1 || np > MAX_PAR) return fail(E_PARINDEX), 0;
-  return d->par[np];
+  if (!(slot = par_slot(d, np))) return fail(E_PARINDEX), 0;
+  return *slot;
 }
 
 short Set_ADBPar(short np, int value, short DeviceNo)
 {
   device *d;
+  int *slot;
   begin("Set_ADBPar", DeviceNo);
   if (!(d = booted(DeviceNo))) return -1;
-  if (np < 1 || np > MAX_PAR) return fail(E_PARINDEX);
-  d->par[np] = value;
+  if (!(slot = par_slot(d, np))) return fail(E_PARINDEX);
+  *slot = value;
   return 0;
 }
 
@@ -331,6 +344,16 @@ short ADB_Start(short np, short DeviceNo)
   if (!(d = booted(DeviceNo))) return -1;
   if (np < 1 || np > MAX_PROCESS || !d->loaded[np]) return fail(E_NOTLOADED);
   d->running[np] = 1;
+  return 0;
+}
+
+short ADB_Stop(short np, short DeviceNo)
+{
+  device *d;
+  begin("ADB_Stop", DeviceNo);
+  if (!(d = booted(DeviceNo))) return -1;
+  if (np < 1 || np > MAX_PROCESS || !d->loaded[np]) return fail(E_NOTLOADED);
+  d->running[np] = 0;
   return 0;
 }
 

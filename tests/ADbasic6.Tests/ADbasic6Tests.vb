@@ -184,7 +184,7 @@ Public Class ADbasic6Tests
     End Sub
 
     <Fact>
-    Public Sub A_process_row_starts_its_process_on_the_device_chosen_in_Compiler_Options()
+    Public Sub A_process_row_starts_stops_and_delays_its_process_on_the_device_chosen_in_Compiler_Options()
         Dim Ordner = Path.Combine(Path.GetTempPath, "adbasic6-tests")
         Directory.CreateDirectory(Ordner)
         File.WriteAllText(Path.Combine(Ordner, "alrevia11.btl"), "")
@@ -199,6 +199,11 @@ Public Class ADbasic6Tests
             Assert.Equal(0, Geraet.Workload)
             Zeilen(0).ToolStripButtonStart.PerformClick()
             Assert.Equal(10, Geraet.Workload)
+            Zeilen(0).tstbDelay.Text = "2000"
+            Zeilen(0).Delay_Pruefen_und_Setzen()
+            Assert.Equal(2000, Geraet.PeekPar(-89))
+            Zeilen(0).ToolStripButtonStop.PerformClick()
+            Assert.Equal(0, Geraet.Workload)
         End Using
     End Sub
 
