@@ -1919,11 +1919,11 @@ Partial Public Class J_frmMain
                 'Create ADbasic Projektfile
                 '**************************************************************************
                 Do
-                    ' Advances the start position until no backslash remains, leaving the bare
+                    ' Advances the start position until no backslash or slash remains, leaving the bare
                     ' file name: "...\can.inc" becomes "can.inc".
                     str_ADbasic_Arbeitsplatz = Mid(strFilename, Projektident)
                     inc(Projektident)
-                Loop Until (InStr(str_ADbasic_Arbeitsplatz, "\") = 0)
+                Loop Until (InStr(str_ADbasic_Arbeitsplatz, "\") = 0 And InStr(str_ADbasic_Arbeitsplatz, "/") = 0)
                 ' Cuts at the first dot, so "can.inc" gives "can" and "my.can.inc" gives "my". A
                 ' name without a dot makes the length -1, and Mid throws an ArgumentException.
                 str_ADbasic_projektfilename = Mid(str_ADbasic_Arbeitsplatz, 1, InStr(str_ADbasic_Arbeitsplatz, ".") - 1)
@@ -2076,7 +2076,7 @@ Partial Public Class J_frmMain
                     ' throws.
                     If Not InStr(cZeile, "CANdbName:") = 0 Then
                         'Search the name
-                        strCandb_Name = Mid(cZeile, InStr(cZeile, "CANdbName:") + 10)
+                        strCandb_Name = Mid(cZeile, InStr(cZeile, "CANdbName:") + 10).Replace("/", "\")
                         'Cut it down to remove path
                         Do While Not InStr(strCandb_Name, "\") = 0
                             strCandb_Name = Mid(strCandb_Name, InStr(strCandb_Name, "\") + 1)
@@ -2126,7 +2126,7 @@ Partial Public Class J_frmMain
                     Dim blnDirectoryCreated As Boolean = False
                     If Not InStr(cZeile, "CANdbName:") = 0 Then
                         'Search the name
-                        strCandb_Name = Mid(cZeile, InStr(cZeile, "CANdbName:") + 10)
+                        strCandb_Name = Mid(cZeile, InStr(cZeile, "CANdbName:") + 10).Replace("/", "\")
                         'Cut it down to remove path
                         Do While Not InStr(strCandb_Name, "\") = 0
                             strCandb_Name = Mid(strCandb_Name, InStr(strCandb_Name, "\") + 1)

@@ -6,6 +6,8 @@ Imports System.Threading
 ''' </summary>
 Friend Module Oberflaeche
     Private ReadOnly Marshaller As Control
+    ''' <summary>Was das Programm in der Nachrichtenschleife nicht abfängt (sonst endete es mit Application.Exit).</summary>
+    Private Unbehandelt As Exception
 
     Sub New()
         Dim bereit As New ManualResetEvent(False)
@@ -14,6 +16,7 @@ Friend Module Oberflaeche
                                 ctl = New Control
                                 ctl.CreateControl()
                                 Dim h As IntPtr = ctl.Handle
+                                AddHandler Application.ThreadException, Sub(o, e) Unbehandelt = e.Exception
                                 bereit.Set()
                                 Application.Run()
                             End Sub)
@@ -39,6 +42,8 @@ Friend Module Oberflaeche
                                   fehler = ex
                               End Try
                           End Sub)
+        If fehler Is Nothing Then fehler = Unbehandelt
+        Unbehandelt = Nothing
         If fehler IsNot Nothing Then Throw New Exception(fehler.Message, fehler)
     End Sub
 
@@ -89,7 +94,8 @@ Friend Class Antworten
         Dim strAntwort As String = Offen.Dequeue
         Dim knopf As IButtonControl = fenster.AcceptButton
         If strAntwort <> "" Then knopf = Knoepfe(fenster).FirstOrDefault(Function(b) b.Text.Replace("&", "") = strAntwort)
-        If knopf Is Nothing Then fenster.Close() Else knopf.PerformClick()
+        ' Erst nach diesem Tick klicken: ein Klick, der eine weitere Meldung öffnet, hielte sonst die Uhr an.
+        fenster.BeginInvoke(Sub() If knopf Is Nothing Then fenster.Close() Else knopf.PerformClick())
     End Sub
 
     Private Shared Iterator Function Knoepfe(ByVal c As Control) As IEnumerable(Of Button)

@@ -1,23 +1,208 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
+''' <summary>
+''' Die Aufgaben des Hauptfensters, wie ein Benutzer sie über die Menüs auslöst, auf der
+''' Test-CANdb Daten\Fahrzeug.dbc (Nachrichten EngineData, GearboxInfo: Motor; DisplayStatus: Display).
+''' </summary>
 Public Class ProgrammTests
 
-    <Fact>
-    Public Sub Erster_Start_zeigt_leere_Tabellen()
+    ''' <summary>File → New (Ja), dann die CANdbs des Ordners laden wie GB und Quellcode_erstellen.</summary>
+    Private Shared Function Neu(ByVal ParamArray dateien() As String) As String
+        Dim strOrdner As String = Ordner()
+        Antworten.Bei(Sub() Haupt.mnuNew.PerformClick(), "Yes")
         Ausfuehren(Sub()
-                       Assert.True(Haupt.Visible)
-                       Assert.Equal(-1, Haupt.CanDbId)
+                       For Each strDatei In dateien
+                           If strDatei <> "Fahrzeug.dbc" Then File.Copy(Path.Combine(strOrdner, "Fahrzeug.dbc"), Path.Combine(strOrdner, strDatei))
+                           Haupt.ladeCANdb(False, Path.Combine(strOrdner, strDatei))
+                       Next
+                   End Sub)
+        Return strOrdner
+    End Function
+
+    Private Shared Function Signal(ByVal strName As String) As DataRow
+        Return Haupt.tSignal.Select("SignalName = '" & strName & "'")(0)
+    End Function
+
+    Private Shared Function Nachricht(ByVal strName As String) As DataRow
+        Return Haupt.tMessage.Select("MessageName = '" & strName & "'")(0)
+    End Function
+
+    Private Shared Function Gewaehlt() As String
+        Return String.Join(",", Haupt.tSelection.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("SignalName"))).OrderBy(Function(s) s))
+    End Function
+
+    <Fact>
+    Public Sub Open_CANdb_laedt_mehrere_Dateien_ueber_den_Dialog()
+        Dim strOrdner As String = Neu("Fahrzeug.dbc", "Anhang.dbc")
+        Antworten.Bei(Sub() Haupt.mnuNew.PerformClick(), "Yes")
+        For Each strDatei In {"Fahrzeug.dbc", "Anhang.dbc"}
+            Antworten.Bei(Sub()
+                              Haupt.OpenFileDialog.FileName = Path.Combine(strOrdner, strDatei)
+                              Haupt.mnuCANdbLaden.PerformClick()
+                          End Sub, "")
+        Next
+        Ausfuehren(Sub()
+                       Assert.Equal(2, Haupt.tCANdb.Rows.Count)
+                       Assert.Equal(4, Haupt.tUnit.Rows.Count)
+                       Assert.Equal(12, Haupt.tSignal.Rows.Count)
+                       Assert.Equal(Path.Combine(strOrdner, "Anhang.dbc"), Haupt.J_lblCANdbPfadMerker.Text)
                    End Sub)
     End Sub
 
     <Fact>
-    Public Sub Open_CANdb_ueber_das_Menue()
-        Dim strOrdner As String = Ordner()
-        Dim titel = Antworten.Bei(Sub()
-                                      Haupt.OpenFileDialog.FileName = Path.Combine(strOrdner, "Fahrzeug.dbc")
-                                      Haupt.mnuCANdbLaden.PerformClick()
-                                  End Sub, "")
-        Ausfuehren(Sub() Assert.Equal(1, Haupt.tCANdb.Select("CANdbName LIKE '*" & Path.GetFileName(strOrdner) & "*'").Length))
+    Public Sub Der_dbc_Leser_unterscheidet_Id_Laenge_Byte_Reihenfolge_Vorzeichen_und_Float()
+        Neu("Fahrzeug.dbc")
+        Ausfuehren(Sub()
+                       Assert.Equal({"Display", "Motor"}, Haupt.tUnit.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Unitname"))).OrderBy(Function(s) s))
+                       Assert.Equal(3, Haupt.tMessage.Rows.Count)
+                       Assert.Equal({"11 bit", "100", "False"}, {Nachricht("EngineData")("ID_Length"), Nachricht("EngineData")("ID"), Nachricht("EngineData")("Extendet").ToString})
+                       Assert.Equal({"29 bit", "528", "True"}, {Nachricht("GearboxInfo")("ID_Length"), Nachricht("GearboxInfo")("ID"), Nachricht("GearboxInfo")("Extendet").ToString})
+                       Assert.Equal({"Motorola", "DST_Unsigned"}, {Signal("Gear")("Format"), Signal("Gear")("Typ")})
+                       Assert.Equal({"Intel", "DST_Unsigned", "0.25"}, {Signal("EngineSpeed")("Format"), Signal("EngineSpeed")("Typ"), Signal("EngineSpeed")("Multiplier").ToString.Replace(",", ".")})
+                       Assert.Equal({"DST_Signed", "-40", "degC"}, {Signal("EngineTemp")("Typ"), Signal("EngineTemp")("Offset").ToString, Signal("EngineTemp")("Physical unit")})
+                       Assert.Equal("DST_Float", Signal("Pressure")("Typ"))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Group_commands_waehlen_und_setzen_Datentypen()
+        Neu("Fahrzeug.dbc")
+        Ausfuehren(Sub()
+                       Dim floats = Function() String.Join(",", Haupt.tSignal.Select("Float = True").Select(Function(r) CStr(r("SignalName"))).OrderBy(Function(s) s))
+                       Haupt.mnuAlleAktivieren.PerformClick()
+                       Assert.Equal("Brightness,EngineSpeed,EngineTemp,Gear,Mode,Pressure", Gewaehlt())
+                       Assert.True(Haupt.mnuErstellen.Enabled)
+                       Haupt.mnuAlleFloat.PerformClick()
+                       Assert.Equal(6, Haupt.tSignal.Select("Float = True").Length)
+                       Haupt.mnuAlleInteger.PerformClick()
+                       Assert.Equal("", floats())
+                       Haupt.mnuEnabFloats_l1.PerformClick()
+                       Assert.Equal("Brightness,EngineSpeed", floats())
+                       Haupt.mnuEnabFloats_decimal.PerformClick()
+                       Assert.Equal("Brightness,EngineSpeed,Mode", floats())
+                       Haupt.mnuAlleDeaktivieren.PerformClick()
+                       Assert.Equal("", Gewaehlt())
+                       Assert.False(Haupt.mnuErstellen.Enabled)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Ein_Haekchen_und_ein_Zeilenwechsel_bringen_das_Signal_in_die_Auswahl()
+        Neu("Fahrzeug.dbc")
+        Ausfuehren(Sub()
+                       Haupt.tCANdb.Rows(0)("CANdbAktiv") = True
+                       Nachricht("EngineData").GetParentRow("UnitToMessage")("UnitAktiv") = True
+                       Nachricht("EngineData")("MessageAktiv") = True
+                       Signal("EngineSpeed")("SignalAktiv") = True
+                       Haupt.blnRowChangednmerker = True
+                       Dim bis As Date = Now.AddSeconds(2)
+                       Do While Haupt.blnRowChangednmerker And Now < bis
+                           Application.DoEvents()
+                       Loop
+                       Assert.Equal("EngineSpeed", Gewaehlt())
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub View_zeigt_CANdb_und_Auswahl_und_Ids_dezimal_oder_hexadezimal()
+        Neu("Fahrzeug.dbc")
+        Ausfuehren(Sub()
+                       If Not Haupt.mnuAuswahl.Checked Then Haupt.mnuAuswahl.PerformClick()
+                       If Not Haupt.mnuCANdb.Checked Then Haupt.mnuCANdb.PerformClick()
+                       Assert.True(Haupt.Panel1.Visible And Haupt.Panel2.Visible And Haupt.Splitter1.Visible)
+                       Haupt.mnuCANdb.PerformClick()
+                       Assert.False(Haupt.Panel2.Visible Or Haupt.J_chbAnsichtCANdb.Checked)
+                       Assert.True(Haupt.Panel1.Visible)
+                       Haupt.mnuCANdb.PerformClick()
+                       Haupt.mnuHEX.PerformClick()
+                       Assert.Equal("210", Nachricht("GearboxInfo")("ID"))
+                       Haupt.mnuDEC.PerformClick()
+                       Assert.Equal("528", Nachricht("GearboxInfo")("ID"))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Setup_speichern_neu_und_wieder_oeffnen()
+        Dim strOrdner As String = Neu("Fahrzeug.dbc")
+        Dim strSetup As String = Path.Combine(strOrdner, "a.set")
+        Ausfuehren(Sub() Haupt.mnuAlleAktivieren.PerformClick())
+        Antworten.Bei(Sub()
+                          Haupt.Setup.Dateiname = strSetup
+                          Haupt.mnuSetupSpeichernAls.PerformClick()
+                      End Sub, "")
+        Dim strInhalt As String = File.ReadAllText(strSetup)
+        Assert.Contains("Signal_Signalname5=", strInhalt)
+        Assert.Contains("J_Objekt\J_frmCalculationProcess\", strInhalt)
+        Antworten.Bei(Sub() Haupt.mnuNew.PerformClick(), "Yes")
+        Ausfuehren(Sub() Assert.Equal(0, Haupt.tSignal.Rows.Count))
+        Antworten.Bei(Sub() Haupt.mnuSetupLaden.PerformClick(), "")
+        Ausfuehren(Sub()
+                       Assert.Equal(6, Haupt.tSelection.Rows.Count)
+                       Assert.EndsWith(strSetup, Haupt.Text)
+                       Haupt.mnuAlleDeaktivieren.PerformClick()
+                       Haupt.mnuSetupSpeichern.PerformClick()
+                   End Sub)
+        Assert.Contains("Signal_SignalAktiv0=False", File.ReadAllText(strSetup))
+    End Sub
+
+    <Fact>
+    Public Sub Update_from_CANdb_uebernimmt_Aenderungen_der_Datei()
+        Dim strOrdner As String = Neu("Fahrzeug.dbc")
+        Dim strDbc As String = Path.Combine(strOrdner, "Fahrzeug.dbc")
+        Ausfuehren(Sub() Haupt.mnuAlleAktivieren.PerformClick())
+        Dim strText As String = File.ReadAllText(strDbc)
+        strText = strText.Substring(0, strText.IndexOf("BO_ 200")) & strText.Substring(strText.IndexOf("CM_"))
+        File.WriteAllText(strDbc, strText.Replace(" SG_ Pressure", " SG_ Oil : 40|8@1+ (1,0) [0|255] """" Display" & vbLf & " SG_ Pressure"))
+        Ausfuehren(Sub()
+                       Haupt.mnuCANdbUpdaten.PerformClick()
+                       Assert.Empty(Haupt.tMessage.Select("MessageName = 'DisplayStatus'"))
+                       Assert.False(CBool(Signal("Oil")("SignalAktiv")))
+                       Assert.Equal("EngineSpeed,EngineTemp,Gear,Pressure", Gewaehlt())
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Link_to_similar_CANdb_tauscht_die_eine_CANdb_aus()
+        Dim strOrdner As String = Neu("Fahrzeug.dbc", "Anhang.dbc")
+        Assert.Single(Antworten.Bei(Sub() Haupt.mnuCANdbLink.PerformClick(), "OK"))
+        Neu("Fahrzeug.dbc")
+        Dim strAehnlich As String = Path.Combine(strOrdner, "Aehnlich.dbc")
+        Dim strText As String = File.ReadAllText(Path.Combine(strOrdner, "Fahrzeug.dbc"))
+        File.WriteAllText(strAehnlich, strText.Substring(0, strText.IndexOf("BO_ 2147484176")) & strText.Substring(strText.IndexOf("BO_ 200")))
+        Antworten.Bei(Sub()
+                          Haupt.mnuAlleAktivieren.PerformClick()
+                          Haupt.OpenFileDialog.FileName = strAehnlich
+                          Haupt.mnuCANdbLink.PerformClick()
+                      End Sub, "")
+        Ausfuehren(Sub()
+                       Assert.Equal(strAehnlich, Haupt.tCANdb.Rows(0)("CANdbName"))
+                       Assert.Empty(Haupt.tMessage.Select("MessageName = 'GearboxInfo'"))
+                       Assert.Equal(5, Haupt.tSignal.Select("SignalAktiv = True").Length)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Options_Create_Bus_monitor_Calculation_process_About_und_Change_License()
+        Neu("Fahrzeug.dbc")
+        Ausfuehren(Sub() Haupt.mnuAlleAktivieren.PerformClick())
+        Assert.Equal({"""Create"" Options"}, Antworten.Bei(Sub() Haupt.mnuAlreViaSystem.PerformClick(), "OK"))
+        Ausfuehren(Sub() Assert.StartsWith("Function Read_Motor_EngineData_EngineSpeed", frmAlreVia.J_Lbl_BeispielRead.Text))
+        Assert.Equal({"Bus Monitor Options"}, Antworten.Bei(Sub() Haupt.mnuOnlinemodus.PerformClick(), "Cancel"))
+        Ausfuehren(Sub()
+                       frmOnlineModus.J_ChbOnlineZulassen.Checked = True
+                       frmOnlineModus.J_ChbOnlineZulassen.Checked = False
+                       Assert.False(Haupt.mnuOnline.Enabled)
+                       frmOnlineModus.J_ChbOnlineZulassen.Checked = True
+                       Assert.True(Haupt.mnuOnline.Enabled)
+                   End Sub)
+        Assert.Equal({"Calculation Process"}, Antworten.Bei(Sub() Haupt.mnuEinstellungen.MenuItems(2).PerformClick(), "OK"))
+        Assert.EndsWith(" ADcandb", Assert.Single(Antworten.Bei(Sub() Haupt.mnuAbout.PerformClick(), "OK")))
+        Variablen.blnLicenseOK = False
+        Try
+            Assert.Equal(3, Antworten.Bei(Sub() Haupt.mnuChangeLicense.PerformClick(), "OK", "OK", "Cancel").Count)
+        Finally
+            Variablen.blnLicenseOK = True
+        End Try
     End Sub
 
 End Class
