@@ -84,12 +84,18 @@ Friend Class Antworten
                        a.Uhr.Stop()
                    End Sub)
         Assert.Empty(a.Offen)
+        Assert.DoesNotContain(a.Titel, Function(t) t.StartsWith("Unerwartet"))
         Return a.Titel
     End Function
 
     Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
         Dim fenster As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
-        If fenster Is Nothing OrElse Offen.Count = 0 Then Return
+        If fenster Is Nothing Then Return
+        If Offen.Count = 0 Then
+            Titel.Add("Unerwartet: " & fenster.Text)
+            fenster.BeginInvoke(Sub() fenster.Close())
+            Return
+        End If
         Titel.Add(fenster.Text)
         Dim strAntwort As String = Offen.Dequeue
         Dim knopf As IButtonControl = fenster.AcceptButton

@@ -4,7 +4,7 @@
 ''' Die Aufgaben des Hauptfensters, wie ein Benutzer sie über die Menüs auslöst, auf der
 ''' Test-CANdb Daten\Fahrzeug.dbc (Nachrichten EngineData, GearboxInfo: Motor; DisplayStatus: Display).
 ''' </summary>
-Public Class ProgrammTests
+Partial Public Class ProgrammTests
 
     ''' <summary>File → New (Ja), dann die CANdbs des Ordners laden wie GB und Quellcode_erstellen.</summary>
     Private Shared Function Neu(ByVal ParamArray dateien() As String) As String
