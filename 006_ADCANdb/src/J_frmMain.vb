@@ -17,8 +17,6 @@ Partial Public Class J_frmMain
         InitializeComponent()
         AddHandler Setup.NachLade, AddressOf BUBU_NachLade
         AddHandler Setup.VorSpeichere, AddressOf BUBU_VorSpeichere
-        ' Mono's TextBox.Lines rejects the Nothing that the designer sets: an empty version history.
-        J_InfoBox.Versionsverwaltung = New String() {}
         mnuEinstellungen.MenuItems.Add("Calculation process...", AddressOf mnuCalculationProcess_Click)
     End Sub
 
