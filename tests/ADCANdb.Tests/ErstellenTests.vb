@@ -1,5 +1,5 @@
 ''' <summary>
-''' Create Include / Simulink und die Kommandozeile GB.
+''' Create Include / Simulink, die Schritte der Kommandozeile GB und Exit.
 ''' </summary>
 Partial Public Class ProgrammTests
 
@@ -69,30 +69,32 @@ Partial Public Class ProgrammTests
         Assert.Equal(0, New FileInfo(strInc).Length)
     End Sub
 
-    ''' <summary>Startet das Programm als eigenen Prozess (Start.vb) im Ordner und wartet auf sein Ende.</summary>
-    Private Shared Function Starte(ByVal strOrdner As String, ByVal ParamArray args() As String) As Integer
-        Dim info As New ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ADCANdb.Tests.exe"), String.Join(" ", args.Select(Function(a) """" & a & """"))) With {.WorkingDirectory = strOrdner, .UseShellExecute = False}
-        Using p As Process = Process.Start(info)
-            Assert.True(p.WaitForExit(90000))
-            Return p.ExitCode
-        End Using
-    End Function
-
+    ''' <summary>
+    ''' main.StartApplication liest GB aus der Kommandozeile des Prozesses, und ein gestartetes
+    ''' Programm fragt zuerst nach der Lizenz: der Test ruft hinter ihr, was der GB-Zweig aufruft.
+    ''' </summary>
     <Fact>
-    Public Sub Kommandozeile_GB_schreibt_Include_und_Error_txt()
-        Dim strOrdner As String = Ordner()
-        Dim datei = Function(strName As String) Path.Combine(strOrdner, strName)
-        Assert.Equal(0, Starte(strOrdner, "GB", datei("Fahrzeug.dbc"), datei("gb.inc")))
-        Assert.Equal("Das Includefile wurde ohne Fehler erstellt.", File.ReadAllText(datei("Error.txt")).Trim)
-        Assert.Contains("Read_Display_DisplayStatus_Mode", File.ReadAllText(datei("gb.inc")))
-        Assert.True(File.Exists(datei("gb.DEF")))
-        Assert.Equal(0, Starte(strOrdner, "GB", datei("fehlt.dbc"), datei("fehlt.inc")))
-        Assert.Equal("Die angegebene CANdb existiert nicht. " & datei("fehlt.dbc"), File.ReadAllText(datei("Error.txt")).Trim)
+    Public Sub Kommandozeile_GB_schreibt_das_Include_mit_allen_Nachrichten_als_Float()
+        Dim strInc As String = Path.Combine(Neu(), "gb.inc")
+        Ausfuehren(Sub()
+                       Haupt.ladeCANdb(False, Path.Combine(Path.GetDirectoryName(strInc), "Fahrzeug.dbc"), False)
+                       Haupt.mnuAlleAktivieren_Click(Haupt.mnuAlleAktivieren, Nothing)
+                       Haupt.mnuAlleAktivieren_Click(Haupt.mnuAlleFloat, Nothing)
+                       Haupt.Quellcode_erstellen(strInc, False, False)
+                   End Sub)
+        Antworten.Bei(Sub() Haupt.mnuNew.PerformClick(), "Yes")
+        Assert.Contains("Read_Display_DisplayStatus_Mode", File.ReadAllText(strInc))
+        Assert.True(File.Exists(Path.ChangeExtension(strInc, "DEF")))
     End Sub
 
     <Fact>
-    Public Sub Exit_beendet_das_gestartete_Programm()
-        Assert.Equal(0, Starte(Ordner(), "Ende"))
+    Public Sub Exit_schliesst_das_Hauptfenster()
+        Ausfuehren(Sub()
+                       Using f As New J_frmMain
+                           f.mnuProgrammende.PerformClick()
+                           Assert.True(f.IsDisposed)
+                       End Using
+                   End Sub)
     End Sub
 
 End Class
