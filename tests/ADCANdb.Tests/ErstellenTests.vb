@@ -11,11 +11,11 @@ Partial Public Class ProgrammTests
                              End Sub, {""}.Concat(weitere).ToArray)
     End Function
 
-    Private Shared Sub Optionen(ByVal strSystem As String, ByVal box As RadioButton)
+    Private Shared Sub Optionen(ByVal strSystem As String, ByVal box As Func(Of RadioButton))
         Ausfuehren(Sub()
                        Haupt.mnuAlleAktivieren.PerformClick()
                        frmAlreVia.jcmbAlreViaSystem.Text = strSystem
-                       box.Checked = True
+                       box().Checked = True
                    End Sub)
     End Sub
 
@@ -23,13 +23,13 @@ Partial Public Class ProgrammTests
     Public Sub Create_Include_schreibt_inc_set_DEF_und_bei_dynamischen_Boxen_die_Prozessdateien()
         Dim strOrdner As String = Neu("Fahrzeug.dbc")
         Dim datei = Function(strName As String) Path.Combine(strOrdner, strName)
-        Optionen("AlreViaPro II", frmAlreVia.J_rtbMessageboxUebergeben)
+        Optionen("AlreViaPro II", Function() frmAlreVia.J_rtbMessageboxUebergeben)
         Erstellen(datei("can.inc"))
         Assert.Contains("Function Read_Motor_EngineData_EngineSpeed(", File.ReadAllText(datei("can.inc")))
         Assert.Contains("Motor_EngineData_EngineSpeed", File.ReadAllText(datei("can.DEF")))
         Assert.Contains("Signal_Signalname0=EngineSpeed", File.ReadAllText(datei("can.set")))
         Assert.False(File.Exists(datei("can_msgadmin.bas")))
-        Optionen("AlreViaPro II", frmAlreVia.J_rtnMessageboxDynamisch)
+        Optionen("AlreViaPro II", Function() frmAlreVia.J_rtnMessageboxDynamisch)
         Ausfuehren(Sub() Nachricht("GearboxInfo")("MessageAktiv") = False)
         Erstellen(datei("dyn.inc"))
         Assert.All({"dyn.inc", "dyn.DEF", "dyn.set", "dyn_msgadmin.bas", "dyn.abp", "dyn_work.bas"}, Sub(n) Assert.True(File.Exists(datei(n)), n))
@@ -39,7 +39,7 @@ Partial Public Class ProgrammTests
     <Fact>
     Public Sub Create_Simulink_files_schreibt_je_Nachricht_Read_und_Write()
         Dim strOrdner As String = Neu("Fahrzeug.dbc")
-        Optionen("Simulink", frmAlreVia.J_rtnMessageboxDynamisch)
+        Optionen("Simulink", Function() frmAlreVia.J_rtnMessageboxDynamisch)
         Ausfuehren(Sub() Nachricht("GearboxInfo")("MessageAktiv") = False)
         Try
             Antworten.Bei(Sub()
@@ -47,7 +47,7 @@ Partial Public Class ProgrammTests
                               Haupt.mnuErstellen.PerformClick()
                           End Sub, "")
         Finally
-            Optionen("AlreViaPro II", frmAlreVia.J_rtbMessageboxUebergeben)
+            Optionen("AlreViaPro II", Function() frmAlreVia.J_rtbMessageboxUebergeben)
         End Try
         Dim dateien() As String = {"ADcandbMessageList.txt", "Read_Motor_EngineData.txt", "Write_Motor_EngineData.txt"}
         Assert.Equal(dateien, dateien.Where(Function(n) File.Exists(Path.Combine(strOrdner, "ADcandb_Fahrzeug", n))))
@@ -57,14 +57,14 @@ Partial Public Class ProgrammTests
     Public Sub Create_Include_verweigert_gemischte_Ids_zu_viele_feste_Boxen_und_doppelte_Namen()
         Dim strOrdner As String = Neu("Fahrzeug.dbc")
         Dim strInc As String = Path.Combine(strOrdner, "x.inc")
-        Optionen("AlreViaPro II", frmAlreVia.J_rtnMessageboxDynamisch)
+        Optionen("AlreViaPro II", Function() frmAlreVia.J_rtnMessageboxDynamisch)
         Assert.Equal({"Save Include", "Error"}, Erstellen(strInc, "OK"))
         Assert.False(File.Exists(strInc))
         Neu("Fahrzeug.dbc", "B.dbc", "C.dbc")
-        Optionen("AlreViaPro II", frmAlreVia.J_rtbMessageboxFest)
+        Optionen("AlreViaPro II", Function() frmAlreVia.J_rtbMessageboxFest)
         Assert.Equal({"Save Include", "Configurationerror"}, Erstellen(strInc, "OK"))
         Assert.False(File.Exists(strInc))
-        Optionen("AlreViaPro II", frmAlreVia.J_rtbMessageboxUebergeben)
+        Optionen("AlreViaPro II", Function() frmAlreVia.J_rtbMessageboxUebergeben)
         Assert.Equal({"Save Include", "Bug"}, Erstellen(strInc, "OK"))
         Assert.Equal(0, New FileInfo(strInc).Length)
     End Sub
@@ -82,7 +82,6 @@ Partial Public Class ProgrammTests
                        Haupt.mnuAlleAktivieren_Click(Haupt.mnuAlleFloat, Nothing)
                        Haupt.Quellcode_erstellen(strInc, False, False)
                    End Sub)
-        Antworten.Bei(Sub() Haupt.mnuNew.PerformClick(), "Yes")
         Assert.Contains("Read_Display_DisplayStatus_Mode", File.ReadAllText(strInc))
         Assert.True(File.Exists(Path.ChangeExtension(strInc, "DEF")))
     End Sub

@@ -95,12 +95,13 @@ Partial Public Class ProgrammTests
                        Nachricht("EngineData")("MessageAktiv") = True
                        Signal("EngineSpeed")("SignalAktiv") = True
                        Haupt.blnRowChangednmerker = True
-                       Dim bis As Date = Now.AddSeconds(2)
-                       Do While Haupt.blnRowChangednmerker And Now < bis
-                           Application.DoEvents()
-                       Loop
-                       Assert.Equal("EngineSpeed", Gewaehlt())
                    End Sub)
+        ' tmrUpdate ticks in the program's own message loop.
+        Dim bis As Date = Now.AddSeconds(5)
+        Do While Haupt.blnRowChangednmerker And Now < bis
+            Threading.Thread.Sleep(50)
+        Loop
+        Ausfuehren(Sub() Assert.Equal("EngineSpeed", Gewaehlt()))
     End Sub
 
     <Fact>
