@@ -109,6 +109,24 @@ Public Class AlreViaSystemTests
   End Sub
 
   <Fact>
+  Public Sub TickLengthFollowsTheProcessorType()
+    Dim system As New AlreViaSystem(1)
+    system.Boot(ProcessorType.T11)
+    Assert.Equal("3.33 ns", system.ProcessorInfo.TickLength.ToString(Driver.TimeSpan.PrefixFormat.Auto, "0.00"))
+    system.Boot(ProcessorType.T10)
+    Assert.Equal("25 ns", system.ProcessorInfo.TickLength.ToString())
+  End Sub
+
+  <Fact>
+  Public Sub ProcessDelayIsReadFromTheDelayParameterOfItsProcess()
+    Dim system As New AlreViaSystem(&H150)
+    system.Boot(ProcessorType.T11)
+    system.PokePar(-90 + 3, 30000)
+    Assert.Equal("100 µs", system.Processes(3).Delay.ToString())
+    Assert.Equal(30000, system.Processes(3).Delay.TimerTicks)
+  End Sub
+
+  <Fact>
   Public Sub DllDebugModeIsEnabledOnceUntilDisabled()
     Assert.Throws(Of ArgumentOutOfRangeException)(Sub() DllDebugModeEnable(Path.GetTempFileName(), 999))
     Try

@@ -21,6 +21,21 @@ Namespace Driver
         Return New Frequency(1000.0 / _System.ProcessorTickLength)
       End Get
     End Property
+
+    ''' <summary>
+    ''' One timer tick of the processor, e.g. 25 ns on T9 and T10.
+    ''' </summary>
+    Public ReadOnly Property TickLength() As ProcessorTickLength
+      Get
+        Return New ProcessorTickLength(TimerTicksPerSecond)
+      End Get
+    End Property
+
+    Friend ReadOnly Property TimerTicksPerSecond() As Integer
+      Get
+        Return CInt(1000000000.0 / _System.ProcessorTickLength)
+      End Get
+    End Property
 #Enable Warning BC40000
 
   End Class

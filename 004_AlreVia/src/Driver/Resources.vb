@@ -6,8 +6,8 @@ Namespace Driver
   ''' </summary>
   Public MustInherit Class SystemResource
 
-    Private ReadOnly _System As AlreViaSystem
-    Private ReadOnly _Index As Integer
+    Friend ReadOnly _System As AlreViaSystem
+    Friend ReadOnly _Index As Integer
 
     Friend Sub New(ByVal system As AlreViaSystem, ByVal index As Integer)
       _System = system
@@ -56,6 +56,16 @@ Namespace Driver
     Friend Sub New(ByVal system As AlreViaSystem, ByVal index As Integer)
       MyBase.New(system, index)
     End Sub
+
+    ''' <summary>
+    ''' The delay of this process slot, read from its delay parameter (Par index -90 + process
+    ''' number) in timer ticks of the system's processor.
+    ''' </summary>
+    Public ReadOnly Property Delay() As ProcessDelay
+      Get
+        Return New ProcessDelay(_System.PeekPar(-90 + _Index), _System.ProcessorInfo.TimerTicksPerSecond)
+      End Get
+    End Property
 
   End Class
 
