@@ -88,9 +88,11 @@ Public Class FHauptform
 
 #Region "Prozessfenster"
     ''' <summary>
-    ''' Das Gerät mit der Device No. aus Compiler Options.
+    ''' Das Gerät mit der Device No. aus Compiler Options; ist dort "Do Not Access The Device"
+    ''' gesetzt, wird es nicht angesprochen, und die Zeile meldet es wie einen Gerätefehler.
     ''' </summary>
     Private Function Geraet() As AlreVia.Driver.AlreViaSystem
+        If FCompilerOptions.blnDoNotUseDevice Then Throw New AlreVia.Driver.AlreViaSystemException("""Do Not Access The Device"" is set in Compiler Options, so the device is not accessed.")
         Return New AlreVia.Driver.AlreViaSystem(FCompilerOptions.shtDeviceNo)
     End Function
 

@@ -90,6 +90,14 @@ Public Class FProjectSettings
         FHauptform.FensterHilfe_Aufrufen(ID)
     End Sub
 
+    ''' <summary>
+    ''' F1 fragt die Hilfe des Reiters an wie in FMuster; Mono meldet die Taste selbst nicht als HelpRequested.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If keyData = Keys.F1 Then Fenster_HelpRequested(Me, Nothing) : Return True
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Save = True
     End Sub

@@ -208,6 +208,41 @@ Public Class ADbasic6Tests
     End Sub
 
     <Fact>
+    Public Sub With_Do_Not_Access_The_Device_the_process_rows_do_not_reach_the_device()
+        Dim F = Global.ADbasic6.My.MyProject.Forms.FCompilerOptions
+        Using H As New FHauptform
+            Beantworten(AddressOf DirectCast(H.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems(1).PerformClick,
+                        Sub(D)
+                            F.CheckBoxDoNotUse.Checked = True
+                            F.ButtonOK.PerformClick()
+                        End Sub)
+            Dim Zeile = H.Controls.OfType(Of FlowLayoutPanel).Single.Controls.OfType(Of UCProcess).First
+            Zeile.tstbDelay.Text = "3000"
+            Dim Meldungen = Meldungen_bei(Sub()
+                                              Zeile.ToolStripButtonStart.PerformClick()
+                                              Zeile.Delay_Pruefen_und_Setzen()
+                                              Zeile.ToolStripButtonStop.PerformClick()
+                                          End Sub)
+            Assert.Equal(3, Meldungen.Where(Function(M) M.StartsWith("""Do Not Access The Device"" is set")).Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F1_in_Project_Settings_asks_for_the_help_topic_of_the_tab()
+        Using F As New FProjectSettings
+            Dim Meldungen = Beantworten(Sub() F.Anzeigen(New Projectsettings),
+                                        Sub(D)
+                                            If D IsNot F Then D.DialogResult = DialogResult.OK : Return
+                                            F.TC.SelectedTab = F.TPPrebuild
+                                            Dim Taste = Message.Create(F.TBPreBuild.Handle, &H100, New IntPtr(Keys.F1), IntPtr.Zero)
+                                            F.TBPreBuild.PreProcessMessage(Taste)
+                                            F.BAbbruch.PerformClick()
+                                        End Sub)
+            Assert.Contains("help topic 131259 cannot be shown", Meldungen.Single)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Reset_of_the_lost_events_greys_their_icon_until_the_count_changes()
         Using F As New Form, Z As New UCProcess With {.Enabled = True}
             F.Controls.Add(Z)
