@@ -171,7 +171,7 @@ Public Class J_CheckedListBox
             If IstAuswahlListe(enuSpeichern) Then
                 Dim iCounter As Integer
                 For iCounter = 0 To MyBase.Items.Count - 1 Step 1
-                    Verwaltung.FuegeWertAnInt(MyBase.Items(iCounter), "Item" & iCounter.ToString)
+                    Verwaltung.FuegeWertAnInt(CStr(MyBase.Items(iCounter)), "Item" & iCounter.ToString)
                 Next
             End If
             If IstAuswahlWert(enuSpeichern) Then

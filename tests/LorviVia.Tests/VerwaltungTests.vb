@@ -49,6 +49,7 @@ Public Class VerwaltungTests
         Dim cl As New J_CheckedListBox With {.Name = "cl", .SetzeStandard = True}
         cl.Items.AddRange({"a", "b", "c"})
         cl.StandardListe.Add("x")
+        cl.Speichern = J_CheckedListBox.Auswahl.WertUndListe
         Neu(cl, Sub(n)
                     For i = 0 To 2 : cl.SetItemChecked(i, If(n = 1, i < 2, i = 2)) : Next
                 End Sub, Function() String.Join(",", cl.Items.Cast(Of String)) & "|" & String.Join(",", cl.CheckedIndices.Cast(Of Integer)), "x|")
