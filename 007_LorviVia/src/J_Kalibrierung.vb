@@ -509,7 +509,7 @@ Public Class J_Kalibrierung
         End Try
     End Function
 
-    Public Function DigitNachAmplitude(ByVal Kanalnummer As Integer, ByVal digit As Integer) As Integer
+    Public Function DigitNachAmplitude(ByVal Kanalnummer As Integer, ByVal digit As Integer) As Double
         Try
             Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).DigitNachAmplitude(digit)
         Catch ex As Exception
@@ -519,7 +519,7 @@ Public Class J_Kalibrierung
         End Try
     End Function
 
-    Public Function DigitNachAmplitude(ByVal Kanalnummer As Integer, ByVal digit As Double) As Integer
+    Public Function DigitNachAmplitude(ByVal Kanalnummer As Integer, ByVal digit As Double) As Double
         Try
             Return CType(arlKanaele(Kanalnummer - 1), Kalibrierung).DigitNachAmplitude(digit)
         Catch ex As Exception

@@ -40,7 +40,7 @@ Public Class DialogTests
             Assert.Equal(49152, k.WertNachDigit(2, 4.0))
             Assert.Equal(4.0, k.DigitNachWert(2, 49152), 3)
             Assert.Equal({16384, 1638}, {k.AmplitudeNachDigit(1, 0.5), k.AmplitudeNachDigit(2, 0.5)})
-            Assert.Equal({1, 5}, {k.DigitNachAmplitude(1, 32767), k.DigitNachAmplitude(2, 16384)})
+            Assert.Equal({2.50004, 0.5}, {Math.Round(k.DigitNachAmplitude(2, 8192), 5), Math.Round(k.DigitNachAmplitude(2, 1638.375), 5)})
         End Using
     End Sub
 
