@@ -814,6 +814,9 @@ WasHierMachenNoetig2:
     Protected Overrides Sub OnDrawNode(ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs)
         e.DrawDefault = True
         MyBase.OnDrawNode(e)
+        ' Mono's default drawing of an OwnerDrawAll node is its text only: the state image is drawn
+        ' here, where Mono's normal mode puts it, left of the text.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso StateImageList IsNot Nothing AndAlso e.Node.StateImageIndex < StateImageList.Images.Count Then StateImageList.Draw(e.Graphics, e.Node.Bounds.X - 17, e.Node.Bounds.Y, e.Node.StateImageIndex)
     End Sub
 
     ''' <summary>

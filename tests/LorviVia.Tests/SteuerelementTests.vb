@@ -97,6 +97,30 @@ Public Class SteuerelementTests
     End Sub
 
     <Fact>
+    Public Sub MultiStateTreeView_draws_a_nodes_state_left_of_its_text()
+        Dim bilder As New ImageList
+        For Each farbe In {Color.Red, Color.Blue}
+            Dim b As New Bitmap(16, 16)
+            Graphics.FromImage(b).Clear(farbe)
+            bilder.Images.Add(b)
+        Next
+        Using f As New Form, t As New Baum With {.ZustandsListe = bilder, .ZustandsListenLaengen = {2}}
+            Dim a = t.Nodes.Add("A")
+            f.Controls.Add(t)
+            f.Show()
+            Dim farben As New List(Of Integer)
+            For i = 1 To 2
+                Using bild As New Bitmap(t.Width, t.Height)
+                    t.DrawToBitmap(bild, New Rectangle(Point.Empty, t.Size))
+                    farben.Add(bild.GetPixel(a.Bounds.X - 9, a.Bounds.Y + 8).ToArgb)
+                End Using
+                t.KlickeBild(a)
+            Next
+            Assert.Equal({Color.Red.ToArgb, Color.Blue.ToArgb}, farben)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Multianzeige_shows_values_in_its_format_and_dashes_while_invalid()
         Using m As New J_Multianzeige With {.Format = "0.0", .AnzahlUnterAnzeigen = 1, .Groesse = "U", .Einheit = "V"}
             Dim Zeige = Function(name As String) m.Controls.Find(name, True)(0).Text
