@@ -17,6 +17,118 @@ Public Class datagrid_custom
         Return MyBase.PreProcessMessage(msg)
 
     End Function
+
+    ' The rest makes up for Mono's DataGrid, whose private parts it reaches by reflection where no
+    ' public or protected member does the job; under .NET it changes nothing.
+    Private Shared ReadOnly blnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+    Private Shared ReadOnly feldZeilen As Reflection.FieldInfo = Feld(GetType(DataGrid), "rows")
+    Private Shared ReadOnly felderStapel() As Reflection.FieldInfo = {"data_source_stack", "data_grid_table_style_stack", "grid_style_stack"}.Select(Function(n) Feld(GetType(DataGrid), n)).ToArray
+    Private Shared ReadOnly objNavigate As Object = Feld(GetType(DataGrid), "NavigateEvent")?.GetValue(Nothing)
+    Private Shared ReadOnly feldRelationen As Reflection.FieldInfo = Feld(GetType(DataGridTableStyle), "table_relations")
+    Private Shared ReadOnly feldVerwalter As Reflection.FieldInfo = Feld(GetType(BindingContext), "managers")
+    Private strEbene As String = ""
+    Private ReadOnly stapelEltern As New Stack(Of DataRow)
+
+    Private Shared Function Feld(ByVal typ As Type, ByVal strName As String) As Reflection.FieldInfo
+        Return typ.GetField(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static)
+    End Function
+
+    ''' <summary>Mono opens the relation of the current row, not of rowNumber.</summary>
+    Public Shadows Sub NavigateTo(ByVal rowNumber As Integer, ByVal relationName As String)
+        ElternPruefen()
+        If blnMono Then CurrentRowIndex = rowNumber
+        MyBase.NavigateTo(rowNumber, relationName)
+    End Sub
+
+    Public Shadows Sub NavigateBack()
+        ElternPruefen()
+        MyBase.NavigateBack()
+    End Sub
+
+    Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
+        ElternPruefen()
+        MyBase.OnPaint(pe)
+    End Sub
+
+    ''' <summary>A click on the relation link of an expanded row opens that row, not the current one.</summary>
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        ElternPruefen()
+        Dim treffer As HitTestInfo = HitTest(e.X, e.Y)
+        If blnMono AndAlso treffer.Type = HitTestType.Cell AndAlso IsExpanded(treffer.Row) AndAlso e.Y > GetCellBounds(treffer.Row, 0).Bottom Then CurrentRowIndex = treffer.Row
+        MyBase.OnMouseDown(e)
+    End Sub
+
+    ''' <summary>
+    ''' Mono keeps the rows of the levels above (stapelEltern, filled only under Mono) to paint
+    ''' them as parent rows and to go back to them. When they have left their table (File → New,
+    ''' Open Setup), painting and NavigateBack throw; the grid goes back to the top level, as on
+    ''' Windows.
+    ''' </summary>
+    Private Sub ElternPruefen()
+        If Not stapelEltern.Any(Function(z) z.RowState = DataRowState.Detached Or z.RowState = DataRowState.Deleted) Then Return
+        For Each feldStapel As Reflection.FieldInfo In felderStapel
+            CType(feldStapel.GetValue(Me), Stack).Clear()
+        Next
+        stapelEltern.Clear()
+        strEbene = DataMember.Split("."c)(0)
+        SetDataBinding(DataSource, strEbene)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's NavigateTo empties the row array, then reads the BindingContext and rebinds; when the
+    ''' new level has a table style of its own, the rebind lays out the missing rows
+    ''' (NullReferenceException). The array is kept from being empty in between.
+    ''' </summary>
+    Public Overrides Property BindingContext() As BindingContext
+        Get
+            If blnMono AndAlso feldZeilen.GetValue(Me) Is Nothing Then feldZeilen.SetValue(Me, Array.CreateInstance(feldZeilen.FieldType.GetElementType, 0))
+            Return MyBase.BindingContext
+        End Get
+        Set(ByVal value As BindingContext)
+            MyBase.BindingContext = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' After each bind under Mono: the relations of the shown table go into its table style (Mono
+    ''' fills them only for a style without column styles of its own, so there was no "+" and no
+    ''' link); on a change of level the parent row is kept and Navigate is raised (Mono never
+    ''' raises it, and its OnNavigate throws).
+    ''' </summary>
+    Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+        MyBase.OnDataSourceChanged(e)
+        If Not blnMono OrElse ListManager Is Nothing Then Return
+        Dim tabelle As DataTable = CType(ListManager.List, DataView).Table
+        Dim stil As DataGridTableStyle = TableStyles(tabelle.TableName)
+        If stil IsNot Nothing Then
+            Dim relationen As ArrayList = feldRelationen.GetValue(stil)
+            relationen.Clear()
+            relationen.AddRange(tabelle.ChildRelations.Cast(Of DataRelation).Select(Function(r) r.RelationName).ToArray)
+        End If
+        Dim strVorher As String = strEbene
+        strEbene = DataMember
+        TiefereVerwerfen()
+        Dim blnVor As Boolean = strEbene.StartsWith(strVorher & ".")
+        Dim blnZurueck As Boolean = strVorher.StartsWith(strEbene & ".")
+        If blnVor Then stapelEltern.Push(CType(BindingContext(DataSource, strVorher).Current, DataRowView).Row)
+        If blnZurueck Then stapelEltern.Pop()
+        If blnVor Or blnZurueck Then CType(Events(objNavigate), NavigateEventHandler)?.Invoke(Me, New NavigateEventArgs(blnVor))
+    End Sub
+
+    ''' <summary>
+    ''' Mono's CurrencyManagers of the levels below the shown one stay subscribed to their parents;
+    ''' when a level above changes its row they read a parent at position -1 and throw ("list
+    ''' position"). They are dropped, the deepest first.
+    ''' </summary>
+    Private Sub TiefereVerwerfen()
+        Dim verwalter As Hashtable = feldVerwalter.GetValue(BindingContext)
+        Dim mitglied As Func(Of Object, String) = Function(k) If(k.GetType.GetField("source").GetValue(k) Is DataSource, CStr(k.GetType.GetField("member").GetValue(k)), "")
+        For Each schluessel As Object In verwalter.Keys.Cast(Of Object).Where(Function(k) mitglied(k).StartsWith(DataMember & ".")).OrderByDescending(Function(k) mitglied(k).Length).ToArray
+            Dim strMitglied As String = mitglied(schluessel)
+            RemoveHandler BindingContext(DataSource, strMitglied.Remove(strMitglied.LastIndexOf("."c))).PositionChanged, [Delegate].CreateDelegate(GetType(EventHandler), verwalter(schluessel), "parent_PositionChanged")
+            verwalter.Remove(schluessel)
+        Next
+    End Sub
 End Class
 
 ''' <summary>
