@@ -36,6 +36,25 @@ Partial Public Class ProgrammTests
         Assert.Contains("dyn_work.bas", File.ReadAllText(datei("dyn.abp")))
     End Sub
 
+    ''' <summary>
+    ''' Im CANdb-Grid hinunter zu den Signalen von DisplayStatus, Mode angehakt; das Verlassen des
+    ''' Grids (dgCANdb_MouseLeave) übernimmt das Häkchen in die Auswahl.
+    ''' </summary>
+    <Fact>
+    Public Sub Ein_im_Grid_angehaktes_Signal_steht_allein_in_der_Auswahl_und_im_Include()
+        Dim strInc As String = Path.Combine(Neu("Fahrzeug.dbc"), "eins.inc")
+        Ausfuehren(Sub()
+                       For Each intZeile In {0, 1, 0}
+                           Oeffnen(intZeile)
+                       Next
+                       Haken(1)
+                       Maus("OnMouseLeave", EventArgs.Empty)
+                       Assert.Equal("Mode", Gewaehlt())
+                   End Sub)
+        Erstellen(strInc)
+        Assert.Equal({"Read_Display_DisplayStatus_Mode"}, Regex.Matches(File.ReadAllText(strInc), "(?m)^Function (Read_\w+)").Cast(Of Match).Select(Function(m) m.Groups(1).Value))
+    End Sub
+
     <Fact>
     Public Sub Create_Simulink_files_schreibt_je_Nachricht_Read_und_Write()
         Dim strOrdner As String = Neu("Fahrzeug.dbc")

@@ -51,6 +51,17 @@ Friend Module Oberflaeche
         Return Global.ADCANdb.main.frmMain
     End Function
 
+    ''' <summary>Ein Mausereignis des Benutzers (OnMouseDown, OnMouseUp, OnMouseLeave) im CANdb-Grid.</summary>
+    Sub Maus(ByVal strEreignis As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(strEreignis, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Haupt.dgCANdb, {e})
+    End Sub
+
+    ''' <summary>Ein Klick mit der linken Maustaste an der Stelle x, y des CANdb-Grids.</summary>
+    Sub Klick(ByVal x As Integer, ByVal y As Integer)
+        Maus("OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        Maus("OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+    End Sub
+
     ''' <summary>Ein neuer Ordner mit einer Kopie der Test-CANdb.</summary>
     Function Ordner() As String
         Dim strOrdner As String = Path.Combine(Path.GetTempPath(), "adcandb_" & Guid.NewGuid.ToString("N"))

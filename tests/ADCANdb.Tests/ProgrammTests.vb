@@ -31,6 +31,21 @@ Partial Public Class ProgrammTests
         Return String.Join(",", Haupt.tSelection.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("SignalName"))).OrderBy(Function(s) s))
     End Function
 
+    ''' <summary>Ein Häkchen in Spalte 0 der Zeile: der erste Klick wählt die Zelle, der zweite hakt.</summary>
+    Private Shared Sub Haken(ByVal intZeile As Integer)
+        Dim zelle As Rectangle = Haupt.dgCANdb.GetCellBounds(intZeile, 0)
+        Klick(zelle.X + 5, zelle.Y + 5)
+        Klick(zelle.X + 5, zelle.Y + 5)
+    End Sub
+
+    ''' <summary>Eine Ebene tiefer im CANdb-Grid: "+" im Zeilenkopf (steht dort kein "-"), Häkchen, dann der Link unter der Zeile.</summary>
+    Private Shared Sub Oeffnen(ByVal intZeile As Integer)
+        Dim zelle As Rectangle = Haupt.dgCANdb.GetCellBounds(intZeile, 0)
+        If Not Haupt.dgCANdb.IsExpanded(intZeile) Then Klick(zelle.X - 3, zelle.Y + 5)
+        Haken(intZeile)
+        Klick(zelle.X + 5, zelle.Bottom + 4)
+    End Sub
+
     <Fact>
     Public Sub Open_CANdb_laedt_mehrere_Dateien_ueber_den_Dialog()
         Dim strOrdner As String = Neu("Fahrzeug.dbc", "Anhang.dbc")
@@ -144,6 +159,39 @@ Partial Public Class ProgrammTests
                        Haupt.mnuSetupSpeichern.PerformClick()
                    End Sub)
         Assert.Contains("Signal_SignalAktiv0=False", File.ReadAllText(strSetup))
+    End Sub
+
+    ''' <summary>
+    ''' Ein auf der Signal-Ebene als init.set gespeichertes Setup: das Programm öffnet es beim Start
+    ''' (BUBU_Load) und geht wieder zu dieser Ebene. Das zweite Hauptfenster löst sich danach vom
+    ''' gemeinsamen Setup, sonst schriebe und läse es seine Tabellen mit jedem späteren Setup.
+    ''' </summary>
+    <Fact>
+    Public Sub Ein_auf_der_Signal_Ebene_gespeichertes_Setup_oeffnet_beim_Start_diese_Ebene()
+        Dim strInit As String = Path.Combine(Application.StartupPath, "init.set")
+        Neu("Fahrzeug.dbc")
+        Ausfuehren(Sub()
+                       For Each intZeile In {0, 0, 1}
+                           Oeffnen(intZeile)
+                       Next
+                   End Sub)
+        Antworten.Bei(Sub()
+                          Haupt.Setup.Dateiname = strInit
+                          Haupt.mnuSetupSpeichernAls.PerformClick()
+                      End Sub, "")
+        Try
+            Ausfuehren(Sub()
+                           Using f As New J_frmMain
+                               f.Show()
+                               RemoveHandler f.Setup.NachLade, [Delegate].CreateDelegate(GetType(LorviVia.J_Verwaltung.NachLadeEventHandler), f, "BUBU_NachLade")
+                               RemoveHandler f.Setup.VorSpeichere, [Delegate].CreateDelegate(GetType(LorviVia.J_Verwaltung.VorSpeichereEventHandler), f, "BUBU_VorSpeichere")
+                               Dim signale As IList = CType(f.BindingContext(f.dgCANdb.DataSource, f.dgCANdb.DataMember), CurrencyManager).List
+                               Assert.Equal("Gear", Assert.Single(signale.Cast(Of DataRowView)).Item("SignalName"))
+                           End Using
+                       End Sub)
+        Finally
+            File.Delete(strInit)
+        End Try
     End Sub
 
     <Fact>
