@@ -94,7 +94,7 @@ Public Class FProjectSettings
     ''' F1 fragt die Hilfe des Reiters an wie in FMuster; Mono meldet die Taste selbst nicht als HelpRequested.
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-        If keyData = Keys.F1 Then Fenster_HelpRequested(Me, Nothing) : Return True
+        If keyData = Keys.F1 Then OnHelpRequested(New HelpEventArgs(MousePosition)) : Return True
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 

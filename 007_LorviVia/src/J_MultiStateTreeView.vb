@@ -807,6 +807,8 @@ WasHierMachenNoetig2:
         Next
     End Sub
 
+    Private Shared ReadOnly blnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
     ''' <summary>
     ''' InitializeComponent sets OwnerDrawAll. Setting DrawDefault lets the system paint the node,
     ''' while the DrawNode handler still runs for it.
@@ -816,7 +818,7 @@ WasHierMachenNoetig2:
         MyBase.OnDrawNode(e)
         ' Mono's default drawing of an OwnerDrawAll node is its text only: the state image is drawn
         ' here, where Mono's normal mode puts it, left of the text.
-        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso StateImageList IsNot Nothing AndAlso e.Node.StateImageIndex < StateImageList.Images.Count Then StateImageList.Draw(e.Graphics, e.Node.Bounds.X - 17, e.Node.Bounds.Y, e.Node.StateImageIndex)
+        If blnMono AndAlso StateImageList IsNot Nothing AndAlso e.Node.StateImageIndex < StateImageList.Images.Count Then StateImageList.Draw(e.Graphics, e.Node.Bounds.X - 17, e.Node.Bounds.Y, e.Node.StateImageIndex)
     End Sub
 
     ''' <summary>
