@@ -20,7 +20,7 @@ Public Class datagrid_custom
 
     ' The rest makes up for Mono's DataGrid, whose private parts it reaches by reflection where no
     ' public or protected member does the job; under .NET it changes nothing.
-    Private Shared ReadOnly blnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+    Friend Shared ReadOnly blnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Private Shared ReadOnly feldZeilen As Reflection.FieldInfo = Feld(GetType(DataGrid), "rows")
     Private Shared ReadOnly felderStapel() As Reflection.FieldInfo = {"data_source_stack", "data_grid_table_style_stack", "grid_style_stack"}.Select(Function(n) Feld(GetType(DataGrid), n)).ToArray
     Private Shared ReadOnly objNavigate As Object = Feld(GetType(DataGrid), "NavigateEvent")?.GetValue(Nothing)
@@ -47,6 +47,8 @@ Public Class datagrid_custom
 
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
         ElternPruefen()
+        ' File → New: Mono paints the shown level while the cascade is deleting its rows.
+        If blnMono AndAlso ListManager IsNot Nothing AndAlso ListManager.List.Cast(Of DataRowView).Any(Function(z) z.Row.RowState = DataRowState.Detached) Then Return
         MyBase.OnPaint(pe)
     End Sub
 
@@ -144,6 +146,9 @@ Public Class DataGridBoolColumnInherit
 
     Protected Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal [readOnly] As Boolean, ByVal displayText As String, ByVal cellIsVisible As Boolean)
         objZeile = Zeile(source, rowNum)
+        ' Mono edits the current row while File → New deletes it; the exception would leave its
+        ' grid unable to change the current cell again.
+        If datagrid_custom.blnMono AndAlso objZeile IsNot Nothing AndAlso CType(objZeile, DataRow).RowState = DataRowState.Detached Then Return
         MyBase.Edit(source, rowNum, bounds, [readOnly], displayText, cellIsVisible)
     End Sub
 

@@ -38,7 +38,8 @@ Partial Public Class ProgrammTests
 
     ''' <summary>
     ''' Im CANdb-Grid hinunter zu den Signalen von DisplayStatus, Mode angehakt; das Verlassen des
-    ''' Grids (dgCANdb_MouseLeave) übernimmt das Häkchen in die Auswahl.
+    ''' Grids (dgCANdb_MouseLeave) übernimmt das Häkchen in die Auswahl. Nach File → New auf dieser
+    ''' Ebene öffnet der Link der zweiten Unit deren Nachrichten.
     ''' </summary>
     <Fact>
     Public Sub Ein_im_Grid_angehaktes_Signal_steht_allein_in_der_Auswahl_und_im_Include()
@@ -53,6 +54,13 @@ Partial Public Class ProgrammTests
                    End Sub)
         Erstellen(strInc)
         Assert.Equal({"Read_Display_DisplayStatus_Mode"}, Regex.Matches(File.ReadAllText(strInc), "(?m)^Function (Read_\w+)").Cast(Of Match).Select(Function(m) m.Groups(1).Value))
+        Neu("Fahrzeug.dbc")
+        Ausfuehren(Sub()
+                       Oeffnen(0)
+                       Oeffnen(1)
+                       Dim nachrichten As IList = CType(Haupt.BindingContext(Haupt.dgCANdb.DataSource, Haupt.dgCANdb.DataMember), CurrencyManager).List
+                       Assert.Equal("DisplayStatus", Assert.Single(nachrichten.Cast(Of DataRowView)).Item("MessageName"))
+                   End Sub)
     End Sub
 
     <Fact>
