@@ -57,6 +57,8 @@ Public Class datagrid_custom
         ElternPruefen()
         Dim treffer As HitTestInfo = HitTest(e.X, e.Y)
         If blnMono AndAlso treffer.Type = HitTestType.Cell AndAlso IsExpanded(treffer.Row) AndAlso e.Y > GetCellBounds(treffer.Row, 0).Bottom Then CurrentRowIndex = treffer.Row
+        ' Mono drops a pending tick when "+" in the row header is clicked; Windows commits it first.
+        If blnMono AndAlso treffer.Type = HitTestType.RowHeader AndAlso ListManager IsNot Nothing Then EndEdit(TableStyles(CType(ListManager.List, DataView).Table.TableName).GridColumnStyles(CurrentCell.ColumnNumber), CurrentRowIndex, False)
         MyBase.OnMouseDown(e)
     End Sub
 

@@ -38,11 +38,11 @@ Partial Public Class ProgrammTests
         Klick(zelle.X + 5, zelle.Y + 5)
     End Sub
 
-    ''' <summary>Eine Ebene tiefer im CANdb-Grid: "+" im Zeilenkopf (steht dort kein "-"), Häkchen, dann der Link unter der Zeile.</summary>
+    ''' <summary>Eine Ebene tiefer im CANdb-Grid: Häkchen, "+" im Zeilenkopf (steht dort kein "-"), dann der Link unter der Zeile.</summary>
     Private Shared Sub Oeffnen(ByVal intZeile As Integer)
         Dim zelle As Rectangle = Haupt.dgCANdb.GetCellBounds(intZeile, 0)
-        If Not Haupt.dgCANdb.IsExpanded(intZeile) Then Klick(zelle.X - 3, zelle.Y + 5)
         Haken(intZeile)
+        If Not Haupt.dgCANdb.IsExpanded(intZeile) Then Klick(zelle.X - 3, zelle.Y + 5)
         Klick(zelle.X + 5, zelle.Bottom + 4)
     End Sub
 
