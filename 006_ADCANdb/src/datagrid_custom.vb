@@ -26,6 +26,7 @@ Public Class datagrid_custom
     Private Shared ReadOnly objNavigate As Object = Feld(GetType(DataGrid), "NavigateEvent")?.GetValue(Nothing)
     Private Shared ReadOnly feldRelationen As Reflection.FieldInfo = Feld(GetType(DataGridTableStyle), "table_relations")
     Private Shared ReadOnly feldVerwalter As Reflection.FieldInfo = Feld(GetType(BindingContext), "managers")
+    Private Shared ReadOnly feldAendernd As Reflection.FieldInfo = Feld(GetType(DataGrid), "is_changing")
     Private strEbene As String = ""
     Private ReadOnly stapelEltern As New Stack(Of DataRow)
 
@@ -58,7 +59,7 @@ Public Class datagrid_custom
         Dim treffer As HitTestInfo = HitTest(e.X, e.Y)
         If blnMono AndAlso treffer.Type = HitTestType.Cell AndAlso IsExpanded(treffer.Row) AndAlso e.Y > GetCellBounds(treffer.Row, 0).Bottom Then CurrentRowIndex = treffer.Row
         ' Mono drops a pending tick when "+" in the row header is clicked; Windows commits it first.
-        If blnMono AndAlso treffer.Type = HitTestType.RowHeader AndAlso ListManager IsNot Nothing Then EndEdit(TableStyles(CType(ListManager.List, DataView).Table.TableName).GridColumnStyles(CurrentCell.ColumnNumber), CurrentRowIndex, False)
+        If blnMono AndAlso treffer.Type = HitTestType.RowHeader AndAlso CBool(feldAendernd.GetValue(Me)) Then EndEdit(TableStyles(CType(ListManager.List, DataView).Table.TableName).GridColumnStyles(CurrentCell.ColumnNumber), CurrentRowIndex, False)
         MyBase.OnMouseDown(e)
     End Sub
 
@@ -145,6 +146,24 @@ Public Class DataGridBoolColumnInherit
     Inherits DataGridBoolColumn
 
     Private objZeile As Object
+
+    ''' <summary>
+    ''' Mono's column paints the row it names as edited from its edit state, not from the data: at
+    ''' first row 0, and after an edit that the grid ends unchanged that row, so a tick set by the
+    ''' group commands did not show there. It names no row then.
+    ''' </summary>
+    Public Sub New()
+        KeineZeileBearbeitet()
+    End Sub
+
+    Protected Overrides Sub ConcedeFocus()
+        MyBase.ConcedeFocus()
+        KeineZeileBearbeitet()
+    End Sub
+
+    Private Sub KeineZeileBearbeitet()
+        If datagrid_custom.blnMono Then GetType(DataGridBoolColumn).GetField("editing_row", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Me, -1)
+    End Sub
 
     Protected Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal [readOnly] As Boolean, ByVal displayText As String, ByVal cellIsVisible As Boolean)
         objZeile = Zeile(source, rowNum)

@@ -101,6 +101,27 @@ Partial Public Class ProgrammTests
                    End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Select all, dann "+" und Link der CANdb: sie bleibt angehakt, und das Häkchen der ersten Unit
+    ''' (Motor) ist gezeichnet wie das der zweiten.
+    ''' </summary>
+    <Fact>
+    Public Sub Nach_Select_all_zeigt_das_Grid_die_Haekchen_jeder_Zeile()
+        Neu("Fahrzeug.dbc")
+        Ausfuehren(Sub()
+                       Haupt.mnuAlleAktivieren.PerformClick()
+                       Dim zelle As Rectangle = Haupt.dgCANdb.GetCellBounds(0, 0)
+                       Klick(zelle.X - 3, zelle.Y + 5)
+                       Klick(zelle.X + 5, zelle.Bottom + 4)
+                       Assert.True(CBool(Haupt.tCANdb.Rows(0)("CANdbAktiv")))
+                       Using bild As New Bitmap(Haupt.dgCANdb.Width, Haupt.dgCANdb.Height)
+                           Haupt.dgCANdb.DrawToBitmap(bild, New Rectangle(Point.Empty, bild.Size))
+                           Dim kaestchen = Function(z As Integer) Enumerable.Range(-4, 9).SelectMany(Function(dy) Enumerable.Range(-4, 9).Select(Function(dx) bild.GetPixel(Haupt.dgCANdb.GetCellBounds(z, 0).X + 23 + dx, Haupt.dgCANdb.GetCellBounds(z, 0).Y + 7 + dy)))
+                           Assert.Equal(kaestchen(1), kaestchen(0))
+                       End Using
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub Ein_Haekchen_und_ein_Zeilenwechsel_bringen_das_Signal_in_die_Auswahl()
         Neu("Fahrzeug.dbc")
