@@ -52,7 +52,8 @@ Public Class ClassDateiInfo
             Text &= " (" & HexDezNachText(TiCoSource, TiCoSourceHex) & " And " & HexDezNachText(TiCoMask, TiCoMaskHex) &
                     " " & TiCoOperation.ToString & " " & HexDezNachText(TiCoValue, TiCoValueHex) & ")"
         End If
-        Statuszeile.Text = Text & "   Priority = " & If(PrioritaetHi, "High", "Low") & "   Initial_Processdelay = " & Delay &
-            "   Optimize = " & If(Optimize, "Yes   Optimize_Level = " & Opt_Level, "No") & "   Version = " & Version
+        ' "&&" shows the "&" of hex values; a single one would mark a mnemonic.
+        Statuszeile.Text = (Text & "   Priority = " & If(PrioritaetHi, "High", "Low") & "   Initial_Processdelay = " & Delay &
+            "   Optimize = " & If(Optimize, "Yes   Optimize_Level = " & Opt_Level, "No") & "   Version = " & Version).Replace("&", "&&")
     End Sub
 End Class

@@ -116,7 +116,7 @@ Public Class ADbasic6Tests
                 Assert.Equal({3, 31, 255, 255}, {.Processnumber, .TiCoSource, .TiCoMask, .TiCoValue})
                 Assert.Equal({False, False, True}, {.TiCoSourceHex, .TiCoMaskHex, .TiCoValueHex})
             End With
-            Assert.StartsWith("Process_Number = 3   Eventsource = External (31 And 255 equal &HFF)",
+            Assert.StartsWith("Process_Number = 3   Eventsource = External (31 And 255 equal &&HFF)",
                               E.Controls.OfType(Of StatusStrip).Single.Items(0).Text)
         End Using
     End Sub
