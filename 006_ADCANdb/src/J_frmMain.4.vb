@@ -583,7 +583,13 @@ Partial Public Class J_frmMain
 #End Region
 
     Private Sub mnuSetupLaden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSetupLaden.Click
-        Setup.LadeEinstellungen("", True)
+        If Setup.LadeEinstellungen("", True) Then
+            ' As at start (BUBU_Load), the grid opens the level that was open when it was saved.
+            CanDbId = CanDbIdLabel.Text
+            UnitId = J_lblUnitID.Text
+            MessageId = J_lblMessageID.Text
+            AnsichtRekonstruieren()
+        End If
         J_lblSetupPfadMerker.Text = Setup.Dateiname
         Me.Text = Mid(Me.Text, 1, InStr(Me.Text, strSetupDatei))
         ' The suffix is kept so that the next load or save can find it in the caption.

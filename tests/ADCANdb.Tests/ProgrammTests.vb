@@ -182,37 +182,25 @@ Partial Public Class ProgrammTests
         Assert.Contains("Signal_SignalAktiv0=False", File.ReadAllText(strSetup))
     End Sub
 
-    ''' <summary>
-    ''' Ein auf der Signal-Ebene als init.set gespeichertes Setup: das Programm öffnet es beim Start
-    ''' (BUBU_Load) und geht wieder zu dieser Ebene. Das zweite Hauptfenster löst sich danach vom
-    ''' gemeinsamen Setup, sonst schriebe und läse es seine Tabellen mit jedem späteren Setup.
-    ''' </summary>
+    ''' <summary>Ein auf der Signal-Ebene gespeichertes Setup: nach File → New öffnet Open Setup wieder diese Ebene.</summary>
     <Fact>
-    Public Sub Ein_auf_der_Signal_Ebene_gespeichertes_Setup_oeffnet_beim_Start_diese_Ebene()
-        Dim strInit As String = Path.Combine(Application.StartupPath, "init.set")
-        Neu("Fahrzeug.dbc")
+    Public Sub Open_Setup_oeffnet_die_gespeicherte_Ebene()
+        Dim strSetup As String = Path.Combine(Neu("Fahrzeug.dbc"), "ebene.set")
         Ausfuehren(Sub()
                        For Each intZeile In {0, 0, 1}
                            Oeffnen(intZeile)
                        Next
                    End Sub)
         Antworten.Bei(Sub()
-                          Haupt.Setup.Dateiname = strInit
+                          Haupt.Setup.Dateiname = strSetup
                           Haupt.mnuSetupSpeichernAls.PerformClick()
                       End Sub, "")
-        Try
-            Ausfuehren(Sub()
-                           Using f As New J_frmMain
-                               f.Show()
-                               RemoveHandler f.Setup.NachLade, [Delegate].CreateDelegate(GetType(LorviVia.J_Verwaltung.NachLadeEventHandler), f, "BUBU_NachLade")
-                               RemoveHandler f.Setup.VorSpeichere, [Delegate].CreateDelegate(GetType(LorviVia.J_Verwaltung.VorSpeichereEventHandler), f, "BUBU_VorSpeichere")
-                               Dim signale As IList = CType(f.BindingContext(f.dgCANdb.DataSource, f.dgCANdb.DataMember), CurrencyManager).List
-                               Assert.Equal("Gear", Assert.Single(signale.Cast(Of DataRowView)).Item("SignalName"))
-                           End Using
-                       End Sub)
-        Finally
-            File.Delete(strInit)
-        End Try
+        Antworten.Bei(Sub() Haupt.mnuNew.PerformClick(), "Yes")
+        Antworten.Bei(Sub() Haupt.mnuSetupLaden.PerformClick(), "")
+        Ausfuehren(Sub()
+                       Dim signale As IList = CType(Haupt.BindingContext(Haupt.dgCANdb.DataSource, Haupt.dgCANdb.DataMember), CurrencyManager).List
+                       Assert.Equal("Gear", Assert.Single(signale.Cast(Of DataRowView)).Item("SignalName"))
+                   End Sub)
     End Sub
 
     <Fact>
