@@ -49,7 +49,7 @@ Public Class datagrid_custom
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
         ElternPruefen()
         ' File → New: Mono paints the shown level while the cascade is deleting its rows.
-        If blnMono AndAlso ListManager IsNot Nothing AndAlso ListManager.List.Cast(Of DataRowView).Any(Function(z) z.Row.RowState = DataRowState.Detached) Then Return
+        If blnMono AndAlso ListManager IsNot Nothing AndAlso ListManager.List.Cast(Of DataRowView).Any(Function(z) z.Row.RowState = DataRowState.Detached And Not z.IsNew) Then Return
         MyBase.OnPaint(pe)
     End Sub
 
@@ -147,34 +147,36 @@ Public Class DataGridBoolColumnInherit
 
     Private objZeile As Object
 
+    Private Shared ReadOnly felder() As Reflection.FieldInfo = {"editing_row", "editing_state", "model_state"}.Select(Function(n) GetType(DataGridBoolColumn).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)).ToArray
+
     ''' <summary>
-    ''' Mono's column paints the row it names as edited from its edit state, not from the data: at
-    ''' first row 0, and after an edit that the grid ends unchanged that row, so a tick set by the
-    ''' group commands did not show there. It names no row then.
+    ''' Mono's column takes a row's value when its cell becomes current, paints the row from it and
+    ''' writes it back when the cell is left, also when the user did not click it: a group command
+    ''' in between was neither shown there nor kept. As on Windows, only a tick the user changed is
+    ''' painted from the edit and written (its state without the Selected flag 8 differs from the
+    ''' value it began with).
     ''' </summary>
-    Public Sub New()
-        KeineZeileBearbeitet()
-    End Sub
+    Private Function Geaendert() As Boolean
+        Return Not datagrid_custom.blnMono OrElse (CInt(felder(1).GetValue(Me)) And Not 8) <> CInt(felder(2).GetValue(Me))
+    End Function
 
-    Protected Overrides Sub ConcedeFocus()
-        MyBase.ConcedeFocus()
-        KeineZeileBearbeitet()
-    End Sub
-
-    Private Sub KeineZeileBearbeitet()
-        If datagrid_custom.blnMono Then GetType(DataGridBoolColumn).GetField("editing_row", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Me, -1)
+    Protected Overrides Sub Paint(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, ByVal alignToRight As Boolean)
+        Dim objBearbeitet As Object = If(Geaendert(), Nothing, felder(0).GetValue(Me))
+        If objBearbeitet IsNot Nothing Then felder(0).SetValue(Me, -1)
+        MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
+        If objBearbeitet IsNot Nothing Then felder(0).SetValue(Me, objBearbeitet)
     End Sub
 
     Protected Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal [readOnly] As Boolean, ByVal displayText As String, ByVal cellIsVisible As Boolean)
         objZeile = Zeile(source, rowNum)
         ' Mono edits the current row while File → New deletes it; the exception would leave its
         ' grid unable to change the current cell again.
-        If datagrid_custom.blnMono AndAlso objZeile IsNot Nothing AndAlso CType(objZeile, DataRow).RowState = DataRowState.Detached Then Return
+        If datagrid_custom.blnMono AndAlso objZeile IsNot Nothing AndAlso CType(objZeile, DataRow).RowState = DataRowState.Detached AndAlso Not CType(source.List(rowNum), DataRowView).IsNew Then Return
         MyBase.Edit(source, rowNum, bounds, [readOnly], displayText, cellIsVisible)
     End Sub
 
     Protected Overrides Function Commit(ByVal dataSource As CurrencyManager, ByVal rowNum As Integer) As Boolean
-        If Zeile(dataSource, rowNum) Is objZeile Then Return MyBase.Commit(dataSource, rowNum)
+        If Zeile(dataSource, rowNum) Is objZeile AndAlso Geaendert() Then Return MyBase.Commit(dataSource, rowNum)
         Abort(rowNum)
         Return True
     End Function

@@ -102,23 +102,27 @@ Partial Public Class ProgrammTests
     End Sub
 
     ''' <summary>
-    ''' Select all, dann "+" und Link der CANdb: sie bleibt angehakt, und das Häkchen der ersten Unit
-    ''' (Motor) ist gezeichnet wie das der zweiten.
+    ''' Zwei CANdbs; zu den Units der ersten und mit dem Zurück-Pfeil wieder hinauf, dann Select all:
+    ''' das Häkchen der ersten ist gezeichnet wie das der zweiten, und nach ihrem Link bleibt es.
     ''' </summary>
     <Fact>
-    Public Sub Nach_Select_all_zeigt_das_Grid_die_Haekchen_jeder_Zeile()
-        Neu("Fahrzeug.dbc")
+    Public Sub Nach_Select_all_zeigt_und_behaelt_das_Grid_die_Haekchen_jeder_Zeile()
+        Neu("Fahrzeug.dbc", "Anhang.dbc")
         Ausfuehren(Sub()
-                       Haupt.mnuAlleAktivieren.PerformClick()
                        Dim zelle As Rectangle = Haupt.dgCANdb.GetCellBounds(0, 0)
                        Klick(zelle.X - 3, zelle.Y + 5)
                        Klick(zelle.X + 5, zelle.Bottom + 4)
-                       Assert.True(CBool(Haupt.tCANdb.Rows(0)("CANdbAktiv")))
+                       Dim zurueck As Rectangle = GetType(DataGrid).GetField("back_button_rect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Haupt.dgCANdb)
+                       Klick(zurueck.X + 3, zurueck.Y + 3)
+                       Haupt.mnuAlleAktivieren.PerformClick()
                        Using bild As New Bitmap(Haupt.dgCANdb.Width, Haupt.dgCANdb.Height)
                            Haupt.dgCANdb.DrawToBitmap(bild, New Rectangle(Point.Empty, bild.Size))
                            Dim kaestchen = Function(z As Integer) Enumerable.Range(-4, 9).SelectMany(Function(dy) Enumerable.Range(-4, 9).Select(Function(dx) bild.GetPixel(Haupt.dgCANdb.GetCellBounds(z, 0).X + 23 + dx, Haupt.dgCANdb.GetCellBounds(z, 0).Y + 7 + dy)))
                            Assert.Equal(kaestchen(1), kaestchen(0))
                        End Using
+                       zelle = Haupt.dgCANdb.GetCellBounds(0, 0)
+                       Klick(zelle.X + 5, zelle.Bottom + 4)
+                       Assert.True(CBool(Haupt.tCANdb.Rows(0)("CANdbAktiv")))
                    End Sub)
     End Sub
 
