@@ -26,11 +26,10 @@ Public Class datagrid_custom
     Private Shared ReadOnly objNavigate As Object = Feld(GetType(DataGrid), "NavigateEvent")?.GetValue(Nothing)
     Private Shared ReadOnly feldRelationen As Reflection.FieldInfo = Feld(GetType(DataGridTableStyle), "table_relations")
     Private Shared ReadOnly feldVerwalter As Reflection.FieldInfo = Feld(GetType(BindingContext), "managers")
-    Private Shared ReadOnly feldAendernd As Reflection.FieldInfo = Feld(GetType(DataGrid), "is_changing")
     Private strEbene As String = ""
     Private ReadOnly stapelEltern As New Stack(Of DataRow)
 
-    Private Shared Function Feld(ByVal typ As Type, ByVal strName As String) As Reflection.FieldInfo
+    Friend Shared Function Feld(ByVal typ As Type, ByVal strName As String) As Reflection.FieldInfo
         Return typ.GetField(strName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static)
     End Function
 
@@ -59,7 +58,7 @@ Public Class datagrid_custom
         Dim treffer As HitTestInfo = HitTest(e.X, e.Y)
         If blnMono AndAlso treffer.Type = HitTestType.Cell AndAlso IsExpanded(treffer.Row) AndAlso e.Y > GetCellBounds(treffer.Row, 0).Bottom Then CurrentRowIndex = treffer.Row
         ' Mono drops a pending tick when "+" in the row header is clicked; Windows commits it first.
-        If blnMono AndAlso treffer.Type = HitTestType.RowHeader AndAlso CBool(feldAendernd.GetValue(Me)) Then EndEdit(TableStyles(CType(ListManager.List, DataView).Table.TableName).GridColumnStyles(CurrentCell.ColumnNumber), CurrentRowIndex, False)
+        If blnMono AndAlso treffer.Type = HitTestType.RowHeader AndAlso ListManager IsNot Nothing Then EndEdit(TableStyles(CType(ListManager.List, DataView).Table.TableName).GridColumnStyles(CurrentCell.ColumnNumber), CurrentRowIndex, False)
         MyBase.OnMouseDown(e)
     End Sub
 
@@ -147,7 +146,7 @@ Public Class DataGridBoolColumnInherit
 
     Private objZeile As Object
 
-    Private Shared ReadOnly felder() As Reflection.FieldInfo = {"editing_row", "editing_state", "model_state"}.Select(Function(n) GetType(DataGridBoolColumn).GetField(n, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)).ToArray
+    Private Shared ReadOnly felder() As Reflection.FieldInfo = {"editing_row", "editing_state", "model_state"}.Select(Function(n) datagrid_custom.Feld(GetType(DataGridBoolColumn), n)).ToArray
 
     ''' <summary>
     ''' Mono's column takes a row's value when its cell becomes current, paints the row from it and
