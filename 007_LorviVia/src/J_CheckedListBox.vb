@@ -211,10 +211,10 @@ Public Class J_CheckedListBox
             If IstAuswahlWert(enuSpeichern) Then
                 iCounter = 0
                 Me.ClearChecked()
-                ' Each stored value must parse as an integer within the item range, otherwise CInt
-                ' or SetItemChecked throws.
+                ' Each stored value must parse as an integer, otherwise CInt throws. Positions
+                ' beyond the item count are skipped, as in SetzeGemerkteWerte.
                 Do While Verwaltung.LeseWertAusInt(strItem, "", "ChkIndex" & iCounter.ToString)
-                    MyBase.SetItemChecked(CInt(strItem), True)
+                    If CInt(strItem) < MyBase.Items.Count Then MyBase.SetItemChecked(CInt(strItem), True)
                     iCounter += 1
                 Loop
             End If

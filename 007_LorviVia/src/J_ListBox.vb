@@ -152,6 +152,7 @@ Imports System.Windows.Forms
         If enuSpeichern = Auswahl.Nein Then Exit Sub
         Dim e As New CancelEventArgs
         RaiseEvent VorSpeichereKomponente(Me, Verwaltung, e)
+        If e.Cancel Then Exit Sub
 
         If IstAuswahlListe(enuSpeichern) Then
             Dim i As Integer
@@ -189,10 +190,9 @@ Imports System.Windows.Forms
                 i = 0
                 ClearSelected()
                 Do While Verwaltung.LeseWertAusInt(strWert, "", "SelIndex" & i.ToString)
-                    ' Each stored value must be numeric and within the loaded entries. CType
-                    ' throws on non-numeric text and SetSelected throws on an index outside the
-                    ' list.
-                    SetSelected(CType(strWert, Integer), True)
+                    ' Each stored value must be numeric, CType throws on non-numeric text. Indices
+                    ' outside the list are skipped, as in SetzeGemerkteWerte.
+                    If CType(strWert, Integer) < Items.Count Then SetSelected(CType(strWert, Integer), True)
                     i = i + 1
                 Loop
             End If

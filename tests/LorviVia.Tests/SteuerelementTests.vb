@@ -177,4 +177,46 @@ Public Class SteuerelementTests
         Directory.Delete(ordner, True)
     End Sub
 
+    ''' <summary>A J_Form whose settings store (Setup) saves and loads the given controls.</summary>
+    Private Class Maske
+        Inherits J_Form
+        Public Sub New(ByVal ParamArray c() As Control)
+            Name = "Maske"
+            Controls.AddRange(c)
+        End Sub
+        Public Function Speichere(ByVal datei As String) As Boolean
+            Return Setup.SpeichereEinstellungen(CType(Me, Form), datei)
+        End Function
+        Public Function Lade(ByVal datei As String) As Boolean
+            Using w As New Dialogantwort
+                Lade = Setup.LadeEinstellungen(CType(Me, Form), datei)
+                Assert.Empty(w.Titel)
+            End Using
+        End Function
+    End Class
+
+    Private Shared Function Setupdatei() As String
+        Return Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".set")
+    End Function
+
+    <Fact>
+    Public Sub List_boxes_load_saved_positions_past_the_end_of_a_shorter_list()
+        Dim datei = Setupdatei()
+        Dim cl As New J_CheckedListBox With {.Name = "cl"}, li As New J_ListBox With {.Name = "li", .SelectionMode = SelectionMode.MultiSimple}
+        Using f As New Maske(cl, li)
+            cl.Items.AddRange({"a", "b", "c"})
+            li.Items.AddRange({"a", "b", "c"})
+            For Each i In {0, 2}
+                cl.SetItemChecked(i, True)
+                li.SetSelected(i, True)
+            Next
+            Assert.True(f.Speichere(datei))
+            cl.Items.RemoveAt(2)
+            li.Items.RemoveAt(2)
+            Assert.True(f.Lade(datei))
+            Assert.Equal({0, 0}, {cl.CheckedIndices.Cast(Of Integer).Single, li.SelectedIndices.Cast(Of Integer).Single})
+        End Using
+        File.Delete(datei)
+    End Sub
+
 End Class
