@@ -229,13 +229,14 @@ Imports System.ComponentModel
         If blnSpeichern Then
             RaiseEvent VorLadeKomponente(Me, Verwaltung, pE)
             If Not pE.Cancel Then
+                dblAltWert = dblAktWert
                 ' dblAktWert is passed as the target; StandardWert goes along as text.
                 Verwaltung.LeseWertAusInt(dblAktWert, dblStandardWert.ToString, "")
                 ' Value follows dblAktWert, which is already updated, so MyValueChanged stays
                 ' silent. The change event below compares against dblAltWert instead.
                 Value = dblAktWert
-                ' dblAltWert holds the value of the previous load and starts at 0, so a first load
-                ' of 0 raises no event.
+                ' dblAltWert holds the value before this load, so loading the shown value raises
+                ' no event.
                 If dblAktWert <> dblAltWert Then
                     dblAltWert = dblAktWert
                     RaiseEvent DoubleWertHatSichGeaendert(Me)

@@ -219,4 +219,21 @@ Public Class SteuerelementTests
         File.Delete(datei)
     End Sub
 
+    <Fact>
+    Public Sub NumericUpDown_reports_the_value_a_repeated_load_sets_back()
+        Dim datei = Setupdatei()
+        Dim nu As New J_NumericUpDown With {.Name = "nu", .DoubleWert = 3}
+        Using f As New Maske(nu)
+            Assert.True(f.Speichere(datei))
+            Assert.True(f.Lade(datei))
+            nu.UpButton()
+            Assert.Equal(4.0, nu.DoubleWert)
+            Dim gemeldet = 0
+            AddHandler nu.DoubleWertHatSichGeaendert, Sub(s) gemeldet += 1
+            Assert.True(f.Lade(datei))
+            Assert.Equal({3.0, 1.0}, {nu.DoubleWert, CDbl(gemeldet)})
+        End Using
+        File.Delete(datei)
+    End Sub
+
 End Class
