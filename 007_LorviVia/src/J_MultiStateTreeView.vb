@@ -403,16 +403,18 @@ Public Class J_MultiStateTreeView
                 RaiseEvent NachLadeKomponente(Me, Verwaltung)
             End If
 
-            If blnAuswahlMerker Then
+            If blnAuswahlMerker AndAlso Not (Cancel.Cancel) Then
                 tempAuswahl = ""
                 Rets = Verwaltung.LeseWertAusInt(tempAuswahl, "", "Auswahl")
                 ' Each path segment is looked up by key at any depth, and the last segment found
                 ' wins. So the deepest node on the saved path whose name exists ends up selected.
-                ' With duplicate names, Find's first match is used.
+                ' With duplicate names, Find's first match is used, unless the node at the saved
+                ' path exists. An empty segment, e.g. no Auswahl key, is not searched.
                 tempAuswahlArray = tempAuswahl.Split("\"c)
                 For Each tempAuswahlString In tempAuswahlArray
-                    If Me.Nodes.Find(tempAuswahlString, True).Length > 0 Then Me.SelectedNode = Me.Nodes.Find(tempAuswahlString, True)(0)
+                    If tempAuswahlString <> "" AndAlso Me.Nodes.Find(tempAuswahlString, True).Length > 0 Then Me.SelectedNode = Me.Nodes.Find(tempAuswahlString, True)(0)
                 Next
+                If Not (Me.NodeOfPath(tempAuswahl) Is Nothing) Then Me.SelectedNode = Me.NodeOfPath(tempAuswahl)
             End If
 
         End If

@@ -446,11 +446,13 @@ Public Class J_TreeView
                     gefunden = strPath
                     ' Find matches node names, not FullPath, at any depth. The last segment that
                     ' is found wins. For "A\B\C", the selection ends on the first node named C
-                    ' anywhere in the tree.
-                    If Nodes.Find(gefunden, True).Length > 0 Then
+                    ' anywhere in the tree, unless the node at the saved path exists (below). An
+                    ' empty segment, e.g. no Auswahl key, is not searched.
+                    If gefunden <> "" AndAlso Nodes.Find(gefunden, True).Length > 0 Then
                         SelectedNode = Nodes.Find(gefunden, True)(0)
                     End If
                 Next
+                If Not NodeOfPath(String.Join("\", string_array)) Is Nothing Then SelectedNode = NodeOfPath(String.Join("\", string_array))
             End If
 
 

@@ -219,6 +219,31 @@ Public Class SteuerelementTests
         File.Delete(datei)
     End Sub
 
+    Private Shared Function Zweige(ByVal t As TreeView) As TreeView
+        t.CheckBoxes = True
+        t.Nodes.Add("A", "A").Nodes.Add("A1", "A1")
+        t.Nodes.Add("B")
+        Return t
+    End Function
+
+    <Fact>
+    Public Sub Trees_load_a_setup_saved_with_no_node_selected()
+        Dim datei = Setupdatei()
+        Dim tv = Zweige(New J_TreeView With {.Name = "tv"}), ms = Zweige(New J_MultiStateTreeView With {.Name = "ms"})
+        Using f As New Maske(tv, ms)
+            tv.Nodes(1).Checked = True
+            ms.Nodes(1).Checked = True
+            Assert.True(f.Speichere(datei))
+            Assert.DoesNotContain("Auswahl", File.ReadAllText(datei))
+            tv.Nodes(1).Checked = False
+            ms.Nodes(1).Checked = False
+            Assert.True(f.Lade(datei))
+            Assert.Equal({True, True}, {tv.Nodes(1).Checked, ms.Nodes(1).Checked})
+            Assert.Equal({Nothing, Nothing}, {tv.SelectedNode, ms.SelectedNode})
+        End Using
+        File.Delete(datei)
+    End Sub
+
     <Fact>
     Public Sub NumericUpDown_reports_the_value_a_repeated_load_sets_back()
         Dim datei = Setupdatei()
