@@ -245,6 +245,28 @@ Public Class SteuerelementTests
     End Sub
 
     <Fact>
+    Public Sub MultiStateTreeView_reports_a_change_only_of_what_was_saved_or_remembered()
+        Dim datei = Setupdatei()
+        Dim ms = Zweige(New J_MultiStateTreeView With {.Name = "ms"})
+        Using f As New Maske(ms)
+            Dim a = ms.Nodes(0), a1 = a.Nodes(0)
+            a1.Checked = True
+            a.Expand()
+            Assert.True(f.Speichere(datei))
+            Assert.True(f.Lade(datei))
+            f.Show()
+            Assert.False(f.Setup.EinstellungWurdeGeaendert(CType(f, Form)))
+            Assert.False(f.Setup.SetupWurdeGeaendert(CType(f, Form)))
+            a1.Checked = False
+            Assert.True(f.Setup.SetupWurdeGeaendert(CType(f, Form)))
+            a1.Checked = True
+            a.Collapse()
+            Assert.True(f.Setup.SetupWurdeGeaendert(CType(f, Form)))
+        End Using
+        File.Delete(datei)
+    End Sub
+
+    <Fact>
     Public Sub NumericUpDown_reports_the_value_a_repeated_load_sets_back()
         Dim datei = Setupdatei()
         Dim nu As New J_NumericUpDown With {.Name = "nu", .DoubleWert = 3}
