@@ -435,9 +435,8 @@ Public Class J_TreeView
             '----------------------------
 
             ' Aktuellen Knoten selektieren:
-            If blnAuswahlMerker Then
-                ' Selection is restored even when VorLadeKomponente cancelled the rest of the
-                ' load.
+            If blnAuswahlMerker AndAlso Not e.Cancel Then
+                ' Selection is restored only when VorLadeKomponente did not cancel the load.
                 Dim gefunden As String = ""
                 blnIch = Verwaltung.LeseWertAusInt(gefunden, "", "Auswahl")
                 Dim string_array As String()
