@@ -322,6 +322,7 @@ Public Class FCompilerOptions
             objReg.SetValue("AlreViaProzessor", GetProcessorIndex(intProcessor))
 
             objReg.SetValue("Prozessor", 8)
+            objReg.Close()
         End If
 
         'Adressen
@@ -341,6 +342,7 @@ Public Class FCompilerOptions
             objReg.SetValue("CardId", intModuladresse)
 
             objReg.SetValue("TiCo", Me.ComboBoxTiCo.Text)
+            objReg.Close()
         End If
 
         'Option
@@ -349,6 +351,7 @@ Public Class FCompilerOptions
             objReg.SetValue("Bootmode", IIf(blnLoadStandard, 0, 1))
             objReg.SetValue("Remember_devicno", IIf(blnRemember, 1, 0))
             objReg.SetValue("DebugMode", If(blnDebugMode, 1, 0))
+            objReg.Close()
         End If
     End Sub
     ''' <summary>

@@ -48,7 +48,7 @@ Public Class cExamplesParameter
             Case FCompilerOptions.eAlreViaSystem.ProII
                 SystembezeichnungAlreVia &= "SP2"
         End Select
-        If istInDenParametern(SystembezeichnungAlreVia) Then
+        If SystembezeichnungAlreVia <> "" AndAlso istInDenParametern(SystembezeichnungAlreVia) Then
             Return True
         End If
 

@@ -215,12 +215,12 @@ Public Module Tools
     Public Sub DllDebugModeEnable(ByVal path As String, ByVal maxSize As Integer)
         ' The size is checked before the native call; code -4 reports the same limit if the native
         ' side rejects it.
-        If maxSize < 1000 Then Throw New ArgumentOutOfRangeException("Parameter maxSize must be at least 1000.")
+        If maxSize < 1000 Then Throw New ArgumentOutOfRangeException("maxSize", "Parameter maxSize must be at least 1000.")
         Dim returnValue As Integer = NativeMethods.DebugModeOn(path, maxSize)
         Select Case returnValue
             Case 0 'success
             Case -1
-                Throw New ArgumentOutOfRangeException("Path too long (max 255 characters allowed)")
+                Throw New ArgumentOutOfRangeException("path", "Path too long (max 255 characters allowed)")
             ' Once debug mode is enabled, path and maxSize cannot be changed without disabling it
             ' first.
             Case -2
@@ -228,7 +228,7 @@ Public Module Tools
             Case -3
                 Throw New Security.SecurityException("Permission denied when writing to registry.")
             Case -4
-                Throw New ArgumentOutOfRangeException("Parameter maxSize must be at least 1000.")
+                Throw New ArgumentOutOfRangeException("maxSize", "Parameter maxSize must be at least 1000.")
         End Select
     End Sub
     ''' <exclude/>
