@@ -153,6 +153,19 @@ Public Class FProcessOptions
     End Sub
 
     ''' <summary>
+    ''' OK closes the dialog only if every number parses. The trial writes into a scratch header, so
+    ''' the editor's header is not changed by a failed parse.
+    ''' </summary>
+    Private Sub FProcessOptions_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Me.DialogResult <> Windows.Forms.DialogResult.OK Then Exit Sub
+        Dim Ziel As ClassDateiInfo = Me.DateiInfo
+        Me.DateiInfo = New ClassDateiInfo(Nothing)
+        e.Cancel = Not Me.Form_Nach_DateiInfo()
+        Me.DateiInfo = Ziel
+        If e.Cancel Then ModulGlobal.Fehlermeldung(eFehlermeldung.Ungueltiger_Integerwert, "")
+    End Sub
+
+    ''' <summary>
     ''' The delay must be an integer of at least 1. Cancel keeps the focus in the box, and the
     ''' Cancel button does not validate, so it can still close the dialog.
     ''' </summary>

@@ -142,6 +142,34 @@ Public Class ADbasic6Tests
     End Sub
 
     <Fact>
+    Public Sub Process_Options_OK_with_an_entry_that_is_no_number_says_so_and_keeps_the_dialog_and_the_header()
+        Dim Offen As New List(Of Boolean), Maske As New List(Of Integer)
+        Using E As New FEditorFenster, F As New FProcessOptions
+            E.DateiInfo.Eventsource = ClassDateiInfo.eEventsource.External
+            Dim Eingaben As New Queue(Of (TextBox, String))({(F.TBVersion, "v"), (F.TBMask, "zz"), (F.TBMask, "7"), (F.TBVersion, "2")})
+            ' Jede Eingabe endet mit OK; bleibt der Dialog offen, kommt danach die nächste. Mono schließt
+            ' einen Dialog erst nach einer zugestellten Meldung, wie dem Klick des Benutzers: Invalidate
+            ' stellt eine zu.
+            Dim Weiter As Action = Nothing
+            Weiter = Sub()
+                         Offen.Add(F.Visible)
+                         Maske.Add(E.DateiInfo.TiCoMask)
+                         Dim Eingabe = Eingaben.Dequeue()
+                         Eingabe.Item1.Text = Eingabe.Item2
+                         F.BOK.PerformClick()
+                         F.Invalidate()
+                         If Eingaben.Count > 0 Then F.BeginInvoke(Weiter)
+                     End Sub
+            Dim Meldungen = Beantworten(Sub() F.Anzeigen(E),
+                                        Sub(D) If D IsNot F Then D.DialogResult = DialogResult.OK Else Weiter())
+            Assert.Equal(Enumerable.Repeat("Invalid integer value.", 3), Meldungen)
+            Assert.Equal({True, True, True, True}, Offen)
+            Assert.Equal({0, 0, 0, 0}, Maske)
+            Assert.Equal({7, 2}, {E.DateiInfo.TiCoMask, E.DateiInfo.Version})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ParseHexDezZahl_reads_hex_after_AmpH_and_decimal_and_refuses_the_rest()
         Dim Hex As Boolean
         Assert.Equal(31, ParseHexDezZahl(" &h1f ", Hex))
