@@ -216,9 +216,10 @@ Partial Public Class J_frmMain
             ' A folder is chosen for Simulink because one file per message and direction is
             ' written into subfolders of it.
             If strFilename = "" Then
-                FolderBrowserDialog.ShowDialog()
-                strFilename = FolderBrowserDialog.SelectedPath
-                J_lblSimulinkPfadMerker.Text = FolderBrowserDialog.SelectedPath
+                If FolderBrowserDialog.ShowDialog() = DialogResult.OK Then
+                    strFilename = FolderBrowserDialog.SelectedPath
+                    J_lblSimulinkPfadMerker.Text = FolderBrowserDialog.SelectedPath
+                End If
             End If
         Else
             ' Cancelling the dialog leaves strFilename empty, and the whole generation block below
@@ -584,7 +585,7 @@ Partial Public Class J_frmMain
                                     If frmAlreVia.J_rdbcan_noMultible.Checked And Not blnOnlinemode Then 'insert the Initialisation command
                                         ' In multiple mode the call sits inside the loops of
                                         ' Init_all and passes the loop variables.
-                                        alInit.Add(strInitEinzug & "INIT_" & strMessagename & "(i,j)")
+                                        alInit.Add(strInitEinzug & "INIT_" & strMessagename & "(" & strfirst_index & ")")
                                     Else
                                         alInit.Add(strInitEinzug & "INIT_" & strMessagename & "(" & Variablen.strmodulecan_noHeader & Variablen.strTrennungmoduleMessageHeader & Variablen.strSendMsgboxHeader & Variablen.strTrennungSendReceive & Variablen.strReceiveMsgboxHeader & ")")
                                     End If
@@ -958,11 +959,15 @@ Partial Public Class J_frmMain
                                                         alQuellcode.Add(strEinzug & "Fvalue = ((value - " & CStr(MySignalZeile("Offset")).Replace(",", ".") & ") / " & CStr(MySignalZeile("Multiplier")).Replace(",", ".") & ") + 0.5")
                                                     End If
                                                     If CInt(MySignalZeile("internTyp")) = 2 Then
-                                                        ' For internTyp 2, Fvalue is overwritten with value
-                                                        ' and its bit pattern is stored. The offset and
-                                                        ' multiplier computed above do not reach the frame
-                                                        ' on this path.
-                                                        alQuellcode.Add(strEinzug & "Fvalue = value")
+                                                        ' For internTyp 2, Fvalue is overwritten without the
+                                                        ' rounding half and its bit pattern is stored, so
+                                                        ' Read_ gets the value back with multiplier and
+                                                        ' offset. The raw variant stores value as it is.
+                                                        If intTempCou = 1 Then
+                                                            alQuellcode.Add(strEinzug & "Fvalue = value")
+                                                        Else
+                                                            alQuellcode.Add(strEinzug & "Fvalue = (value - " & CStr(MySignalZeile("Offset")).Replace(",", ".") & ") / " & CStr(MySignalZeile("Multiplier")).Replace(",", "."))
+                                                        End If
                                                         alQuellcode.Add(strEinzug & "Ivalue = CAST_FLOATTOLONG(Fvalue)")
                                                     Else
                                                         ' Compared as text, so only exactly "0" and "1" take
@@ -1036,7 +1041,11 @@ Partial Public Class J_frmMain
                                                     alQuellcode.Add(strEinzug & "bit_high_byte = " & (CInt(MySignalZeile("StartBit")) + CInt(MySignalZeile("Length")) - 1 - Int((CInt(MySignalZeile("StartBit")) + CInt(MySignalZeile("Length")) - 1) / 8) * 8))
                                                     alQuellcode.Add(strEinzug & "Fvalue = ((value - " & CStr(MySignalZeile("Offset")).Replace(",", ".") & ") / " & CStr(MySignalZeile("Multiplier")).Replace(",", ".") & ") + 0.5")
                                                     If CInt(MySignalZeile("internTyp")) = 2 Then
-                                                        alQuellcode.Add(strEinzug & "Fvalue = value")
+                                                        If intTempCou = 1 Then
+                                                            alQuellcode.Add(strEinzug & "Fvalue = value")
+                                                        Else
+                                                            alQuellcode.Add(strEinzug & "Fvalue = (value - " & CStr(MySignalZeile("Offset")).Replace(",", ".") & ") / " & CStr(MySignalZeile("Multiplier")).Replace(",", "."))
+                                                        End If
                                                         alQuellcode.Add(strEinzug & "Ivalue = CAST_FLOATTOLONG(Fvalue)")
                                                     Else
                                                         If CStr(MySignalZeile("Offset")) = "0" And CStr(MySignalZeile("Multiplier")) = "1" Then
@@ -1337,7 +1346,7 @@ Partial Public Class J_frmMain
                                                 alQuellcode.Add(strEinzug & "buffer2 = buffer2 OR 1")
                                                 decEinzug()
                                                 alQuellcode.Add(strEinzug & "NEXT i")
-                                                alQuellcode.Add(strEinzug & "IF (ret AND buffer1 = buffer1) THEN")
+                                                alQuellcode.Add(strEinzug & "IF ((ret AND buffer1) = buffer1) THEN")
                                                 incEinzug()
                                                 alQuellcode.Add(strEinzug & "ret = ret XOR buffer2")
                                                 alQuellcode.Add(strEinzug & "ret = ret + 1")
