@@ -29,7 +29,7 @@ Module AlreVia
     Private Declare Function Get_Data_packedF Lib "alrevia32.dll" Alias "Get_Data_packedF" (ByVal arr As Single, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
     Private Declare Function Get_Data_packedD Lib "alrevia32.dll" Alias "Get_Data_packedD" (ByVal arr As Double, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
     Private Declare Function Get_Data_packedS Lib "alrevia32.dll" Alias "Get_Data_packedS" (ByVal arr As Short, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
-    Private Declare Function Get_Data_String Lib "alrevia32.dll" (ByRef arr As String, ByVal Count As Integer, ByVal nr As Integer, ByVal DeviceNo As Short) As Short
+    Private Declare Function Get_Data_String Lib "alrevia32.dll" (ByVal arr As String, ByVal Count As Integer, ByVal nr As Integer, ByVal DeviceNo As Short) As Short
     Private Declare Function Set_Data_String Lib "alrevia32.dll" (ByRef arr As String, ByVal nr As Integer, ByVal DeviceNo As Short) As Short
     ''' <summary>
     ''' The driver is given only the value of arr(1), so no parameter values are copied back into
@@ -301,7 +301,7 @@ Module AlreVia
         Get_Data96F(destination_data(destination_data_index), 5, DataNo, StartIndex, Count, DeviceNo)
         Get_Last_Error2()
     End Sub
-    Function GetData_String(ByVal DataNo As Short, ByVal MaxCount As Integer, ByVal data As String) As Integer
+    Function GetData_String(ByVal DataNo As Short, ByVal MaxCount As Integer, ByRef data As String) As Integer
         ' The buffer holds MaxCount + 1 characters so the driver has room for MaxCount characters
         ' plus one more.
         data = New String(" "c, MaxCount + 1)         ' reserve space
@@ -516,9 +516,10 @@ Module AlreVia
     Public Function ScanDevice(ByRef destination_array As Short()) As Integer
         Dim rc As Integer
         Dim number As Integer = 1
-        ' The first call takes the address of element 0, so destination_array must already have at
-        ' least one element. number goes in as the capacity, 1, and comes back as the device
+        ' The first call takes the address of element 0, so destination_array gets one element
+        ' first. number goes in as the capacity, 1, and comes back as the device
         ' count.
+        ReDim destination_array(0)
         Dim ret As UShort = Get_Known_Deviceno(destination_array(0), number)
         ' When no device is found (0) or an error occurs (negative), the array is reset to a
         ' single element and that count is returned.
