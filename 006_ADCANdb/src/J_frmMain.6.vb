@@ -710,7 +710,41 @@ Partial Public Class J_frmMain
 
             for each rowSig in myrowSig
 
-                rowSig(cstr(str)) = bln
+                if blnL1 = true then
+
+                    if rowSig("Multiplier") < 1 then
+
+                        rowSig(cstr(str)) = cbool(bln)
+
+                    else
+
+                        rowSig(cstr(str)) = false
+
+                    end if
+
+                else
+
+                    if blnDec = true then
+
+                        blnDesc = check_decimalnumber(rowSig("Multiplier").tostring, rowSig("Offset").tostring)
+
+                        if blnDesc = true then
+
+                            rowSig(cstr(str)) = cbool(bln)
+
+                        else
+
+                            rowSig(cstr(str)) = false
+
+                        end if
+
+                    else
+
+                        rowSig(cstr(str)) = bln
+
+                    end if
+
+                end if
 
             Next
 
