@@ -69,6 +69,12 @@ Partial Public Class ProgrammTests
         Optionen("Simulink", Function() frmAlreVia.J_rtnMessageboxDynamisch)
         Ausfuehren(Sub() Nachricht("GearboxInfo")("MessageAktiv") = False)
         Try
+            ' Cancel im Ordner-Dialog schreibt nichts, auch nicht in den voreingestellten Ordner.
+            Antworten.Bei(Sub()
+                              Haupt.J_lblSimulinkPfadMerker.Text = strOrdner
+                              Haupt.mnuErstellen.PerformClick()
+                          End Sub, "Cancel")
+            Assert.False(Directory.Exists(Path.Combine(strOrdner, "ADcandb_Fahrzeug")))
             Antworten.Bei(Sub()
                               Haupt.J_lblSimulinkPfadMerker.Text = strOrdner
                               Haupt.mnuErstellen.PerformClick()
@@ -78,6 +84,72 @@ Partial Public Class ProgrammTests
         End Try
         Dim dateien() As String = {"ADcandbMessageList.txt", "Read_Motor_EngineData.txt", "Write_Motor_EngineData.txt"}
         Assert.Equal(dateien, dateien.Where(Function(n) File.Exists(Path.Combine(strOrdner, "ADcandb_Fahrzeug", n))))
+    End Sub
+
+    ''' <summary>
+    ''' Pressure als Float mit Faktor 0.5 und Offset 10: Write_ speichert den Wert so skaliert, wie Read_
+    ''' ihn zurückrechnet; Read_ des vorzeichenbehafteten EngineTemp prüft nur das Vorzeichenbit.
+    ''' </summary>
+    <Fact>
+    Public Sub Create_Include_Write_und_Read_eines_Signals_rechnen_gleich()
+        Dim strOrdner As String = Neu()
+        Dim strDbc As String = Path.Combine(strOrdner, "Fahrzeug.dbc")
+        File.WriteAllText(strDbc, File.ReadAllText(strDbc).Replace("(1,0) [0|0] ""bar""", "(0.5,10) [0|0] ""bar"""))
+        Ausfuehren(Sub() Haupt.ladeCANdb(False, strDbc, False))
+        Optionen("AlreViaPro II", Function() frmAlreVia.J_rtbMessageboxUebergeben)
+        Erstellen(Path.Combine(strOrdner, "s.inc"))
+        Dim strInc As String = File.ReadAllText(Path.Combine(strOrdner, "s.inc"))
+        Dim routine = Function(strKopf As String) Regex.Match(strInc, "(?sim)^" & strKopf & "\(.*?END(SUB|FUNCTION)").Value
+        Assert.Contains("Read_Motor_EngineData_Pressure = CAST_LONGTOFLOAT(ret) * 0.5 + 10", routine("Function Read_Motor_EngineData_Pressure"))
+        Assert.Contains("Fvalue = (value - 10) / 0.5", routine("SUB Write_Motor_EngineData_Pressure"))
+        Assert.Contains("IF ((ret AND buffer1) = buffer1) THEN", routine("Function Read_Motor_EngineData_EngineTemp"))
+    End Sub
+
+    ''' <summary>Multiple channel auf AlreViaGold: Init_all ruft jedes Init_ mit seinem einen Parameter, dem Kanal j.</summary>
+    <Fact>
+    Public Sub Create_Include_Multiple_channel_auf_Gold_ruft_Init_mit_dem_Kanal()
+        Dim strInc As String = Path.Combine(Neu("Fahrzeug.dbc"), "gold.inc")
+        Optionen("AlreViaGold", Function() frmAlreVia.J_rtnMessageboxDynamisch)
+        Ausfuehren(Sub()
+                       frmAlreVia.J_rdbcan_noMultible.Checked = True
+                       Nachricht("GearboxInfo")("MessageAktiv") = False
+                   End Sub)
+        Try
+            Erstellen(strInc)
+        Finally
+            Ausfuehren(Sub() frmAlreVia.J_rdbcan_noMultible.Checked = False)
+            Optionen("AlreViaPro II", Function() frmAlreVia.J_rtbMessageboxUebergeben)
+        End Try
+        Dim strText As String = File.ReadAllText(strInc)
+        Assert.Contains("SUB Init_Motor_EngineData(can_no)", strText)
+        Assert.Contains("INIT_Motor_EngineData(j)", strText)
+    End Sub
+
+    ''' <summary>Auf der Signal-Ebene von DisplayStatus setzen die Float-Optionen nur die passenden Signale.</summary>
+    <Fact>
+    Public Sub Float_Optionen_gelten_auch_fuer_eine_einzelne_Nachricht()
+        Neu("Fahrzeug.dbc")
+        Ausfuehren(Sub()
+                       For Each intZeile In {0, 1, 0}
+                           Oeffnen(intZeile)
+                       Next
+                       Dim floats = Function() String.Join(",", Haupt.tSignal.Select("Float = True").Select(Function(r) CStr(r("SignalName"))).OrderBy(Function(s) s))
+                       Haupt.mnuAlleInteger.PerformClick()
+                       Haupt.mnuEnabFloats_l1.PerformClick()
+                       Assert.Equal("Brightness", floats())
+                       Haupt.mnuAlleInteger.PerformClick()
+                       Haupt.mnuEnabFloats_decimal.PerformClick()
+                       Assert.Equal("Brightness,Mode", floats())
+                   End Sub)
+    End Sub
+
+    ''' <summary>ScanDevice, beim ersten Aufruf mit einem leeren Array, liefert die Geräte des Stand-ins.</summary>
+    <Fact>
+    Public Sub ScanDevice_mit_leerem_Array_findet_die_Geraete()
+        Environment.SetEnvironmentVariable("ALREVIA_DEVICES", "0x151,0x150")
+        Dim geraete() As Short = {}
+        Assert.Equal(2, AlreVia.ScanDevice(geraete))
+        Assert.Equal(New Short() {&H150, &H151}, geraete)
     End Sub
 
     <Fact>
