@@ -164,7 +164,7 @@ Public Class J_frmAlreVia
         Else
             gbDatenspeicher.Enabled = True
             gbMessageboxVerwaltung.Enabled = True
-            gbModuladresse.Enabled = True
+            gbModuladresse.Enabled = Not (jcmbAlreViaSystem.Text = "AlreViaLight")
             J_rtnMessageboxDynamisch.Enabled = True
             J_rtbMessageboxFest.Enabled = True
             J_rtbMessageboxUebergeben.Enabled = True

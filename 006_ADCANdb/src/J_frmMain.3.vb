@@ -164,10 +164,9 @@ Partial Public Class J_frmMain
         OpenFileDialog.InitialDirectory = J_lblCANdbPfadMerker.Text
         SaveFileDialog.InitialDirectory = J_lblIncludePfadMerker.Text
 
-        ' Cuts the title at the previous setup file suffix before the new one is added. Example:
-        ' for "Tool   Setup file: a.set" with the suffix at position 5, Mid keeps the first 5
-        ' characters, "Tool ", which includes one character of the old suffix.
-        Me.Text = Mid(Me.Text, 1, InStr(Me.Text, strSetupDatei, CompareMethod.Binary))
+        ' Removes the previous setup file suffix before the new one is added. Example:
+        ' "Tool        Setup file: a.set" becomes "Tool"; a title without it stays as it is.
+        Me.Text = Replace(Me.Text, strSetupDatei, "")
         strSetupDatei = "        Setup file: " & Setup.Dateiname
         Me.Text = Me.Text & strSetupDatei
 
@@ -295,11 +294,10 @@ Partial Public Class J_frmMain
             SignalOffset, sEinheit, ModeAbhaengig, SignalMode, Aktiv, SignalMessage, SignalId, IstFloat)
         Next
 
-        ' These lines only set the menu checks to True; a menu that is already checked is never
-        ' cleared here.
-        If J_chbAnsichtCANdb.Checked = True Then mnuCANdb.Checked = True
+        ' The menu checks follow the loaded view state, set or cleared.
+        mnuCANdb.Checked = J_chbAnsichtCANdb.Checked
 
-        If J_chbAnsichtSelection.Checked = True Then mnuAuswahl.Checked = True
+        mnuAuswahl.Checked = J_chbAnsichtSelection.Checked
 
         PanelsAnordnen()
 

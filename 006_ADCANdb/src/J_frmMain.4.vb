@@ -591,7 +591,7 @@ Partial Public Class J_frmMain
             AnsichtRekonstruieren()
         End If
         J_lblSetupPfadMerker.Text = Setup.Dateiname
-        Me.Text = Mid(Me.Text, 1, InStr(Me.Text, strSetupDatei))
+        Me.Text = Replace(Me.Text, strSetupDatei, "")
         ' The suffix is kept so that the next load or save can find it in the caption.
         strSetupDatei = "        Setupdatei: " & Setup.Dateiname
         Me.Text = Me.Text & strSetupDatei
@@ -601,7 +601,7 @@ Partial Public Class J_frmMain
     Private Sub MnuSetupSpeichernAls_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSetupSpeichernAls.Click
         Setup.SpeichereEinstellungen("", True)
         J_lblSetupPfadMerker.Text = Setup.Dateiname
-        Me.Text = Mid(Me.Text, 1, InStr(Me.Text, strSetupDatei))
+        Me.Text = Replace(Me.Text, strSetupDatei, "")
         strSetupDatei = "        Setupdatei: " & Setup.Dateiname
         Me.Text = Me.Text & strSetupDatei
     End Sub

@@ -281,7 +281,7 @@ Partial Public Class J_frmMain
 
         Else
 
-            Me.Text = Mid(Me.Text, 1, InStr(Me.Text, strOnline))
+            Me.Text = Mid(Me.Text, 1, InStr(Me.Text, strOnline) - 1)
 
             Me.mnuDatei.Enabled = True
             Me.mnuAnsicht.Enabled = True

@@ -157,7 +157,7 @@ Partial Public Class J_frmMain
             End If
         End If
         If InStr(strmodulecan_noHeader, "can_no") <> 0 Then arlKommentarReceive.Add("''' can_no: number of the CAN channel (1..2)")
-        If InStr(strSendMsgboxHeader, "receive_msgbox") <> 0 Then arlKommentarReceive.Add("''' receive_msgbox: number of the message box to receive (1..15) the message " & strMessagename)
+        If InStr(strReceiveMsgboxHeader, "receive_msgbox") <> 0 Then arlKommentarReceive.Add("''' receive_msgbox: number of the message box to receive (1..15) the message " & strMessagename)
         arlKommentarReceive.Add("'''****************************************************************************")
 
         'Timestamp

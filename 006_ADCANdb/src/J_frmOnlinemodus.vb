@@ -35,7 +35,7 @@ Public Class J_frmOnlinemodus
             J_CmbDevice_BM.Text = ""
         End If
 
-        If J_CmbDevice_BM.Text = "" Then
+        If J_CmbDevice_BM.Text = "" And intDevices > 0 Then
             J_CmbDevice_BM.Text = Hex(strDeviceNumbers(0))
         End If
     End Sub
