@@ -176,21 +176,26 @@ Public Class J_Password
 
     ' Überprüfung ob Passwortdatei
         If Not filePW.Exists Then
+            ' Ohne Passwortdatei kann keine Eingabe bestätigt werden. Nur im Änderungsmodus wird
+            ' sie leer erstellt, damit das erste Passwort gesetzt werden kann.
+            If BOK.Top = cButtonsTop Then
+                MsgBox(strFalschesPassword, , strPassword)
+                Me.DialogResult = Windows.Forms.DialogResult.Cancel
+                Exit Sub
+            End If
             ' Die Datei muss erstellt werden, da sie weder vor noch nachhanden ist.
             streamwrite = New IO.StreamWriter(_strDateiname, False, System.Text.Encoding.Default)
       ' Erstellen einer leeren Datei
             streamwrite.WriteLine("")
             streamwrite.Close()
-            ' Ohne Änderungsmodus ist die Eingabe damit bestätigt
-            If BOK.Top = cButtonsTop Then
-                Me.DialogResult = Windows.Forms.DialogResult.OK
-                Exit Sub
-            End If
         End If
     ' Initialisierung von ein paar Strings und Datei für zugriffe
         streamread = New IO.StreamReader(_strDateiname, System.Text.Encoding.Default)
-    ' Inhalt des Datenstroms in string einlesen
-        zeile = streamread.ReadLine
+    ' Inhalt des Datenstroms in string einlesen, ohne das Zeilenende dahinter. Ein kodiertes
+    ' Zeichen kann selbst ein CR oder LF sein ("J" und "M"), daher nicht zeilenweise lesen.
+        zeile = streamread.ReadToEnd
+        If zeile.EndsWith(vbLf, StringComparison.Ordinal) Then zeile = zeile.Remove(zeile.Length - 1)
+        If zeile.EndsWith(vbCr, StringComparison.Ordinal) Then zeile = zeile.Remove(zeile.Length - 1)
     ' Variable zum temporären zwischen speichern des übersetzten Zeichen aus der pw datei
         str_word = ""
     ' Verschlüsselungscode aus der Datei ermitteln
@@ -224,7 +229,7 @@ Public Class J_Password
             Next
             ' Inhalt des Datenstroms in der Passwortdatei ausgeben
             streamwrite = New IO.StreamWriter(_strDateiname, False, System.Text.Encoding.Default)
-            streamwrite.WriteLine(neuesPW)
+            streamwrite.Write(neuesPW & vbCrLf)
             streamwrite.Close()
 
             MsgBox(strPasswordGeändert, , strPassword)

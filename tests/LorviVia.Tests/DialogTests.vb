@@ -23,11 +23,16 @@ Public Class DialogTests
                               Return p.DialogResult.ToString & "/" & w.Titel.Count
                           End Using
                       End Function
-        Assert.Equal("OK/0", Versuch("", Nothing))
+        ' Without the password file nothing is let in; changing the password creates it.
+        Assert.Equal("Cancel/1", Versuch("", Nothing))
+        Assert.False(File.Exists(datei))
         Assert.Equal("OK/1", Versuch("", "geheim"))
         Assert.DoesNotContain("geheim", File.ReadAllText(datei))
         Assert.Equal("OK/0", Versuch("geheim", Nothing))
         Assert.Equal("Cancel/1", Versuch("", Nothing))
+        ' "M" and "J" are stored as a line feed and a carriage return.
+        Assert.Equal("OK/1", Versuch("geheim", "MaJ"))
+        Assert.Equal("OK/0", Versuch("MaJ", Nothing))
         File.Delete(datei)
     End Sub
 
