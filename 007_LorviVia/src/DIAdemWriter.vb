@@ -306,7 +306,7 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
                     ' exists, the earlier row count stays 0.
                     fs = New System.IO.FileStream(Headerfile, IO.FileMode.Append)
                     If System.IO.File.Exists(Channelfile) = True Then
-                        Dim str_Reader As New System.IO.StreamReader(Channelfile, System.Text.Encoding.Default)
+                        Using str_Reader As New System.IO.StreamReader(Channelfile, System.Text.Encoding.Default)
                         Dim lin As String
                         Dim lin4 As String = ""
                         With str_Reader
@@ -327,6 +327,7 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
                             .BaseStream.Flush()
                             .Close()
                         End With
+                        End Using
                     End If
             End Select
             Dim ZielstromSync As System.IO.BinaryWriter
@@ -495,6 +496,7 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
                 .Close()
             End With
         Catch oExc As Exception
+            If fs IsNot Nothing Then fs.Close()
             Throw New DIAdemException("Fehler beim Schreiben der Dateien !" & vbNewLine & oExc.Message & vbCrLf & vbCrLf & oExc.StackTrace)
         End Try
 

@@ -103,6 +103,21 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub A_write_that_fails_leaves_the_files_free_for_the_next_write()
+        Dim basis = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString)
+        Using w As New DiademChannelWriter With {.AusnahmeAusloesen = False}
+            w.Datensatzinfo_Hinzufuegen()
+            w.NeuerKanal("U", "", "", 0, 3, {1.5, 2.5})
+            Assert.Throws(Of DIAdemWriter.DIAdemException)(Function() w.schreibeDIAdemDateien(basis, DIAdemWriter.DIAdemDatentyp.REAL64))
+            w.LoescheKanaele()
+            w.Datensatzinfo_Hinzufuegen()
+            w.NeuerKanal("U", "", "", 0, 2, {1.5, 2.5})
+            Assert.True(w.schreibeDIAdemDateien(basis, DIAdemWriter.DIAdemDatentyp.REAL64))
+        End Using
+        For Each d In Directory.GetFiles(Path.GetTempPath(), Path.GetFileName(basis) & ".*") : File.Delete(d) : Next
+    End Sub
+
+    <Fact>
     Public Sub BlockWriter_creates_and_appends_rows_and_counts_them_all_in_the_header()
         Dim basis = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString)
         Using w As New DiademBlockWriter
