@@ -365,6 +365,9 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
                         sMessfrequenzTeiler += 1
                     Next
                 Case DIAdemSchreibModus.CHANNEL
+                    ' In APPEND mode the new channels follow the values already in the binary
+                    ' file; their number (0 after CREATE) moves the start positions in the header.
+                    AnzahlWerteBisher = CInt(fs.Position \ If(Typ = DIAdemDatentyp.REAL64, 8, 4))
                     For Each oKanalInfo As cKanalInfo In Me.Kanalliste
                         ' Channel layout writes all values of one channel before the next; the
                         ' divider plays no part here.
@@ -436,7 +439,7 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
                 .WriteLine("112,High -> Low")
                 .WriteLine("#ENDGLOBALHEADER")
 
-                Dim Channel_Startindex As Integer = 1
+                Dim Channel_Startindex As Integer = 1 + AnzahlWerteBisher
                 Counter2 = 0
                 For Each oKanalInfo As cKanalInfo In Me.Kanalliste
                     Counter2 += 1
@@ -472,7 +475,8 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
 
                             ' Channel layout stores the channels one after another, so each start
                             ' index is the previous one plus its value count. Channels of 100 and
-                            ' 50 values start at 1 and 101.
+                            ' 50 values start at 1 and 101 in a new file, after the old values when
+                            ' appending.
                             Channel_Startindex = oKanalInfo.AnzahlWerte + Channel_Startindex
 
                             .WriteLine("222,")
