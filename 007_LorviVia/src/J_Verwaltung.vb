@@ -864,8 +864,8 @@ Public Class J_Verwaltung
     ''' <param name="blnIstObjekt">Gibt ob es sich um ein J_Objekt handelt.</param>
     ''' <returns>True wenn kein Fehler auftrat, sonst false.</returns>
     Public Function FuegeWertAn(ByVal strName As String, ByVal wert As String, Optional ByVal blnIstObjekt As Boolean = False) As Boolean
-        ' Sonderzeichen only rejects a name that is exactly "=". In that case nothing is stored
-        ' and the function returns False.
+        ' Sonderzeichen rejects a name that contains "=". In that case nothing is stored and
+        ' the function returns False.
         If Sonderzeichen(strName) Then Exit Function
 
         If blnIstObjekt = True Then
@@ -1251,8 +1251,8 @@ Public Class J_Verwaltung
     ''' <param name="strName">Zu überprüfender String.</param>
     ''' <returns>Boolean True falls ein Char im String vorhanden ist.</returns>
     Private Function Sonderzeichen(ByVal strName As String) As Boolean
-        ' Only a name equal to "=" counts. A name that merely contains "=" passes.
-        If String.Compare(strName, "=") = 0 Then Return True
+        ' A name containing "=" counts, since "=" separates the name from the value.
+        If InStr(strName, "=") <> 0 Then Return True
     End Function
     Friend WithEvents OpenFileDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents SaveFileDialog As System.Windows.Forms.SaveFileDialog
@@ -1353,6 +1353,7 @@ Public Class J_Verwaltung
             ' liste is passed ByRef, so a handler may edit or replace the lines before they are
             ' applied to the controls.
             RaiseEvent NachSprachdateiLesen(Me, liste, einlesen)
+            If einlesen.Cancel Then Exit Sub
         End If
 
         ' The progress window is modeless on the UI thread. Update paints it once, since the work
@@ -1404,12 +1405,12 @@ Public Class J_Verwaltung
                     For j = 0 To arraylang.Count - 1
                         Try
 
-                            ' A new line matches when it equals the part of an old line before its
-                            ' second tab. On a match the whole old line, translation included,
-                            ' replaces it. Example: new "Form1\Button1[Tab]OK" matches old
-                            ' "Form1\Button1[Tab]OK[Tab]Ja". Old lines with fewer than two tabs
-                            ' throw here and are skipped by the empty Catch.
-                            If CStr(liste.Item(i)) = Mid(CStr(arraylang.Item(j)), 1, InStr(InStr(CStr(arraylang.Item(j)), ChrW(9)) + 1, CStr(arraylang.Item(j)), ChrW(9)) - 1) Then
+                            ' A new line matches when an old line starts with it and a tab. On a
+                            ' match the whole old line, translation included, replaces it.
+                            ' Example: new "Form1\Button1[Tab]OK" matches old
+                            ' "Form1\Button1[Tab]OK[Tab]Ja", and in Textbezogen new "OK" matches
+                            ' old "OK[Tab]Ja".
+                            If InStr(CStr(arraylang.Item(j)), CStr(liste.Item(i)) & ChrW(9)) = 1 Then
                                 liste.Item(i) = arraylang.Item(j)
                             End If
 
@@ -1457,7 +1458,8 @@ Public Class J_Verwaltung
             RaiseEvent VorSprachdateiSchreiben(Me, liste, Speichern)
 
             ' The language file is rewritten completely in the system ANSI code page, the same
-            ' encoding used when reading it.
+            ' encoding used when reading it. A handler that sets Cancel keeps the file as it is.
+            If Not Speichern.Cancel Then
             schreiben = New StreamWriter(strSprachdatei, False, System.Text.Encoding.Default)
 
             For Each Element In liste
@@ -1465,6 +1467,7 @@ Public Class J_Verwaltung
             Next
 
             schreiben.Close()
+            End If
         End If
 
         ' Abschluss: Entferne hilfsfenster und frage...
@@ -1728,11 +1731,11 @@ Public Class J_Verwaltung
 
                 Next
 
-            ' Textbezogen matches on the original text followed by a tab and returns everything
-            ' after the first tab, so "OK[Tab]Ja" turns "OK" into "Ja".
+            ' Textbezogen matches a line that starts with the original text followed by a tab
+            ' and returns everything after the first tab, so "OK[Tab]Ja" turns "OK" into "Ja".
             Case enumSprachmode.Textbezogen
                 For Each Eintrag In liste
-                    If InStr(Eintrag, Objekttext & ChrW(9)) Then
+                    If InStr(Eintrag, Objekttext & ChrW(9)) = 1 Then
                         Return Mid(Eintrag, InStr(Eintrag, ChrW(9)) + 1)
                     End If
 
@@ -1792,8 +1795,13 @@ Public Class J_Verwaltung
                 For Each Element In liste
 
                     If InStr(Element, "Programminterner Text ") Then
-                        ' Returns the text after the second tab, which is the translation column.
-                        arlTextliste.Add(Mid(Element, InStr(InStr(Element, ChrW(9)) + 1, Element, ChrW(9)) + 1))
+                        ' Returns the text after the second tab, which is the translation column,
+                        ' or without one the text after the first tab.
+                        If InStr(InStr(Element, ChrW(9)) + 1, Element, ChrW(9)) = 0 Then
+                            arlTextliste.Add(Mid(Element, InStr(Element, ChrW(9)) + 1))
+                        Else
+                            arlTextliste.Add(Mid(Element, InStr(InStr(Element, ChrW(9)) + 1, Element, ChrW(9)) + 1))
+                        End If
                     End If
                 Next
 

@@ -197,4 +197,47 @@ Public Class VerwaltungTests
         Directory.Delete(ordner, True)
     End Sub
 
+    <Fact>
+    Public Sub Language_files_keep_their_translations_and_their_handlers_may_cancel()
+        Dim ordner = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(ordner)
+        Using f As New Form With {.Name = "Sp", .Text = "Titel"}
+            Dim k As New Button With {.Name = "Knopf", .Text = "Ja"}, leer As New Label With {.Name = "Leer", .Text = ""}
+            f.Controls.AddRange({k, leer})
+            Dim v As New J_Verwaltung With {.Sprachmode = J_Verwaltung.enumSprachmode.Textbezogen}
+            v.FuegeSprachFormHinzu(CType(f, Form))
+            Dim abbrechen As Boolean, intern As New ArrayList
+            AddHandler v.VorSprachdateiSchreiben, Sub(x As J_Verwaltung, ByRef l As ArrayList, e As ComponentModel.CancelEventArgs)
+                                                      e.Cancel = abbrechen
+                                                      x.FuegeProgramminterneTexteAn(New ArrayList({"Hallo"}), l)
+                                                  End Sub
+            AddHandler v.NachSprachdateiLesen, Sub(x As J_Verwaltung, ByRef l As ArrayList, e As ComponentModel.CancelEventArgs)
+                                                   e.Cancel = abbrechen
+                                                   intern = x.LeseProgramminterneTexteAus(l)
+                                               End Sub
+            Dim Texte = Function() {f.Text, k.Text, leer.Text}
+            ' A text-based file written again keeps its translations.
+            File.WriteAllLines(ordner & "en.lng", {"Titel" & vbTab & "Title", "Ja" & vbTab & "Yes"})
+            v.Sprache_Einstellen(Nothing, True, ordner, "en")
+            Dim zeilen = File.ReadAllLines(ordner & "en.lng")
+            Assert.Equal({"Titel" & vbTab & "Title", "Ja" & vbTab & "Yes", ""}, zeilen.Take(3))
+            v.Sprache_Einstellen(Nothing, False, ordner, "en")
+            Assert.Equal({"Title", "Yes", ""}, Texte())
+            ' Cancel in the handlers keeps the file and the texts as they are.
+            abbrechen = True
+            v.Sprache_Einstellen(Nothing, True, ordner, "en")
+            Assert.Equal(zeilen, File.ReadAllLines(ordner & "en.lng"))
+            f.Text = "Titel"
+            v.Sprache_Einstellen(Nothing, False, ordner, "en")
+            Assert.Equal({"Titel", "Yes", ""}, Texte())
+            ' A program text without a translation is read back as it is.
+            abbrechen = False
+            v.Sprachmode = J_Verwaltung.enumSprachmode.Objektbezogen
+            v.Sprache_Einstellen(Nothing, True, ordner, "de")
+            v.Sprache_Einstellen(Nothing, False, ordner, "de")
+            Assert.Equal({"Hallo"}, intern.Cast(Of String))
+        End Using
+        Directory.Delete(ordner, True)
+    End Sub
+
 End Class
