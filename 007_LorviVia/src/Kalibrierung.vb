@@ -142,17 +142,17 @@ Partial Friend Class Kalibrierung
         Return (Digit - intOffset) / dblBereich * J_NmcVerstaerkung.DoubleWert - J_NmcOffset.DoubleWert - J_NmcTara.DoubleWert
     End Function
     Public Function WertNachDigit(ByVal wert As Double) As Integer
-        ' This is the inverse of DigitNachWert. CInt rounds halves to even. A gain of 0, or a
-        ' result outside the Integer range, makes CInt throw OverflowException before the clamp is
-        ' reached.
-        Dim intWert As Integer = CInt((wert + J_NmcOffset.DoubleWert + J_NmcTara.DoubleWert) / J_NmcVerstaerkung.DoubleWert * dblBereich) + intOffset
+        ' This is the inverse of DigitNachWert. CInt rounds halves to even. The result is first
+        ' limited to +-65535, so that a gain of 0 or a value far outside the range reaches the
+        ' clamp below instead of overflowing CInt.
+        Dim intWert As Integer = CInt(Math.Max(Math.Min((wert + J_NmcOffset.DoubleWert + J_NmcTara.DoubleWert) / J_NmcVerstaerkung.DoubleWert * dblBereich, &HFFFF), -&HFFFF)) + intOffset
         ' Clamp to the 16-bit reading range 0 to 65535.
         If intWert > &HFFFF Then intWert = &HFFFF
         If intWert < 0 Then intWert = 0
         Return intWert
     End Function
     Public Function WertNachDigit(ByVal wert As Integer) As Integer
-        Dim intWert As Integer = CInt((wert + J_NmcOffset.DoubleWert + J_NmcTara.DoubleWert) / J_NmcVerstaerkung.DoubleWert * dblBereich) + intOffset
+        Dim intWert As Integer = CInt(Math.Max(Math.Min((wert + J_NmcOffset.DoubleWert + J_NmcTara.DoubleWert) / J_NmcVerstaerkung.DoubleWert * dblBereich, &HFFFF), -&HFFFF)) + intOffset
         If intWert > &HFFFF Then intWert = &HFFFF
         If intWert < 0 Then intWert = 0
         Return intWert
