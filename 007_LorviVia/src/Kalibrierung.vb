@@ -144,7 +144,7 @@ Partial Friend Class Kalibrierung
     Public Function WertNachDigit(ByVal wert As Double) As Integer
         ' This is the inverse of DigitNachWert. CInt rounds halves to even. The result is first
         ' limited to +-65535, so that a gain of 0 or a value far outside the range reaches the
-        ' clamp below instead of overflowing CInt.
+        ' clamp below instead of overflowing CInt (only 0 / 0, no number at all, still throws).
         Dim intWert As Integer = CInt(Math.Max(Math.Min((wert + J_NmcOffset.DoubleWert + J_NmcTara.DoubleWert) / J_NmcVerstaerkung.DoubleWert * dblBereich, &HFFFF), -&HFFFF)) + intOffset
         ' Clamp to the 16-bit reading range 0 to 65535.
         If intWert > &HFFFF Then intWert = &HFFFF
