@@ -176,18 +176,16 @@ Public Class J_Password
 
     ' Überprüfung ob Passwortdatei
         If Not filePW.Exists Then
-            ' Ohne Passwortdatei kann keine Eingabe bestätigt werden. Nur im Änderungsmodus wird
-            ' sie leer erstellt, damit das erste Passwort gesetzt werden kann.
-            If BOK.Top = cButtonsTop Then
-                MsgBox(strFalschesPassword, , strPassword)
-                Me.DialogResult = Windows.Forms.DialogResult.Cancel
-                Exit Sub
-            End If
             ' Die Datei muss erstellt werden, da sie weder vor noch nachhanden ist.
             streamwrite = New IO.StreamWriter(_strDateiname, False, System.Text.Encoding.Default)
       ' Erstellen einer leeren Datei
             streamwrite.WriteLine("")
             streamwrite.Close()
+            ' Ohne Änderungsmodus ist die Eingabe damit bestätigt
+            If BOK.Top = cButtonsTop Then
+                Me.DialogResult = Windows.Forms.DialogResult.OK
+                Exit Sub
+            End If
         End If
     ' Initialisierung von ein paar Strings und Datei für zugriffe
         streamread = New IO.StreamReader(_strDateiname, System.Text.Encoding.Default)

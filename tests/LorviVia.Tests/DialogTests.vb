@@ -23,9 +23,7 @@ Public Class DialogTests
                               Return p.DialogResult.ToString & "/" & w.Titel.Count
                           End Using
                       End Function
-        ' Without the password file nothing is let in; changing the password creates it.
-        Assert.Equal("Cancel/1", Versuch("", Nothing))
-        Assert.False(File.Exists(datei))
+        Assert.Equal("OK/0", Versuch("", Nothing))
         Assert.Equal("OK/1", Versuch("", "geheim"))
         Assert.DoesNotContain("geheim", File.ReadAllText(datei))
         Assert.Equal("OK/0", Versuch("geheim", Nothing))
