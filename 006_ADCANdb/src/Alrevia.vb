@@ -25,22 +25,22 @@ Module AlreVia
     Private Declare Function Set_Fifo96I Lib "alrevia32.dll" Alias "Set_Fifo" (ByRef arr As Integer, ByVal typ As Short, ByVal nr As Short, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
     Private Declare Function Set_Fifo96F Lib "alrevia32.dll" Alias "Set_Fifo" (ByRef arr As Single, ByVal typ As Short, ByVal nr As Short, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
     Private Declare Function Set_Fifo96D Lib "alrevia32.dll" Alias "Set_Fifo" (ByRef arr As Double, ByVal typ As Short, ByVal nr As Short, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
-    Private Declare Function Get_Data_packedI Lib "alrevia32.dll" Alias "Get_Data_packedI" (ByVal arr As Integer, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
-    Private Declare Function Get_Data_packedF Lib "alrevia32.dll" Alias "Get_Data_packedF" (ByVal arr As Single, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
-    Private Declare Function Get_Data_packedD Lib "alrevia32.dll" Alias "Get_Data_packedD" (ByVal arr As Double, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
-    Private Declare Function Get_Data_packedS Lib "alrevia32.dll" Alias "Get_Data_packedS" (ByVal arr As Short, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
+    Private Declare Function Get_Data_packedI Lib "alrevia32.dll" Alias "Get_Data_packedI" (ByRef arr As Integer, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
+    Private Declare Function Get_Data_packedF Lib "alrevia32.dll" Alias "Get_Data_packedF" (ByRef arr As Single, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
+    Private Declare Function Get_Data_packedD Lib "alrevia32.dll" Alias "Get_Data_packedD" (ByRef arr As Double, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
+    Private Declare Function Get_Data_packedS Lib "alrevia32.dll" Alias "Get_Data_packedS" (ByRef arr As Short, ByVal typ As Short, ByVal nr As Short, ByVal Start As Integer, ByVal Count As Integer, ByVal DeviceNo As Short) As Short
     Private Declare Function Get_Data_String Lib "alrevia32.dll" (ByVal arr As String, ByVal Count As Integer, ByVal nr As Integer, ByVal DeviceNo As Short) As Short
     Private Declare Function Set_Data_String Lib "alrevia32.dll" (ByRef arr As String, ByVal nr As Integer, ByVal DeviceNo As Short) As Short
     ''' <summary>
-    ''' The driver is given only the value of arr(1), so no parameter values are copied back into
-    ''' arr.
+    ''' The driver is given the address of arr(1) and copies the parameter values into arr from
+    ''' there.
     ''' </summary>
-    Private Declare Function Get_ADBPar_All Lib "alrevia32.dll" (ByVal Start As Short, ByVal Count As Short, ByVal arr As Integer, ByVal DeviceNo As Short) As Short
+    Private Declare Function Get_ADBPar_All Lib "alrevia32.dll" (ByVal Start As Short, ByVal Count As Short, ByRef arr As Integer, ByVal DeviceNo As Short) As Short
     ''' <summary>
-    ''' The driver is given only the value of arr(1), so no parameter values are copied back into
-    ''' arr.
+    ''' The driver is given the address of arr(1) and copies the parameter values into arr from
+    ''' there.
     ''' </summary>
-    Private Declare Function Get_ADBFPar_All Lib "alrevia32.dll" (ByVal Start As Short, ByVal Count As Short, ByVal arr As Single, ByVal DeviceNo As Short) As Short
+    Private Declare Function Get_ADBFPar_All Lib "alrevia32.dll" (ByVal Start As Short, ByVal Count As Short, ByRef arr As Single, ByVal DeviceNo As Short) As Short
     Private Declare Function ADGetErrorCode Lib "alrevia32.dll" () As Integer
     Private Declare Function ADGetErrorText Lib "alrevia32.dll" (ByVal ErrorCode As Integer, ByRef text As String, ByVal length As Integer) As Integer
     Private Declare Function Get_ADBPar Lib "alrevia32.dll" (ByVal np As Short, ByVal DeviceNo As Short) As Integer
