@@ -120,7 +120,7 @@ Module DateiLesen
         'Die DBC Zeile "SIG_VALTYPE_" hat den folgende String-Format: 
         'SIG_VALTYPE_ <message_id> <signal_name> : <value_of_value_type> 
 
-        Dim mystr As String = "SIG_VALTYPE_ " & message.strId & " " & mysignal.SigName
+        Dim mystr As String = "SIG_VALTYPE_ " & message.strId & " " & mysignal.SigName & " "
 
         Dim wert_type As String
         Dim StartLinie As Int64 = 1
