@@ -87,7 +87,7 @@ Partial Public Class J_frmMain
         Me.Panel2.Controls.Add(Me.J_lblIncludePfadMerker)
         Me.Panel2.Controls.Add(Me.J_lblCANdbPfadMerker)
         Me.Panel2.Controls.Add(Me.J_lblSetupPfadMerker)
-        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Panel2.Location = New System.Drawing.Point(0, 0)
         Me.Panel2.Name = "Panel2"
         Me.Panel2.Size = New System.Drawing.Size(816, 516)

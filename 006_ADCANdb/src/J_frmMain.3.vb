@@ -11,7 +11,7 @@ Partial Public Class J_frmMain
         Me.Text = "ADcandb - CANdb configurator for AlreVia-Systems         " & Me.Text & strSetupDatei
 
         ' Add the primary key constraint
-        Dim pkc(1) As DataColumn
+        Dim pkc(0) As DataColumn
         strAnfangspfad = Application.StartupPath
         OpenFileDialog.Title = "Load CANdb"
         OpenFileDialog.Filter = "CANdb file (*.dbc)|*.dbc"
@@ -34,7 +34,7 @@ Partial Public Class J_frmMain
         ' A name can occur only once in tCANdb, so AddCANdb's lookup by name finds at most one
         ' row; adding a second row with an existing name throws a ConstraintException.
         tCANdb.Columns("CANdbName").Unique = True
-        pkc(1) = tCANdb.Columns("CANdbName")
+        pkc(0) = tCANdb.Columns("CANdbName")
         tCANdb.PrimaryKey = pkc
 
         AddColumn(tUnit, UnitTableStyle, "UnitId", True, Konstanten.Spaltentyp._Integer, False, 50, "UnitId")

@@ -258,6 +258,23 @@ Partial Public Class ProgrammTests
                    End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Das Hauptfenster hat CANdbName als Schlüssel, und zieht der Benutzer den Splitter hinauf
+    ''' oder vergrößert das Fenster, so endet das CANdb-Grid am Splitter über der Auswahl.
+    ''' </summary>
+    <Fact>
+    Public Sub Das_Hauptfenster_hat_seinen_Schluessel_und_teilt_den_Platz_am_Splitter()
+        Ausfuehren(Sub()
+                       Assert.Equal({"CANdbName"}, Haupt.tCANdb.PrimaryKey.Select(Function(c) c.ColumnName))
+                       Using f As New J_frmMain
+                           f.Splitter1.SplitPosition = 200
+                           f.ClientSize = New Size(816, 700)
+                           Assert.Equal(200, f.Panel1.Height)
+                           Assert.InRange(f.Panel1.Top - f.Panel2.Bottom, 0, f.Splitter1.Height)
+                       End Using
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub Options_Create_Bus_monitor_Calculation_process_About_und_Change_License()
         Neu("Fahrzeug.dbc")
