@@ -433,11 +433,13 @@ Partial Public Class J_frmMain
 
     ''' <summary>
     ''' The grid goes back three levels to reach the top, CANdb, from the deepest level, Signal. It
-    ''' then reopens the remembered CANdb, unit and message by their row position in the whole
-    ''' table. An id of -1 leaves that level closed.
+    ''' then reopens the remembered CANdb by its row position in the whole table, and unit and
+    ''' message by their row position in the view opened before. An id of -1 leaves that level
+    ''' closed.
     ''' </summary>
     Private Sub AnsichtRekonstruieren()
         Dim myRow As DataRow
+        Dim myView As DataRowView
         ' This stops DataGrid_Navigate from overwriting the stored ids while the view is rebuilt.
         ' It must be reset at the end.
         blnHandNavigation = True
@@ -457,8 +459,8 @@ Partial Public Class J_frmMain
 
         intzaehler = 0
         If Not UnitId = -1 Then
-            For Each myRow In tUnit.Rows
-                If CInt(myRow("UnitId")) = UnitId Then
+            For Each myView In CType(BindingContext(dgCANdb.DataSource, dgCANdb.DataMember), CurrencyManager).List
+                If CInt(myView("UnitId")) = UnitId Then
                     dgCANdb.NavigateTo(intzaehler, "UnitToMessage")
                 End If
                 intzaehler += 1
@@ -467,8 +469,8 @@ Partial Public Class J_frmMain
 
         intzaehler = 0
         If Not MessageId = -1 Then
-            For Each myRow In tMessage.Rows
-                If CInt(myRow("MessageId")) = MessageId Then
+            For Each myView In CType(BindingContext(dgCANdb.DataSource, dgCANdb.DataMember), CurrencyManager).List
+                If CInt(myView("MessageId")) = MessageId Then
                     dgCANdb.NavigateTo(intzaehler, "MessageToSignal")
                 End If
                 intzaehler += 1
@@ -495,11 +497,11 @@ Partial Public Class J_frmMain
                 intUnitreihe = myHitTest.Row
             End If
             If dgCANdb.DataMember = "CANdb.CANdbToUnit.UnitToMessage" Then
-                UnitId = tUnit.Rows(myHitTest.Row).Item("UnitId")
+                UnitId = CType(BindingContext(dgCANdb.DataSource, "CANdb.CANdbToUnit"), CurrencyManager).List(myHitTest.Row).Item("UnitId")
                 intMessagereihe = myHitTest.Row
             End If
             If dgCANdb.DataMember = "CANdb.CANdbToUnit.UnitToMessage.MessageToSignal" Then
-                MessageId = tMessage.Rows(myHitTest.Row).Item("MessageId")
+                MessageId = CType(BindingContext(dgCANdb.DataSource, "CANdb.CANdbToUnit.UnitToMessage"), CurrencyManager).List(myHitTest.Row).Item("MessageId")
                 intSignalreihe = myHitTest.Row
             End If
         Else

@@ -275,6 +275,26 @@ Partial Public Class ProgrammTests
                    End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Zwei CANdbs; der Benutzer öffnet die erste Unit der zweiten. Ihre Id wird gemerkt, und nach
+    ''' dem Laden einer dritten CANdb zeigt das Grid wieder deren Nachrichten.
+    ''' </summary>
+    <Fact>
+    Public Sub Eine_Unit_der_zweiten_CANdb_bleibt_auch_nach_dem_Laden_geoeffnet()
+        Dim strOrdner As String = Neu("Fahrzeug.dbc", "Anhang.dbc")
+        File.Copy(Path.Combine(strOrdner, "Fahrzeug.dbc"), Path.Combine(strOrdner, "Dritte.dbc"))
+        Dim nachrichten = Function() CType(Haupt.BindingContext(Haupt.dgCANdb.DataSource, Haupt.dgCANdb.DataMember), CurrencyManager).List.Cast(Of DataRowView).Select(Function(r) CInt(r("MessageUnit")))
+        Ausfuehren(Sub()
+                       Oeffnen(1)
+                       Oeffnen(0)
+                       Assert.Equal(Haupt.CanDbId, CInt(Haupt.tUnit.Select("UnitId = " & Haupt.UnitId)(0)("UnitCANdb")))
+                       Haupt.ladeCANdb(False, Path.Combine(strOrdner, "Dritte.dbc"))
+                       Assert.Equal("CANdb.CANdbToUnit.UnitToMessage", Haupt.dgCANdb.DataMember)
+                       Assert.NotEmpty(nachrichten())
+                       Assert.All(nachrichten(), Sub(u) Assert.Equal(Haupt.UnitId, u))
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub Options_Create_Bus_monitor_Calculation_process_About_und_Change_License()
         Neu("Fahrzeug.dbc")
