@@ -430,14 +430,15 @@ Partial Public Class J_frmMain
     End Sub
 
     ''' <summary>
-    ''' Finds a unit by name within the current CANdb (aktCANdbindex), so the same unit name can
-    ''' exist under different CANdbs. Otherwise it adds the unit and stores its id in aktUnitindex.
+    ''' Finds a unit by name within its CANdb (intUnitCANdb, or without it the current CANdb
+    ''' aktCANdbindex), so the same unit name can exist under different CANdbs. Otherwise it adds
+    ''' the unit and stores its id in aktUnitindex.
     ''' </summary>
     Private Sub AddUnit(ByVal strUnitName As String, Optional ByVal blnUnitAktiv As Boolean = False, Optional ByVal intUnitCANdb As Integer = -1, Optional ByVal intUnitId As Integer = -1)
 
         Dim drAktuelleZeile() As DataRow
         Dim r As DataRow
-        drAktuelleZeile = tUnit.Select("UnitCANdb = " & aktCANdbindex.ToString & " AND Unitname = '" & Replace(strUnitName, "'", "''") & "'")
+        drAktuelleZeile = tUnit.Select("UnitCANdb = " & If(intUnitCANdb = -1, aktCANdbindex, intUnitCANdb).ToString & " AND Unitname = '" & Replace(strUnitName, "'", "''") & "'")
         If drAktuelleZeile.Length = 1 Then
             aktUnitindex = drAktuelleZeile(0)("UnitId")
             drAktuelleZeile(0)("UnitVorhanden") = True

@@ -295,6 +295,35 @@ Partial Public Class ProgrammTests
                    End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Die erste CANdb bekommt nachträglich die Unit Gateway, die die zweite schon hat: ein
+    ''' gespeichertes Setup öffnet beide wieder, jede mit ihrer Nachricht.
+    ''' </summary>
+    <Fact>
+    Public Sub Ein_Setup_mit_gleich_benannten_Units_zweier_CANdbs_oeffnet_beide()
+        Dim strOrdner As String = Neu()
+        Dim strDbc As String = Path.Combine(strOrdner, "Fahrzeug.dbc")
+        Dim strGateway As String = File.ReadAllText(strDbc).Replace("CM_ BO_", "BO_ 300 GatewayInfo: 1 Gateway" & vbLf & " SG_ Hop : 0|8@1+ (1,0) [0|255] """" Motor" & vbLf & vbLf & "CM_ BO_")
+        File.WriteAllText(Path.Combine(strOrdner, "Anhang.dbc"), strGateway)
+        Ausfuehren(Sub()
+                       Haupt.ladeCANdb(False, strDbc)
+                       Haupt.ladeCANdb(False, Path.Combine(strOrdner, "Anhang.dbc"))
+                       File.WriteAllText(strDbc, strGateway)
+                       Haupt.ladeCANdb(False, strDbc)
+                   End Sub)
+        Antworten.Bei(Sub()
+                          Haupt.Setup.Dateiname = Path.Combine(strOrdner, "gateway.set")
+                          Haupt.mnuSetupSpeichernAls.PerformClick()
+                      End Sub, "")
+        Antworten.Bei(Sub() Haupt.mnuNew.PerformClick(), "Yes")
+        Assert.Single(Antworten.Bei(Sub() Haupt.mnuSetupLaden.PerformClick(), ""))
+        Ausfuehren(Sub()
+                       Dim gateways() As DataRow = Haupt.tUnit.Select("Unitname = 'Gateway'")
+                       Assert.Equal(2, gateways.Select(Function(r) r("UnitCANdb")).Distinct.Count)
+                       Assert.All(gateways, Sub(r) Assert.Single(r.GetChildRows("UnitToMessage")))
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub Options_Create_Bus_monitor_Calculation_process_About_und_Change_License()
         Neu("Fahrzeug.dbc")
