@@ -750,7 +750,7 @@ Partial Public Class J_frmMain
                                     Else
                                         strID = ""
                                     End If
-                                    alQuellcode.Add(strEinzug & Variablen.strTransmit & "(" & Variablen.strmodulecan_noHeader & Variablen.strTrennungmoduleMessageHeader & Variablen.strSendMsgboxRumpf & strID & ")")
+                                    alQuellcode.Add(strEinzug & Variablen.strTransmit & "(" & If(frmAlreVia.J_rtnMessageboxDynamisch.Checked Or blnOnlinemode, Variablen.strmodulecan_noHeader & Variablen.strTrennungmoduleMessageHeader, Variablen.strmodulecan_noRumpf & Variablen.strTrennungmoduleMessageRumpf) & Variablen.strSendMsgboxRumpf & strID & ")")
                                     decEinzug()
                                     decEinzug()
                                     alQuellcode.Add(strEinzug & "ENDSUB")
@@ -1901,12 +1901,11 @@ Partial Public Class J_frmMain
             '*************************************************************************************
             If Not blnSimulink Then
 
-                ' The include file is created and emptied here, before the name check.
+                ' The include file is created and emptied after the name check.
                 ' Encoding.Default writes in the system ANSI code page, not UTF-8. The check
                 ' compares every function line with every other one and skips blank lines and
-                ' index 0, the header line. The first duplicate aborts the run before any line is
-                ' written.
-                Dim MyStreamWriter As New System.IO.StreamWriter(strFilename, False, System.Text.Encoding.Default)
+                ' index 0, the header line. The first duplicate aborts the run before the file is
+                ' opened.
                 'Check if all functions has unequal names
                 For cntVergleicherSchleife1 As Int32 = 1 To alfunktionen.Count - 1
                     For cntVergleicherSchleife2 As Int32 = 1 To alfunktionen.Count - 1
@@ -1922,6 +1921,7 @@ Partial Public Class J_frmMain
                         End If
                     Next
                 Next
+                Dim MyStreamWriter As New System.IO.StreamWriter(strFilename, False, System.Text.Encoding.Default)
 
 
                 '**************************************************************************

@@ -165,7 +165,7 @@ Partial Public Class ProgrammTests
         Assert.False(File.Exists(strInc))
         Optionen("AlreViaPro II", Function() frmAlreVia.J_rtbMessageboxUebergeben)
         Assert.Equal({"Save Include", "Bug"}, Erstellen(strInc, "OK"))
-        Assert.Equal(0, New FileInfo(strInc).Length)
+        Assert.False(File.Exists(strInc))
     End Sub
 
     ''' <summary>

@@ -324,6 +324,26 @@ Partial Public Class ProgrammTests
                    End Sub)
     End Sub
 
+    ''' <summary>Fester Kanal mit übergebenen Boxen: TRANSMIT bekommt Modul und Kanal vor der Box.</summary>
+    <Fact>
+    Public Sub Create_Include_sendet_bei_festem_Kanal_mit_Modul_und_Kanal()
+        Dim strInc As String = Path.Combine(Neu("Fahrzeug.dbc"), "fest.inc")
+        Dim blnFest As Boolean
+        Dim strAufruf As String = ""
+        Optionen("AlreViaPro II", Function() frmAlreVia.J_rtbMessageboxUebergeben)
+        Ausfuehren(Sub()
+                       blnFest = frmAlreVia.J_rdbcan_noFixed.Checked
+                       frmAlreVia.J_rdbcan_noFixed.Checked = True
+                       strAufruf = "P2_TRANSMIT(" & frmAlreVia.J_nmbModuladresse.IntegerWert & "," & frmAlreVia.J_nmbKanalnummer.IntegerWert & ",send_msgbox)"
+                   End Sub)
+        Try
+            Erstellen(strInc)
+        Finally
+            Ausfuehren(Sub() If Not blnFest Then frmAlreVia.J_rdbcan_noFlexible.Checked = True)
+        End Try
+        Assert.Contains(vbTab & strAufruf, File.ReadAllText(strInc))
+    End Sub
+
     <Fact>
     Public Sub Options_Create_Bus_monitor_Calculation_process_About_und_Change_License()
         Neu("Fahrzeug.dbc")
