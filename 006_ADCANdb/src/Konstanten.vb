@@ -24,7 +24,7 @@ Module Konstanten
     ''' constant: SUB prefixes end with ENDSUB, FUNCTION prefixes with ENDFUNCTION.
     ''' </summary>
     Public Const strPrefixSchreiben As String = "SUB Write"
-    Public Const strPrefixLesen As String = "Read"
+    Public Const strPrefixLesen As String = "FUNCTION Read"
     Public Const strPrefixSenden As String = "SUB Send"
     Public Const strPrefixReceive As String = "FUNCTION Receive"
     Public Const strPrefixInit As String = "SUB Init"
