@@ -6,8 +6,9 @@
  *    decimal or 0x-hex, e.g. ALREVIA_DEVICES=1,0x150.
  *  - Boot: the boot file must exist; the digits before its extension give the processor
  *    (alrevia11.btl: T11, adwins9.btl: T9, alrevia121.btl: T12.1). Booting clears the device.
- *  - Par_1..Par_80, and at Par index -90 + n the delay of process n; Data_1..Data_255 as arrays
- *    whose length grows with Set_Data.
+ *  - Par_1..Par_80, and at Par index -90 + n the delay of process n; FPar_1..FPar_80;
+ *    Data_1..Data_255 as arrays whose length grows with Set_Data (the packed reads read them as
+ *    Get_Data does).
  *  - Processes: ADBload copies the file into the program memory (process number from the last
  *    character of the file name: 1..9, 0 = 10, A..F = 11..16), ADB_Start starts a loaded one,
  *    ADB_Stop stops it;
@@ -54,6 +55,7 @@ typedef struct {
   int processor;                 /* processor code as ADProzessorTyp returns it; 0: not booted */
   int par[MAX_PAR + 1];
   int delay[MAX_PROCESS + 1];    /* process delays, Par index -90 + process number */
+  float fpar[MAX_PAR + 1];
   double *data[MAX_DATA + 1];
   int data_length[MAX_DATA + 1];
   char loaded[MAX_PROCESS + 1], running[MAX_PROCESS + 1];
@@ -310,6 +312,49 @@ short Set_ADBPar(short np, int value, short DeviceNo)
   return 0;
 }
 
+/* Par_Start .. Par_Start+Count-1 into arr. */
+short Get_ADBPar_All(short Start, short Count, int *arr, short DeviceNo)
+{
+  device *d;
+  int i;
+  begin("Get_ADBPar_All", DeviceNo);
+  if (!(d = booted(DeviceNo))) return -1;
+  if (Start < 1 || Count < 0 || Start + Count - 1 > MAX_PAR) return fail(E_PARINDEX);
+  for (i = 0; i < Count; i++) arr[i] = d->par[Start + i];
+  return 0;
+}
+
+float Get_ADBFPar(short np, short DeviceNo)
+{
+  device *d;
+  begin("Get_ADBFPar", DeviceNo);
+  if (!(d = booted(DeviceNo))) return 0;
+  if (np < 1 || np > MAX_PAR) return fail(E_PARINDEX), 0;
+  return d->fpar[np];
+}
+
+short Set_ADBFPar(short np, float value, short DeviceNo)
+{
+  device *d;
+  begin("Set_ADBFPar", DeviceNo);
+  if (!(d = booted(DeviceNo))) return -1;
+  if (np < 1 || np > MAX_PAR) return fail(E_PARINDEX);
+  d->fpar[np] = value;
+  return 0;
+}
+
+/* FPar_Start .. FPar_Start+Count-1 into arr. */
+short Get_ADBFPar_All(short Start, short Count, float *arr, short DeviceNo)
+{
+  device *d;
+  int i;
+  begin("Get_ADBFPar_All", DeviceNo);
+  if (!(d = booted(DeviceNo))) return -1;
+  if (Start < 1 || Count < 0 || Start + Count - 1 > MAX_PAR) return fail(E_PARINDEX);
+  for (i = 0; i < Count; i++) arr[i] = d->fpar[Start + i];
+  return 0;
+}
+
 short ADBload(const char *filename, short DeviceNo, short msg)
 {
   device *d;
@@ -409,6 +454,11 @@ short Get_Data(void *arr, short typ, short nr, int Start, int Count, short Devic
   }
   return 0;
 }
+
+short Get_Data_packedS(void *arr, short typ, short nr, int Start, int Count, short DeviceNo) { return Get_Data(arr, typ, nr, Start, Count, DeviceNo); }
+short Get_Data_packedI(void *arr, short typ, short nr, int Start, int Count, short DeviceNo) { return Get_Data(arr, typ, nr, Start, Count, DeviceNo); }
+short Get_Data_packedF(void *arr, short typ, short nr, int Start, int Count, short DeviceNo) { return Get_Data(arr, typ, nr, Start, Count, DeviceNo); }
+short Get_Data_packedD(void *arr, short typ, short nr, int Start, int Count, short DeviceNo) { return Get_Data(arr, typ, nr, Start, Count, DeviceNo); }
 
 /* Debug mode: -2 already on, -1 path longer than 255 characters, -4 maxSize below 1000. */
 int DebugMode_On(const char *path, int maxSize)

@@ -65,6 +65,24 @@ Public Class BusMonitorTests
                    End Sub)
     End Sub
 
+    ''' <summary>Parameter- und Datenblöcke des gebooteten Geräts kommen im Array des Aufrufers an.</summary>
+    <Fact>
+    Public Sub Block_Lesungen_fuellen_das_Array_des_Aufrufers()
+        Ausfuehren(Sub()
+                       AlreVia.DeviceNo = &H150S
+                       AlreVia.Boot(Path.Combine(Btl, "alrevia11.btl"), 0)
+                       AlreVia.Set_Par(80, 4711)
+                       AlreVia.Set_Fpar(2, 2.5F)
+                       AlreVia.SetData_Integer(5, 1, 2, {0, 7, 8})
+                       Dim pars(80) As Integer, fpars(80) As Single, daten(2) As Integer
+                       AlreVia.Get_Par_All(pars)
+                       AlreVia.Get_Fpar_All(fpars)
+                       AlreVia.GetData_Packed_Integer(5, 1, 2, daten)
+                       Assert.Equal({4711, 2.5F}, {pars(80), fpars(2)})
+                       Assert.Equal({0, 7, 8}, daten)
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub Der_Dialog_listet_die_Geraete_und_ein_ungebootetes_meldet_den_Fehler()
         Antworten.Bei(Sub() Haupt.mnuOnlinemodus.PerformClick(), "Cancel")
