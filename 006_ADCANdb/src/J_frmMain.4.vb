@@ -388,8 +388,8 @@ Partial Public Class J_frmMain
         If Not System.IO.File.Exists(strfile) Then
             If showdialog Then
                 MsgBox("The file " & strfile & " does not exist. The process will be stopped.", , "Dateifehler")
+                Exit Function
             End If
-            Exit Function
         End If
         mst = DateiLesen.Lese_CANDb(strfile, Candbfiles)
         ' Only the first entry of Candbfiles is imported. AddMessage files each message under

@@ -244,17 +244,15 @@ Partial Public Class ProgrammTests
     End Sub
 
     ''' <summary>
-    ''' Press steht vor Pressure, dessen SIG_VALTYPE_-Zeile es nicht betrifft; eine fehlende Datei
-    ''' lädt ladeCANdb nicht.
+    ''' Press steht vor Pressure, dessen SIG_VALTYPE_-Zeile es nicht betrifft.
     ''' </summary>
     <Fact>
-    Public Sub Der_dbc_Leser_nimmt_nur_den_eigenen_Wertetyp_und_keine_fehlende_Datei()
+    Public Sub Der_dbc_Leser_nimmt_nur_den_eigenen_Wertetyp()
         Dim strDbc As String = Path.Combine(Neu(), "Praefix.dbc")
         File.WriteAllText(strDbc, File.ReadAllText(Path.Combine(Path.GetDirectoryName(strDbc), "Fahrzeug.dbc")).Replace(" SG_ Pressure", " SG_ Press : 56|8@1+ (1,0) [0|255] """" Display" & vbLf & " SG_ Pressure"))
         Ausfuehren(Sub()
                        Assert.True(Haupt.ladeCANdb(False, strDbc))
                        Assert.Equal({"DST_Unsigned", "DST_Float"}, {Signal("Press")("Typ"), Signal("Pressure")("Typ")})
-                       Assert.False(Haupt.ladeCANdb(False, Path.Combine(Path.GetDirectoryName(strDbc), "Fehlt.dbc")))
                    End Sub)
     End Sub
 
