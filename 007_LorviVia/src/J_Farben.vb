@@ -39,6 +39,7 @@ Public Class J_Farben
                 RaiseEvent WertHatSichGeaendert(Me)
             End If
         End If
+        mydialog.Dispose()
 
     End Sub
 
@@ -230,7 +231,9 @@ Public Class J_Farben
             RaiseEvent VorSpeichereKomponente(Me, Verwaltung, e)
             ' Stored as signed decimal ARGB text. For example, opaque black is saved as
             ' "-16777216".
-            Verwaltung.FuegeWertAnInt(Farbe.ToArgb.ToString, "")
+            If e.Cancel = False Then
+                Verwaltung.FuegeWertAnInt(Farbe.ToArgb.ToString, "")
+            End If
         End If
 
     End Sub
