@@ -313,10 +313,10 @@ Public Class J_NumericBox
             ' In hex mode the requested format is kept only in strFormat, which the getter
             ' returns. Display and rounding use "0".
             If Me.HexDarstellung = True Then
+                intstrFormat = "0" '######
                 Me.Text = intstrHexPraefix & Dec2Hex(dblAktWert) & intstrHexSuffix
                 darstellenZahl(enmupdateAusloeser.Format)
                 strFormat = Wert
-                intstrFormat = "0" '######
             Else
                 ' The format is first tried on the current value. If formatting or parsing throws,
                 ' a message appears and both format fields keep their old values.
@@ -348,10 +348,9 @@ Public Class J_NumericBox
         End Get
         Set(ByVal Wert As Boolean)
             blnHexDarstellung = Wert
-            If blnHexDarstellung = True Then
-                ' Hex mode forces the internal format to "0" by going through the Format setter.
-                Me.Format = "0"
-            End If
+            ' The Format setter keeps the user's format and uses "0" internally in hex mode, or
+            ' the user's format again when hex mode is switched off.
+            Me.Format = strFormat
             ' Assigning prefix and suffix to themselves recomputes the internal copies for the new
             ' mode. This must come after blnHexDarstellung is set.
             HexPraefix = HexPraefix
@@ -594,9 +593,11 @@ Public Class J_NumericBox
                 End If
             End If
             ' Crossed limits are resolved by pulling one limit to zero. Minimum 5 and Maximum 3
-            ' become 0..3, and Minimum -2 and Maximum -5 become -2..0.
+            ' become 0..3, and Minimum -2 and Maximum -5 become -2..0. Minimum 5 and Maximum -3
+            ' stay crossed after that, so both become 0.
             If dblMinimum < 0 Then dblMaximum = 0 _
             Else If dblMaximum > 0 Then dblMinimum = 0
+            If dblMinimum > dblMaximum Then dblMinimum = 0 : dblMaximum = 0
         End If
         '########## Checken des aktuellen Wertes
         If blnPruefeMinimum = True And dblAktWert < dblMinimum And blnAktWertIstGesetzt = True And blnMinimumIstGesetzt = True Then

@@ -21,4 +21,22 @@ Public Class AnzeigeTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub NumericBox_shows_its_decimal_format_again_after_hex_display()
+        Using b As New J_NumericBox With {.Format = "0.000"}
+            b.HexDarstellung = True
+            b.HexDarstellung = False
+            b.DoubleWert = 2.5
+            Assert.Equal({"0.000", (2.5).ToString("0.000")}, {b.Format, b.Text})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NumericBox_keeps_a_value_within_crossed_limits_across_zero()
+        Using b As New J_NumericBox With {.PruefeMinimum = True, .PruefeMaximum = True, .Minimum = 5, .Maximum = -3}
+            b.DoubleWert = 1
+            Assert.InRange(b.DoubleWert, b.Minimum, b.Maximum)
+        End Using
+    End Sub
+
 End Class
