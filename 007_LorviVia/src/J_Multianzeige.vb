@@ -361,13 +361,15 @@ DefaultValue(True)> _
             Return strFormat
         End Get
         Set(ByVal Value As String)
-            ' All four labels are rewritten from the stored values without checking
-            ' HauptIsGueltig or UnterIsGueltig.
+            ' The labels are rewritten from the stored values, except those marked invalid
+            ' through HauptIsGueltig or UnterIsGueltig, which keep showing "---".
             strFormat = Value
-            lblAnzeigeWert.Text = dblWert.ToString(strFormat)
-            lblUwert1.Text = dblUwert1.ToString(strFormat)
-            lblUwert2.Text = dblUwert2.ToString(strFormat)
-            lblUwert3.Text = dblUwert3.ToString(strFormat)
+            If blnHauptIsGueltig = True Then lblAnzeigeWert.Text = dblWert.ToString(strFormat)
+            If blnUnterIsGueltig = True Then
+                lblUwert1.Text = dblUwert1.ToString(strFormat)
+                lblUwert2.Text = dblUwert2.ToString(strFormat)
+                lblUwert3.Text = dblUwert3.ToString(strFormat)
+            End If
         End Set
     End Property
     <Category("Jaeger"), _
@@ -441,6 +443,7 @@ DefaultValue(True)> _
                 e.Graphics.DrawLine(newPen, i * intWidth_uPanel + (i - 1) * 3, intHeigth_uPanel, i * intWidth_uPanel + (i - 1) * 3, Panel.Height)
             Next
         End If
+        newPen.Dispose()
 
     End Sub
 
@@ -484,7 +487,9 @@ DefaultValue(True)> _
         lblUwert1.Height = Me.Height - intHeigth_uPanel
         lblUwert2.Height = Me.Height - intHeigth_uPanel
         lblUwert3.Height = Me.Height - intHeigth_uPanel
-        fontheigth = CSng(lblUwert1.Height * 0.35)
+        ' A label that a low control squeezes to 0 px is sized as 1 px here and below, because
+        ' a font needs a size above 0.
+        fontheigth = CSng(Math.Max(lblUwert1.Height, 1) * 0.35)
         lblUwert1.Font = New  _
             Font("Arial", fontheigth, System.Drawing.FontStyle.Bold)
         lblUwert2.Font = New  _
@@ -525,7 +530,7 @@ DefaultValue(True)> _
         lblUbeschriftung1.Height = CInt((Panel.Height - intHeigth_uPanel) / 2) - 5
         lblUbeschriftung2.Height = CInt((Panel.Height - intHeigth_uPanel) / 2) - 5
         lblUbeschriftung3.Height = CInt((Panel.Height - intHeigth_uPanel) / 2) - 5
-        fontheigth = CSng(lblUbeschriftung1.Height * 0.7)
+        fontheigth = CSng(Math.Max(lblUbeschriftung1.Height, 1) * 0.7)
         lblUbeschriftung1.Font = New _
             Font("Arial", fontheigth, System.Drawing.FontStyle.Bold)
         lblUbeschriftung2.Font = New _
@@ -564,7 +569,7 @@ DefaultValue(True)> _
         ' The caption takes the top fifth of the control. Example: height 100 gives 20 px and
         ' a font size of 10.
         lblBeschriftung.Height = CInt(1 * Me.Height / 5)
-        fontheigth = CSng(lblBeschriftung.Height * 0.5)
+        fontheigth = CSng(Math.Max(lblBeschriftung.Height, 1) * 0.5)
         lblBeschriftung.Font = New  _
             Font("Arial", fontheigth, System.Drawing.FontStyle.Bold)
 
@@ -574,7 +579,7 @@ DefaultValue(True)> _
         ' The main value fills the space between the caption and the separator. Example: 73 -
         ' 20 - 5 = 48 px, with a font size of 24.
         lblAnzeigeWert.Height = intHeigth_uPanel - lblBeschriftung.Height - 5
-        fontheigth = CSng(lblAnzeigeWert.Height * 0.5)
+        fontheigth = CSng(Math.Max(lblAnzeigeWert.Height, 1) * 0.5)
         lblAnzeigeWert.Font = New  _
         Font("Arial", fontheigth, System.Drawing.FontStyle.Bold)
 

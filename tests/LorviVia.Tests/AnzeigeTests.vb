@@ -39,4 +39,15 @@ Public Class AnzeigeTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Multianzeige_lays_out_a_compact_one_line_display()
+        Using m As New J_Multianzeige With {.AnzahlUnterAnzeigen = 1, .UnterBeschriftungAktiv = True}
+            For Each hoehe In {40, 10}
+                m.Height = hoehe
+                m.Wert = hoehe
+                Assert.Equal(CDbl(hoehe).ToString(m.Format), m.Controls.Find("lblAnzeigeWert", True)(0).Text)
+            Next
+        End Using
+    End Sub
+
 End Class
