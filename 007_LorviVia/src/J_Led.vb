@@ -36,8 +36,8 @@ Public Class J_Led
     Private blnInteraktiv As Boolean = False
 
     ''' <summary>
-    ''' One shared timer serves every LED. Each instance adds itself to arlLedListe in init, and
-    ''' nothing shown ever removes it.
+    ''' One shared timer serves every LED. Each instance adds itself to arlLedListe in init and
+    ''' removes itself when it is disposed.
     ''' </summary>
     Private Shared classBlink As New BlinkClass
     Friend Class BlinkClass
@@ -75,11 +75,15 @@ Public Class J_Led
     End Sub
 
     Private Sub init()
-        ' Registers with the shared blink timer for the whole lifetime of the instance.
+        ' Registers with the shared blink timer until the instance is disposed.
         classBlink.arlLedListe.Add(Me)
         BackColor = FarbeAus
         Size = New System.Drawing.Size(24, 24)
         UpdateRegion()
+    End Sub
+
+    Private Sub J_Led_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        classBlink.arlLedListe.Remove(Me)
     End Sub
 #Region " J-Wizard "
     Public Shadows Event VorSpeichereKomponente(ByVal sender As Object, ByVal Verwaltung As J_Verwaltung, ByVal e As System.ComponentModel.CancelEventArgs) Implements J_Objekt.VorSpeichereKomponente
@@ -336,6 +340,7 @@ Public Class J_Led
             ' Starting at 270° (top) and sweeping -90° draws the upper-left quarter. At width 24
             ' the pen is 3 pixels wide and posX is 5.
             pe.Graphics.DrawArc(reflexfarbe, posX, posY, Width - 2 * posX, Height - 2 * posY, 270, -90)
+            reflexfarbe.Dispose()
         End If
         If intRandbreite > 0 Then
             ' The outline is drawn on the full bounds, while the region is inset by 1 pixel, so
@@ -364,6 +369,7 @@ Public Class J_Led
                     pnts = New Point() {New Point(0, center_y), New Point(Width, 0), New Point(Width, Height)}
                     pe.Graphics.DrawPolygon(rand, pnts)
             End Select
+            rand.Dispose()
         End If
     End Sub
 

@@ -40,6 +40,19 @@ Public Class AnzeigeTests
     End Sub
 
     <Fact>
+    Public Sub Led_leaves_the_shared_blink_clock_when_its_form_is_closed()
+        Dim takt = GetType(J_Led).GetField("classBlink", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim liste = CType(takt.GetType().GetField("arlLedListe").GetValue(takt), ArrayList)
+        Dim led As New J_Led
+        Using f As New Form
+            f.Controls.Add(led)
+            f.Show()
+            Assert.Contains(led, liste.Cast(Of J_Led))
+        End Using
+        Assert.DoesNotContain(led, liste.Cast(Of J_Led))
+    End Sub
+
+    <Fact>
     Public Sub Multianzeige_lays_out_a_compact_one_line_display()
         Using m As New J_Multianzeige With {.AnzahlUnterAnzeigen = 1, .UnterBeschriftungAktiv = True}
             For Each hoehe In {40, 10}
