@@ -87,7 +87,7 @@ Partial Public Class J_InfoBox
     End Property
 
     Private intVersionsstellen As Integer = 3
-    <Category("Jaeger"), DefaultValue(2), Description("Anzahl der Stellen mit der die Versionsnummer angezeigt wird.")> _
+    <Category("Jaeger"), DefaultValue(3), Description("Anzahl der Stellen mit der die Versionsnummer angezeigt wird.")> _
     Public Property Versionsstellen() As Integer
         Get
             Return intVersionsstellen
@@ -108,6 +108,7 @@ Partial Public Class J_InfoBox
         ' Initialisierung des Dialoges.
         Dim infoBox As New J_AboutBox
         infoBox.Execute(FMain, strVersionsverwaltung, intVersionsstellen, strLink, strErweiterung)
+        infoBox.Dispose()
 
         ' The result is always OK, whatever way the dialog was closed.
         Return Windows.Forms.DialogResult.OK
@@ -192,7 +193,7 @@ Partial Public Class J_InfoBox
                 Dim daTitleAttribute() As Object = _
                     d.Assembly.GetCustomAttributes _
                         (GetType(System.Reflection.AssemblyTitleAttribute), False)
-                Me.lblTitle.Text = CType(daTitleAttribute(0), _
+                If daTitleAttribute.Length > 0 Then Me.lblTitle.Text = CType(daTitleAttribute(0), _
                     System.Reflection.AssemblyTitleAttribute).Title
 
                 ' An empty title attribute falls back to the product name.
@@ -206,7 +207,7 @@ Partial Public Class J_InfoBox
                 Dim daDescriptionAttribute() As Object = _
                     d.Assembly.GetCustomAttributes _
                         (GetType(System.Reflection.AssemblyDescriptionAttribute), False)
-                Me.lblDescription.Text = CType(daDescriptionAttribute(0), _
+                If daDescriptionAttribute.Length > 0 Then Me.lblDescription.Text = CType(daDescriptionAttribute(0), _
                     System.Reflection.AssemblyDescriptionAttribute).Description
 
                 Dim idad As Integer
@@ -238,7 +239,8 @@ Partial Public Class J_InfoBox
 
                 Dim daCopyrightAttribute() As Object = d.Assembly.GetCustomAttributes _
                     (GetType(System.Reflection.AssemblyCopyrightAttribute), False)
-                Dim strCopyright As String = CType(daCopyrightAttribute(0), _
+                Dim strCopyright As String = ""
+                If daCopyrightAttribute.Length > 0 Then strCopyright = CType(daCopyrightAttribute(0), _
                     System.Reflection.AssemblyCopyrightAttribute).Copyright
                 If Not Trim(strCopyright) = "" Then
                     LBInfo.Items.Add("Copyright : " & "#" & strCopyright)
@@ -253,7 +255,8 @@ Partial Public Class J_InfoBox
 
                 Dim daTrademarkAttribute() As Object = d.Assembly.GetCustomAttributes _
                     (GetType(System.Reflection.AssemblyTrademarkAttribute), False)
-                Dim strTrademark As String = CType(daTrademarkAttribute(0), _
+                Dim strTrademark As String = ""
+                If daTrademarkAttribute.Length > 0 Then strTrademark = CType(daTrademarkAttribute(0), _
                     System.Reflection.AssemblyTrademarkAttribute).Trademark
                 strTrademark = strTrademark.ToString
                 If Not Trim(strTrademark) = "" Then
@@ -281,13 +284,15 @@ Partial Public Class J_InfoBox
                 Return
             End If
 
-            e.Graphics.FillRectangle(New SolidBrush(LBInfo.BackColor), _
-                e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+            Using hintergrund As New SolidBrush(LBInfo.BackColor), schrift As New SolidBrush(Me.ForeColor)
+                e.Graphics.FillRectangle(hintergrund, _
+                    e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
 
-            e.Graphics.DrawString(strTextSplit(0), Me.Font, _
-                New SolidBrush(Me.ForeColor), e.Bounds.Left + 0, e.Bounds.Top + 2)
-            e.Graphics.DrawString(strTextSplit(1), Me.Font, _
-                New SolidBrush(Me.ForeColor), e.Bounds.Left + 80, e.Bounds.Top + 2)
+                e.Graphics.DrawString(strTextSplit(0), Me.Font, _
+                    schrift, e.Bounds.Left + 0, e.Bounds.Top + 2)
+                e.Graphics.DrawString(strTextSplit(1), Me.Font, _
+                    schrift, e.Bounds.Left + 80, e.Bounds.Top + 2)
+            End Using
 
         End Sub
 

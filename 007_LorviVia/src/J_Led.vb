@@ -262,7 +262,7 @@ Public Class J_Led
         End Set
     End Property
 
-    <Category("Jaeger"), Description("Blinkrate in Millisekunden, wird in 100er Schritten eingestellt"), DefaultValue(200)> _
+    <Category("Jaeger"), Description("Blinkrate in Millisekunden, wird in 100er Schritten eingestellt"), DefaultValue(100)> _
     Public Property BlinkIntervall() As Integer
         Get
             Return intBlinkIntervall

@@ -22,6 +22,43 @@ Public Class AnzeigeTests
     End Sub
 
     <Fact>
+    Public Sub Designer_writes_out_a_value_that_differs_from_a_new_controls()
+        Using b As New J_InfoBox, led As New J_Led
+            For Each t In {Tuple.Create(CObj(b), "Versionsstellen", 2), Tuple.Create(CObj(led), "BlinkIntervall", 200)}
+                Dim p = TypeDescriptor.GetProperties(t.Item1)(t.Item2)
+                Assert.False(p.ShouldSerializeValue(t.Item1))
+                p.SetValue(t.Item1, t.Item3)
+                Assert.True(p.ShouldSerializeValue(t.Item1))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InfoBox_lists_the_version_of_a_form_whose_assembly_has_no_description()
+        Dim zeilen As New List(Of String), fehler As New List(Of String)
+        ' LorviVia itself carries no description, copyright or trademark. Messages are confirmed;
+        ' the box is read and closed once it is the only modal window left.
+        Using f As New J_Form, uhr As New Timer With {.Interval = 50}, w As New Dialogantwort(Sub(d)
+                                                                                                 If d.Controls.ContainsKey("LBInfo") Then Return
+                                                                                                 fehler.Add(d.Text)
+                                                                                                 Dialogantwort.Klicke(d, "OK")
+                                                                                             End Sub)
+            AddHandler uhr.Tick, Sub()
+                                     Dim offen = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                     If offen.Count <> 1 OrElse Not offen(0).Controls.ContainsKey("LBInfo") Then Return
+                                     uhr.Stop()
+                                     zeilen.AddRange(CType(offen(0).Controls("LBInfo"), ListBox).Items.Cast(Of String))
+                                     offen(0).Close()
+                                 End Sub
+            f.Show()
+            uhr.Start()
+            Call New J_InfoBox().ShowDialog(CType(f, Form))
+        End Using
+        Assert.Contains(zeilen, Function(z) z.StartsWith("Version : #"))
+        Assert.Empty(fehler)
+    End Sub
+
+    <Fact>
     Public Sub NumericBox_shows_its_decimal_format_again_after_hex_display()
         Using b As New J_NumericBox With {.Format = "0.000"}
             b.HexDarstellung = True
