@@ -242,8 +242,8 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
     End Enum
     Friend Function schreibeDIAdemDateien(ByVal Dateiname As String, ByVal Typ As DIAdemDatentyp, ByVal AnzahlWerteAlle As Integer, ByVal SchreibModus As DIAdemSchreibModus, ByVal DateiModus As DIAdemDateiModus, Optional ByVal MessfrequenzTeiler As Integer = 1) As Boolean
         Dim fs As System.IO.FileStream = Nothing
-        Dim Channelfile As String = ""
-        Dim Headerfile As String = ""
+        Dim Headerdatei As String = ""
+        Dim Datendatei As String = ""
         Dim AnzahlWerteBisher As Integer = 0
 
         ' Static in an instance method gives one counter per object. It keeps its value between
@@ -252,8 +252,8 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
         Static sMessfrequenzTeiler As Integer = 1
 
         'Initialisierung
-        Dim Counter1 As Integer = 0, Counter2 As Integer = 0
-        Dim n As String
+        Dim AnzahlZeilen As Integer = 0, Counter2 As Integer = 0
+        Dim sKanalInfo As String
 
         'Plausibilitätsprüfung
         'Prüfen, inwieweit die Anzahl der Werte aller möglichen Kanäle übereinstimmen.
@@ -263,33 +263,33 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
             ' here, and a short channel fails later on the array access.
             For Each o As cKanalInfo In Me.Kanalliste
                 Counter2 += 1
-                n = Counter2.ToString & " "
-                If o.Titel <> "" Then n += """" & o.Titel & """ "
+                sKanalInfo = Counter2.ToString & " "
+                If o.Titel <> "" Then sKanalInfo += """" & o.Titel & """ "
                 Select Case SchreibModus
                     Case DIAdemSchreibModus.BLOCK
                         If o.Holen_Anzahl_Werte - o.StartIndex < AnzahlWerteAlle Then _
-                        If bExceptionAusloesen = True Then Throw New DIAdemException("Zu wenige Daten im Kanal " & n & "! Bitte Startindex überprüfen.")
+                        If bExceptionAusloesen = True Then Throw New DIAdemException("Zu wenige Daten im Kanal " & sKanalInfo & "! Bitte Startindex überprüfen.")
                     Case DIAdemSchreibModus.CHANNEL
                         If o.Holen_Anzahl_Werte - o.StartIndex < o.AnzahlWerte Then _
-                        If bExceptionAusloesen = True Then Throw New DIAdemException("Zu wenige Daten im Kanal " & n & "! Bitte Startindex überprüfen.")
+                        If bExceptionAusloesen = True Then Throw New DIAdemException("Zu wenige Daten im Kanal " & sKanalInfo & "! Bitte Startindex überprüfen.")
                 End Select
             Next
 
             ' -Dateinamen prüfen und vereinheitlichen
             If System.IO.Path.GetFileNameWithoutExtension(Dateiname) = "" Then _
             If bExceptionAusloesen = True Then Throw New DIAdemException("Angabe für Dateiname fehlt!")
-            ' The text header goes to Channelfile with .DAT, and the binary values go to
-            ' Headerfile with the type extension, so 211 names the binary file. The comparison is
+            ' The text header goes to Headerdatei with .DAT, and the binary values go to
+            ' Datendatei with the type extension, so 211 names the binary file. The comparison is
             ' case-sensitive, so a name ending in .dat gets .DAT added.
-            If System.IO.Path.GetExtension(Dateiname) <> ".DAT" Then Channelfile = Dateiname & ".DAT" Else Channelfile = Dateiname
+            If System.IO.Path.GetExtension(Dateiname) <> ".DAT" Then Headerdatei = Dateiname & ".DAT" Else Headerdatei = Dateiname
             ' -Dateinamen pruefen und vereinheitlichen
             Select Case Typ
                 Case DIAdemDatentyp.INT32
-                    Headerfile = System.IO.Path.ChangeExtension(Channelfile, ".I32")
+                    Datendatei = System.IO.Path.ChangeExtension(Headerdatei, ".I32")
                 Case DIAdemDatentyp.REAL32
-                    Headerfile = System.IO.Path.ChangeExtension(Channelfile, ".R32")
+                    Datendatei = System.IO.Path.ChangeExtension(Headerdatei, ".R32")
                 Case DIAdemDatentyp.REAL64
-                    Headerfile = System.IO.Path.ChangeExtension(Channelfile, ".R64")
+                    Datendatei = System.IO.Path.ChangeExtension(Headerdatei, ".R64")
             End Select
         Catch oExc As Exception
             ' Every failure in this block, including the explicit DIAdemExceptions, is rethrown as
@@ -300,15 +300,15 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
         ' -Streams öffnen
         Try
             Select Case DateiModus
-                Case DIAdemDateiModus.CREATE : fs = New System.IO.FileStream(Headerfile, IO.FileMode.Create)
+                Case DIAdemDateiModus.CREATE : fs = New System.IO.FileStream(Datendatei, IO.FileMode.Create)
                 Case DIAdemDateiModus.APPEND
                     ' Append opens or creates the binary file and adds to its end. If no .DAT
                     ' exists, the earlier row count stays 0.
-                    fs = New System.IO.FileStream(Headerfile, IO.FileMode.Append)
-                    If System.IO.File.Exists(Channelfile) = True Then
-                        Using str_Reader As New System.IO.StreamReader(Channelfile, System.Text.Encoding.Default)
+                    fs = New System.IO.FileStream(Datendatei, IO.FileMode.Append)
+                    If System.IO.File.Exists(Headerdatei) = True Then
+                        Using str_Reader As New System.IO.StreamReader(Headerdatei, System.Text.Encoding.Default)
                         Dim lin As String
-                        Dim lin4 As String = ""
+                        Dim Kennzahl As String = ""
                         With str_Reader
                             Do
                                 lin = .ReadLine
@@ -316,8 +316,8 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
                                     .Close()
                                     If Me.bExceptionAusloesen = True Then Throw New DIAdemException("Format der Headerdatei nicht konsistent!" & Environment.NewLine & "Schreibvorgang wurde abgebrochen.")
                                 End If
-                                If lin.Length >= 3 Then lin4 = lin.Substring(0, 3)
-                                If lin4 = "220" Then Exit Do
+                                If lin.Length >= 3 Then Kennzahl = lin.Substring(0, 3)
+                                If Kennzahl = "220" Then Exit Do
                             Loop
                             ' The row count of an earlier write is read from the first 220 line.
                             ' In block mode every channel carries the same count, so the first one
@@ -338,7 +338,7 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
             Select Case SchreibModus
                 Case DIAdemSchreibModus.BLOCK
                     ' Block layout interleaves the channels, so each written row holds one value
-                    ' of every channel in list order. Counter1 counts only the rows actually
+                    ' of every channel in list order. AnzahlZeilen counts only the rows actually
                     ' written.
                     For Counter2 = 0 To AnzahlWerteAlle - 1
                         ' A row is written once the counter has reached the divider, and the
@@ -347,7 +347,7 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
                         ' divider 1 every row is written.
                         If MessfrequenzTeiler <= sMessfrequenzTeiler Then
                             sMessfrequenzTeiler = 0
-                            Counter1 += 1
+                            AnzahlZeilen += 1
                             For Each oKanalInfo As cKanalInfo In Me.Kanalliste
                                 Select Case Typ
                                     Case DIAdemDatentyp.INT32
@@ -393,11 +393,11 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
 
             ' -Headerinfo-Datei schreiben
             ' -Schreibvorgang initialisieren
-            Dim objStreamReader As System.IO.StreamWriter
+            Dim objStreamWriter As System.IO.StreamWriter
             ' The .DAT header is always rewritten, in APPEND mode too, because its counts have to
             ' cover all rows in the binary file and not only the new ones.
-            objStreamReader = New System.IO.StreamWriter(Channelfile, False, System.Text.Encoding.Default)
-            With objStreamReader
+            objStreamWriter = New System.IO.StreamWriter(Headerdatei, False, System.Text.Encoding.Default)
+            With objStreamWriter
 
                 .WriteLine("DIAEXTENDED  {@:ENGLISH")
                 .WriteLine()
@@ -450,7 +450,7 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
                     .WriteLine("201," & oKanalInfo.Kommentar)
                     .WriteLine("202," & oKanalInfo.Einheit)
                     .WriteLine("210,EXPLICIT")
-                    .WriteLine("211," & System.IO.Path.GetFileName(Headerfile))
+                    .WriteLine("211," & System.IO.Path.GetFileName(Datendatei))
                     Select Case SchreibModus
                         Case DIAdemSchreibModus.BLOCK : .WriteLine("213,BLOCK")
                         Case DIAdemSchreibModus.CHANNEL : .WriteLine("213,CHANNEL")
@@ -466,7 +466,7 @@ Public MustInherit Class DIAdemWriter : Inherits System.ComponentModel.Component
                             ' Total rows in the binary file are the rows written now plus the
                             ' count read back in APPEND mode. 221 is the channel's 1-based
                             ' position within a row, and 222 is the number of values per row.
-                            .WriteLine("220," & (Counter1 + AnzahlWerteBisher).ToString)
+                            .WriteLine("220," & (AnzahlZeilen + AnzahlWerteBisher).ToString)
                             .WriteLine("221," & Counter2.ToString)
                             .WriteLine("222," & Me.Kanalliste.Count.ToString)
                         Case DIAdemSchreibModus.CHANNEL
