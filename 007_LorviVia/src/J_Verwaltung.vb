@@ -118,7 +118,7 @@ Public Class J_Verwaltung
             ' A valid value has exactly three dot-separated integer parts, such as "2.10.0".
             ' Anything else shows a message and falls back to "1.0.0" instead of keeping the
             ' previous value.
-            strArray = Value.Split(CType(".", Char))
+            strArray = Value.Split("."c)
             If strArray.Length <> 3 Then blnFehler = True
             Try
                 intWert = Integer.Parse(strArray(0))
@@ -270,7 +270,7 @@ Public Class J_Verwaltung
         ' The second header line has the form "Programmversion=x.y.z", so index 1 after splitting
         ' on "=" is the version. A file with fewer than two lines, or a version line without "=",
         ' throws here, and the public callers catch that and return False.
-        arlString = CStr(arlKopf.Item(1)).Split(CType("=", Char))
+        arlString = CStr(arlKopf.Item(1)).Split("="c)
         ' NachVersionskonflikt fires on every conflict, before the Versionskonflikt setting is
         ' applied. Setting e.Cancel in a handler stops the load quietly, without the message boxes
         ' below.
@@ -324,8 +324,8 @@ Public Class J_Verwaltung
     Private Function IstVersionKonflikt(ByVal strSetupversion As String, ByVal strMindestversion As String) As Boolean
         Dim arlSetup() As String
         Dim arlSoftware() As String
-        arlSetup = strSetupversion.Split(CType(".", Char))
-        arlSoftware = strMindestversion.Split(CType(".", Char))
+        arlSetup = strSetupversion.Split("."c)
+        arlSoftware = strMindestversion.Split("."c)
         Try
             ' Later checks override earlier ones. The major part decides when it differs, then the
             ' minor part, then the patch part. Example: setup "1.2.5" against minimum "1.3.0" is a
@@ -1122,24 +1122,24 @@ Public Class J_Verwaltung
         Dim strTemp As String = ""
         If blnObjekt = True Then
             If Not SucheInArrayList(strTemp, strObjektPfad & "\" & strName, arlSpeicherListe, "") Then
-                wert = CDbl(0)
+                wert = 0
                 Return False
             End If
         Else
             If Not SucheInArrayList(strTemp, "Benutervariable\" & strName, arlSpeicherListe, "") Then
-                wert = CDbl(0)
+                wert = 0
                 Return False
             End If
         End If
         If strTemp = "" Then
-            wert = CDbl(0)
+            wert = 0
             Return True
         Else
             Try
                 ' The result of DoubleParser is passed on as the return value.
                 Return DoubleParser(strTemp, wert, "", "", False)
             Catch
-                wert = CDbl(0)
+                wert = 0
                 Return True
             End Try
         End If
@@ -1157,24 +1157,24 @@ Public Class J_Verwaltung
         Dim strTemp As String = ""
         If blnObjekt = True Then
             If Not SucheInArrayList(strTemp, strObjektPfad & "\" & strName, arlSpeicherListe, "") Then
-                wert = CSng(0)
+                wert = 0
                 Return False
             End If
         Else
             If Not SucheInArrayList(strTemp, "Benutervariable\" & strName, arlSpeicherListe, "") Then
-                wert = CSng(0)
+                wert = 0
                 Return False
             End If
         End If
         If strTemp = "" Then
-            wert = CSng(0)
+            wert = 0
             Return True
         Else
             Try
                 ' The result of SingleParser is passed on as the return value.
                 Return SingleParser(strTemp, wert)
             Catch
-                wert = CSng(0)
+                wert = 0
                 Return True
             End Try
         End If
@@ -1192,24 +1192,24 @@ Public Class J_Verwaltung
         Dim strTemp As String = ""
         If blnObjekt = True Then
             If Not SucheInArrayList(strTemp, strObjektPfad & "\" & strName, arlSpeicherListe, "") Then
-                wert = CBool(False)
+                wert = False
                 Return False
             End If
         Else
             If Not SucheInArrayList(strTemp, "Benutervariable\" & strName, arlSpeicherListe, "") Then
-                wert = CBool(False)
+                wert = False
                 Return False
             End If
         End If
         If strTemp = "" Then
-            wert = CBool(False)
+            wert = False
             Return True
         Else
             Try
                 wert = CType(strTemp, Boolean)
                 Return True
             Catch
-                wert = CBool(False)
+                wert = False
                 Return True
             End Try
         End If
@@ -1755,7 +1755,7 @@ Public Class J_Verwaltung
     ''' <remarks>Die liste enthält gleichzeitig alle LeerZeichen und programmiernen Texte für folgendes anspassung.</remarks>
     Public Sub FuegeProgramminterneTexteAn(ByVal arlTexte As ArrayList, ByRef liste As ArrayList)
         Dim i As Integer
-        Dim strString, strString_zwett As String
+        Dim strString, strText As String
 
         Select Case Sprachmode
             Case enumSprachmode.Objektbezogen
@@ -1772,8 +1772,8 @@ Public Class J_Verwaltung
                 ' This marker line separates control texts from program texts, and
                 ' LeseProgramminterneTexteAus collects everything after it.
                 liste.Add("Beginn der programminternen Texte.")
-                For Each strString_zwett In arlTexte
-                    liste.Add(strString_zwett)
+                For Each strText In arlTexte
+                    liste.Add(strText)
                 Next
         End Select
 
@@ -1787,7 +1787,7 @@ Public Class J_Verwaltung
     Public Function LeseProgramminterneTexteAus(ByRef liste As ArrayList) As ArrayList
         Dim arlTextliste As New ArrayList
         Dim Element As String
-        Dim Colmecren As Boolean = False
+        Dim blnSammeln As Boolean = False
 
         Select Case Sprachmode
             Case enumSprachmode.Objektbezogen
@@ -1810,8 +1810,8 @@ Public Class J_Verwaltung
 
                     ' The marker line itself is not collected, because the flag is set after this
                     ' check. A line without a tab is returned whole.
-                    If Colmecren Then arlTextliste.Add(Mid(Element, InStr(Element, ChrW(9)) + 1))
-                    If InStr(Element, "Beginn der programminternen Texte.") Then Colmecren = True
+                    If blnSammeln Then arlTextliste.Add(Mid(Element, InStr(Element, ChrW(9)) + 1))
+                    If InStr(Element, "Beginn der programminternen Texte.") Then blnSammeln = True
 
                 Next
         End Select
