@@ -165,7 +165,7 @@ Partial Public Class J_InfoBox
 
 #End Region
 
-        Private Sub J_About_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Private Sub J_AboutBox_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
             ' This caption is replaced below once the assembly title is read. It stays only if
             ' reading the attributes fails.
@@ -210,7 +210,7 @@ Partial Public Class J_InfoBox
                 If daDescriptionAttribute.Length > 0 Then Me.lblDescription.Text = CType(daDescriptionAttribute(0), _
                     System.Reflection.AssemblyDescriptionAttribute).Description
 
-                Dim idad As Integer
+                Dim intStelle As Integer
                 Dim strTempVersion As String
                 If intVersionsstellen < 4 Then
                     Try
@@ -218,9 +218,9 @@ Partial Public Class J_InfoBox
 
                         strTempVersion = "Version : " & "#"
 
-                        For idad = 1 To intVersionsstellen
-                            strTempVersion &= strarrVersionsnummer(idad - 1).ToString
-                            If idad < intVersionsstellen Then strTempVersion &= "."
+                        For intStelle = 1 To intVersionsstellen
+                            strTempVersion &= strarrVersionsnummer(intStelle - 1)
+                            If intStelle < intVersionsstellen Then strTempVersion &= "."
                         Next
 
                         If blnVersionIsBeta Then strTempVersion &= " Beta"
@@ -276,7 +276,7 @@ Partial Public Class J_InfoBox
             ' Each entry is split at its first "#" only: the part before it is drawn as the label
             ' at the left edge and the rest at x+80. The value may contain further "#" characters.
             ' Every entry added to LBInfo must contain a "#".
-            strTextSplit = strTextZeile.Split(CStr("#").ToCharArray, 2)
+            strTextSplit = strTextZeile.Split("#".ToCharArray, 2)
 
             ' Entries without a "#" return before the background fill, so nothing is drawn for
             ' them.
