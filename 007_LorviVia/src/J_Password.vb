@@ -64,11 +64,11 @@ Public Class J_Password
     End Sub
 
 #Region " Sonstige Private Procedures "
-  Private Sub fpassword_Load(ByVal sender As System.Object, _
+  Private Sub J_Password_Load(ByVal sender As System.Object, _
                              ByVal e As System.EventArgs) _
                          Handles MyBase.Load
     Dim BreiteFenster As Integer
-    Dim breiteText As Integer
+    Dim BreiteGesamt As Integer
     Dim HoeheFenster As Integer
     Dim rechterRand As Integer
     Dim unterenRand As Integer
@@ -98,11 +98,11 @@ Public Class J_Password
     ' Die Höhe des inneren Bereiches des Fensters ermitteln
         HoeheFenster = Me.DisplayRectangle.Height
     ' Die Breitenrahmen ermitteln
-        breiteText = Me.Width ' Breite des gesamten Fensters ermitteln
-        Dim HoeheText As Integer = Me.Height ' Höhe des gesamten Fensters ermitteln
+        BreiteGesamt = Me.Width ' Breite des gesamten Fensters ermitteln
+        Dim HoeheGesamt As Integer = Me.Height ' Höhe des gesamten Fensters ermitteln
     ' Berechnung des Rahmens
-        rechterRand = (breiteText - BreiteFenster) \ 2
-        unterenRand = HoeheText - HoeheFenster - rechterRand
+        rechterRand = (BreiteGesamt - BreiteFenster) \ 2
+        unterenRand = HoeheGesamt - HoeheFenster - rechterRand
 
     ' Zentralisieren der Buttons
 
