@@ -352,9 +352,9 @@ Public Class J_Kalibrierung
                 ' given when it was added.
                 If Value < intKanalAnzahl Then   'Überzählige controls löschen
                     Do
-                        Dim UserCntrl As String = "UserKalEingang" & intKanalAnzahl.ToString
+                        Dim strKanalName As String = "UserKalEingang" & intKanalAnzahl.ToString
                         For Each ctrLoesche In GrbAnalogIn.Controls
-                            If ctrLoesche.Name = UserCntrl Then
+                            If ctrLoesche.Name = strKanalName Then
                                 ctrLoesche.Parent = Nothing
                             End If
                         Next
