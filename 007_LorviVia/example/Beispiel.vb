@@ -36,15 +36,15 @@ Public Class FrmBeispiel
     End Function
 
     Private Sub BtnSpeichern_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnSpeichern.Click
-        Setup.SpeichereEinstellungen(CType(Me, Form), Setup.Dateiname, True)
+        Setup.SpeichereEinstellungen(Me, Setup.Dateiname, True)
     End Sub
 
     Private Sub BtnLaden_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnLaden.Click
-        Setup.LadeEinstellungen(CType(Me, Form), Setup.Dateiname, True)
+        Setup.LadeEinstellungen(Me, Setup.Dateiname, True)
     End Sub
 
     Private Sub BtnInfo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnInfo.Click
-        Call New J_InfoBox().ShowDialog(CType(Me, Form))
+        Call New J_InfoBox().ShowDialog(Me)
     End Sub
 End Class
 
@@ -72,12 +72,12 @@ Public Module Programm
             End Select
         Next
         Dim eingabe = f.Werte()
-        If Not f.Setup.SpeichereEinstellungen(CType(f, Form), args(1)) Then Return 1
+        If Not f.Setup.SpeichereEinstellungen(f, args(1)) Then Return 1
         Console.WriteLine("Gespeichert in " & args(1) & ":")
         Console.WriteLine(File.ReadAllText(args(1)))
-        f.Setup.SetzeStandardWerte(CType(f, Form))
+        f.Setup.SetzeStandardWerte(f)
         Console.WriteLine("Zurückgesetzt: " & f.Werte())
-        If Not f.Setup.LadeEinstellungen(CType(f, Form), args(1)) Then Return 1
+        If Not f.Setup.LadeEinstellungen(f, args(1)) Then Return 1
         Console.WriteLine("Geladen:       " & f.Werte())
         Return If(f.Werte() = eingabe, 0, 1)
     End Function
