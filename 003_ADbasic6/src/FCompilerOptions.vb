@@ -215,7 +215,7 @@ Public Class FCompilerOptions
 
         SaveRegistryCompSettings()
     End Sub
-    Private Sub CheckBoxBoxDoNotUse_CheckedChanged(sender As Object, e As System.EventArgs) Handles CheckBoxDoNotUse.CheckedChanged
+    Private Sub CheckBoxDoNotUse_CheckedChanged(sender As Object, e As System.EventArgs) Handles CheckBoxDoNotUse.CheckedChanged
         'Das Device grau schalten
         Me.DeviceBox1.Enabled = Not DirectCast(sender, CheckBox).Checked
 

@@ -255,7 +255,7 @@ Public Class FProcessOptions
         TB.Text = ModulGlobal.HexDezNachText(Wert, Not ConvertFrom)
     End Sub
 
-    Private Sub FCompilerOptions_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested
+    Private Sub FProcessOptions_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested
         FHauptform.FensterHilfe_Aufrufen(eHtmlhelpCodes.ProcessOptions)
     End Sub
 
