@@ -2,7 +2,7 @@ Imports Microsoft.Win32
 
 Public Class FCompilerOptions
 
-    Public intAlreViaSystem As Integer = 6000
+    Public intAlreViaSystem As Integer = AlreViaTyp.ProII_Wert
     Public intProcessor As Integer = 11
     Public intSpeicher As Integer = 0
     Public shtDeviceNo As Short = &H150S
@@ -159,8 +159,8 @@ Public Class FCompilerOptions
 
             ' Setzen des AlreViaSystems (kann hier nicht angesteckt sein (Hardaware fehlt))
             Select Case intAlreViaSystem
-                Case 5000 : ComboBoxSystem.Text = "AlreVia-Gold II"
-                Case 6000 : ComboBoxSystem.Text = "AlreVia-Pro II"
+                Case AlreViaTyp.GoldII_Wert : ComboBoxSystem.Text = "AlreVia-Gold II"
+                Case AlreViaTyp.ProII_Wert : ComboBoxSystem.Text = "AlreVia-Pro II"
             End Select
 
             CheckBoxDoNotUse.Checked = blnDoNotUseDevice
@@ -205,9 +205,9 @@ Public Class FCompilerOptions
         ' Any other text leaves intAlreViaSystem unchanged.
         Select Case ComboBoxSystem.Text
             Case "AlreVia-Gold II"
-                intAlreViaSystem = 5000
+                intAlreViaSystem = AlreViaTyp.GoldII_Wert
             Case "AlreVia-Pro II"
-                intAlreViaSystem = 6000
+                intAlreViaSystem = AlreViaTyp.ProII_Wert
         End Select
 
         blnRemember = CheckBoxRemember.Checked
