@@ -384,7 +384,7 @@ Public Class classHTReservierteWorte
             ' The names are built as the prefix plus the number without padding: i = 1 gives
             ' par_1 and i = 80 gives par_80. Every generated name here and below is entered
             ' with the same second argument, 18.
-            Me.Eintragen("par_" & (i).ToString, 18)
+            Me.Eintragen("par_" & (i).ToString, AlreviaParser.ADLexerToken.Systemvariable)
             ' Select Case compares Prozessor by equality, not by mask. fpar_ names are skipped
             ' only when exactly Transputer_ohne_Float or TiCo is passed. Any other value,
             ' including a combined flag value, falls into Case Else and gets them.
@@ -393,7 +393,7 @@ Public Class classHTReservierteWorte
                 ' only the 80 par_ names.
                 Case eProzessorTyp.Transputer_ohne_Float, eProzessorTyp.TiCo
                 Case Else
-                    Me.Eintragen("fpar_" & (i).ToString, 18)
+                    Me.Eintragen("fpar_" & (i).ToString, AlreviaParser.ADLexerToken.Systemvariable)
             End Select
         Next
 
@@ -402,11 +402,11 @@ Public Class classHTReservierteWorte
         ' Transputer_ohne_Float gets 80 + 200 = 280, and other types get 80 + 80 + 200 = 360.
         If Prozessor = eProzessorTyp.TiCo Then
             For i As Integer = 1 To 16
-                Me.Eintragen("data_" & (i).ToString, 18)
+                Me.Eintragen("data_" & (i).ToString, AlreviaParser.ADLexerToken.Systemvariable)
             Next
         Else
             For i As Integer = 1 To 200
-                Me.Eintragen("data_" & (i).ToString, 18)
+                Me.Eintragen("data_" & (i).ToString, AlreviaParser.ADLexerToken.Systemvariable)
             Next
         End If
 
