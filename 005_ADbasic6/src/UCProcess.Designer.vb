@@ -21,7 +21,7 @@ Partial Class UCProcess
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.CM = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItemReset = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStrip1 = New ADbasic6.ToolStripEx()
         Me.ToolStripLabelNr = New System.Windows.Forms.ToolStripLabel()
         Me.ToolSTripRunIcon = New System.Windows.Forms.ToolStripLabel()
@@ -42,15 +42,15 @@ Partial Class UCProcess
         '
         'CM
         '
-        Me.CM.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1})
+        Me.CM.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItemReset})
         Me.CM.Name = "ContextMenuStrip1"
         Me.CM.Size = New System.Drawing.Size(103, 26)
         '
-        'ToolStripMenuItem1
+        'ToolStripMenuItemReset
         '
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(102, 22)
-        Me.ToolStripMenuItem1.Text = "Reset"
+        Me.ToolStripMenuItemReset.Name = "ToolStripMenuItemReset"
+        Me.ToolStripMenuItemReset.Size = New System.Drawing.Size(102, 22)
+        Me.ToolStripMenuItemReset.Text = "Reset"
         '
         'ToolStrip1
         '
@@ -221,7 +221,7 @@ Partial Class UCProcess
     Friend WithEvents TSLEventLost As System.Windows.Forms.ToolStripLabel
     Friend WithEvents TSLLostEventsCounter As System.Windows.Forms.ToolStripLabel
     Friend WithEvents CM As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemReset As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TSLStackTest As System.Windows.Forms.ToolStripLabel
 
 End Class

@@ -135,7 +135,7 @@ Public Class UCProcess
     Private Reset_Eventcount As Boolean = False
     Private Old_Eventcount As Integer = 0
     Private Last_Eventcount As Integer
-    Private Sub ContextMenuStrip1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub ToolStripMenuItemReset_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemReset.Click
         Reset_Eventcount = True
         ' Snapshot of the count to compare against.
         Old_Eventcount = Last_Eventcount

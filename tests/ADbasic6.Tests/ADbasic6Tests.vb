@@ -277,7 +277,7 @@ Public Class ADbasic6Tests
             F.Show()
             Dim Aktiv As New List(Of Boolean)
             For Each Anzahl In {5, -1, 5, 6}
-                If Anzahl < 0 Then Z.ToolStripMenuItem1.PerformClick() : Continue For
+                If Anzahl < 0 Then Z.ToolStripMenuItemReset.PerformClick() : Continue For
                 Z.Icons_Anzeigen(False, False, False, False, Anzahl)
                 Aktiv.Add(Z.ActriveLostEvents)
             Next
