@@ -62,9 +62,9 @@ Public Class UCProcess
         End If
     End Sub
     Public Sub Delay_Pruefen_und_Setzen()
-        Dim f As Integer
-        If IsProcessDelayValid(ProzessNr, f) Then
-            RaiseEvent SetProcessDelay(ProzessNr, f)
+        Dim Wert As Integer
+        If IsProcessDelayValid(ProzessNr, Wert) Then
+            RaiseEvent SetProcessDelay(ProzessNr, Wert)
         End If
     End Sub
     Public Function IsProcessDelayValid(ByVal ProcessNo As Integer, ByRef Wert As Integer) As Boolean
