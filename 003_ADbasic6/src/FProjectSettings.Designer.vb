@@ -22,7 +22,7 @@ Partial Class FProjectSettings
 		Me.BAbbruch = New System.Windows.Forms.Button
 		Me.BOK = New System.Windows.Forms.Button
 		Me.Panel1 = New System.Windows.Forms.Panel
-		Me.Button1 = New System.Windows.Forms.Button
+		Me.BOKSave = New System.Windows.Forms.Button
 		Me.TC = New System.Windows.Forms.TabControl
 		Me.TPGeneral = New System.Windows.Forms.TabPage
 		Me.GroupBox1 = New System.Windows.Forms.GroupBox
@@ -80,7 +80,7 @@ Partial Class FProjectSettings
 		'Panel1
 		'
 		Me.Panel1.Controls.Add(Me.BAbbruch)
-		Me.Panel1.Controls.Add(Me.Button1)
+		Me.Panel1.Controls.Add(Me.BOKSave)
 		Me.Panel1.Controls.Add(Me.BOK)
 		Me.Panel1.Dock = System.Windows.Forms.DockStyle.Bottom
 		Me.Panel1.Location = New System.Drawing.Point(0, 245)
@@ -88,16 +88,16 @@ Partial Class FProjectSettings
 		Me.Panel1.Size = New System.Drawing.Size(647, 46)
 		Me.Panel1.TabIndex = 12
 		'
-		'Button1
+		'BOKSave
 		'
-		Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-		Me.Button1.DialogResult = System.Windows.Forms.DialogResult.OK
-		Me.Button1.Location = New System.Drawing.Point(459, 11)
-		Me.Button1.Name = "Button1"
-		Me.Button1.Size = New System.Drawing.Size(95, 23)
-		Me.Button1.TabIndex = 10
-		Me.Button1.Text = "OK && &Save"
-		Me.Button1.UseVisualStyleBackColor = True
+		Me.BOKSave.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+		Me.BOKSave.DialogResult = System.Windows.Forms.DialogResult.OK
+		Me.BOKSave.Location = New System.Drawing.Point(459, 11)
+		Me.BOKSave.Name = "BOKSave"
+		Me.BOKSave.Size = New System.Drawing.Size(95, 23)
+		Me.BOKSave.TabIndex = 10
+		Me.BOKSave.Text = "OK && &Save"
+		Me.BOKSave.UseVisualStyleBackColor = True
 		'
 		'TC
 		'
@@ -366,7 +366,7 @@ Partial Class FProjectSettings
     Friend WithEvents TPPostbuild As System.Windows.Forms.TabPage
     Friend WithEvents TBPreBuild As System.Windows.Forms.TextBox
     Friend WithEvents TBPostBuild As System.Windows.Forms.TextBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents BOKSave As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents GBADsim As System.Windows.Forms.GroupBox
     Friend WithEvents CBADsimImportBlockCaptions As System.Windows.Forms.CheckBox

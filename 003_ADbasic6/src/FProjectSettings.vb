@@ -98,7 +98,7 @@ Public Class FProjectSettings
         Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub BOKSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BOKSave.Click
         Save = True
     End Sub
 #End Region

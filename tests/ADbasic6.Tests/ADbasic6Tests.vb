@@ -33,7 +33,7 @@ Public Class ADbasic6Tests
         Dim Geaendert As Integer, Ergebnis As Boolean
         AddHandler P.EinstellungenGeaendert, Sub(x) Geaendert += 1
         Using F As New FProjectSettings
-            For Each Knopf In {F.BAbbruch, F.Button1}
+            For Each Knopf In {F.BAbbruch, F.BOKSave}
                 Beantworten(Sub() Ergebnis = F.Anzeigen(P),
                             Sub(D)
                                 F.CBDeviceNo.Checked = True
@@ -41,8 +41,8 @@ Public Class ADbasic6Tests
                                 F.TBPreBuild.Text = "a" & vbCrLf & vbCrLf & " b "
                                 Knopf.PerformClick()
                             End Sub)
-                Assert.Equal(Knopf Is F.Button1, Ergebnis)
-                Assert.Equal(Knopf Is F.Button1, P.StoreDeviceNo)
+                Assert.Equal(Knopf Is F.BOKSave, Ergebnis)
+                Assert.Equal(Knopf Is F.BOKSave, P.StoreDeviceNo)
             Next
         End Using
         Assert.Equal("neu", P.Description)
