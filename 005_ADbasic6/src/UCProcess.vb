@@ -3,7 +3,7 @@ Public Class UCProcess
     Public Event StartPressed(ByVal ProcessNo As Integer)
     Public Event StopPressed(ByVal ProcessNo As Integer)
 
-    Public Function ActriveLostEvents() As Boolean
+    Public Function ActiveLostEvents() As Boolean
         ' False while a reset has greyed the icon, even if lost events are still shown.
         Return TSLEventLost.Visible And TSLEventLost.Enabled
     End Function

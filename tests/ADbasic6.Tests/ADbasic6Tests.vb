@@ -279,7 +279,7 @@ Public Class ADbasic6Tests
             For Each Anzahl In {5, -1, 5, 6}
                 If Anzahl < 0 Then Z.ToolStripMenuItemReset.PerformClick() : Continue For
                 Z.Icons_Anzeigen(False, False, False, False, Anzahl)
-                Aktiv.Add(Z.ActriveLostEvents)
+                Aktiv.Add(Z.ActiveLostEvents)
             Next
             Assert.Equal({True, False, True}, Aktiv)
         End Using
