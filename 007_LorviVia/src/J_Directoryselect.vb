@@ -289,7 +289,7 @@ Partial Public Class J_Directoryselect
         J_Objekt_SetupWurdeGeaendert = SetupWurdeGeaendert(Verwaltung)
     End Function
 
-    Private Sub TxtFilename_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPathname.TextChanged
+    Private Sub TxtPathname_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtPathname.TextChanged
         ' The box is read-only and may be narrower than the path, so the tooltip shows the full
         ' text.
         TtpTextbox.SetToolTip(TxtPathname, TxtPathname.Text)

@@ -24,7 +24,7 @@ Public Class J_Farben
 
     End Sub
 
-    Private Sub Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
+    Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
 
         Dim mydialog As System.Windows.Forms.ColorDialog
         mydialog = New System.Windows.Forms.ColorDialog
