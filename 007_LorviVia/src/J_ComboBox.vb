@@ -141,13 +141,13 @@ Imports System.ComponentModel
             If IstAuswahlWert(enuSpeichern) Then
                 Dim strWert As String = ""
                 Verwaltung.LeseWertAusInt(strWert, "-1", "Index")
-                Dim idxInteger As Integer = CInt(strWert)
+                Dim intIndex As Integer = CInt(strWert)
                 ' The list is loaded before this check, so the index is tested against the loaded
                 ' items. A stored index outside them, or the "-1" default when no key exists,
                 ' falls back to the stored text, or StandardWert if there is none. The stored
                 ' "Index" value must be integer text for CInt.
-                If idxInteger >= 0 And idxInteger < Items.Count Then
-                    SelectedIndex = idxInteger
+                If intIndex >= 0 And intIndex < Items.Count Then
+                    SelectedIndex = intIndex
                 Else
                     Verwaltung.LeseWertAusInt(Text, strStandardWert, "Text")
                 End If
@@ -171,12 +171,12 @@ Imports System.ComponentModel
                 Return True
             End If
             Dim n As Integer = 0
-            Dim Fehler As Boolean = False
-            While Not Fehler And n < Items.Count
-                Fehler = (CStr(Items(n)) <> stcListeMerker(n))
+            Dim blnUnterschied As Boolean = False
+            While Not blnUnterschied And n < Items.Count
+                blnUnterschied = (CStr(Items(n)) <> stcListeMerker(n))
                 n += 1
             End While
-            Return Fehler
+            Return blnUnterschied
         End If
     End Function
     ''' <summary>

@@ -71,23 +71,23 @@ Public Class J_Farben
 
         ' The border is drawn only around the colour area left of the button.
         temp_rect = New Rectangle(0, 0, Me.Width - Me.btnSelect.Width, Me.Height)
-        ControlPaint.DrawBorder3D(e.Graphics, temp_rect, Me.blnRand)
+        ControlPaint.DrawBorder3D(e.Graphics, temp_rect, Me.enuRand)
 
 
     End Sub
 
 #Region " unverbundene Eigenschaften "
 
-    Dim blnRand As System.Windows.Forms.Border3DStyle = Border3DStyle.Sunken
+    Dim enuRand As System.Windows.Forms.Border3DStyle = Border3DStyle.Sunken
     <CategoryAttribute("Jaeger"), _
     DescriptionAttribute("Gibt die Darstellungsform der Anzeige an."), _
     DefaultValueAttribute(GetType(System.Windows.Forms.Border3DStyle), "Sunken")> _
     Public Property FarbRand() As System.Windows.Forms.Border3DStyle
         Get
-            FarbRand = Me.blnRand
+            FarbRand = Me.enuRand
         End Get
         Set(ByVal value As System.Windows.Forms.Border3DStyle)
-            Me.blnRand = value
+            Me.enuRand = value
             Invalidate()
         End Set
     End Property
@@ -241,16 +241,16 @@ Public Class J_Farben
     Friend Shadows Sub LadeEinstellungen(ByVal Verwaltung As J_Verwaltung) Implements J_Objekt.LadeEinstellungen
 
         Dim e As New System.ComponentModel.CancelEventArgs
-        Dim x$ = ""
+        Dim strWert As String = ""
         If Speichern() Then
             RaiseEvent VorLadeKomponente(Me, Verwaltung, e)
             ' A listener can cancel. The colour then stays unchanged and NachLadeKomponente is not
             ' raised.
             If e.Cancel = False Then
                 ' The default colour's ARGB text is passed as the fallback value.
-                Verwaltung.LeseWertAusInt(x, StandardWert.ToArgb.ToString, "")
+                Verwaltung.LeseWertAusInt(strWert, StandardWert.ToArgb.ToString, "")
                 ' Int32.Parse throws if the stored text is not a whole number.
-                Farbe = System.Drawing.Color.FromArgb(Int32.Parse(x))
+                Farbe = System.Drawing.Color.FromArgb(Int32.Parse(strWert))
                 RaiseEvent NachLadeKomponente(Me, Verwaltung)
             End If
         End If
@@ -273,13 +273,13 @@ Public Class J_Farben
     Friend Shadows Function SetupWurdeGeaendert(ByVal Verwaltung As J_Verwaltung) As Boolean Implements J_Objekt.SetupWurdeGeaendert
         'Aktuelle Werte mit den Werten der Setupdatei vergleichen
 
-        Dim x As String = ""
+        Dim strWert As String = ""
 
         If Me.Speichern Then
-            Verwaltung.LeseWertAusInt(x, Me.StandardWert.ToArgb.ToString, "")
+            Verwaltung.LeseWertAusInt(strWert, Me.StandardWert.ToArgb.ToString, "")
             ' This is a text comparison against the stored value, or against the default colour's
             ' ARGB when that value is used.
-            If Me.Farbe.ToArgb.ToString <> x Then
+            If Me.Farbe.ToArgb.ToString <> strWert Then
                 Return True
             Else
             End If

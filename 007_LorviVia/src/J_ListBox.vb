@@ -221,13 +221,13 @@ Imports System.Windows.Forms
             If Items.Count <> stcListeMerker.Count Then
                 Return True
             End If
-            Dim i As Integer = 0, blnTemp As Boolean = False
+            Dim i As Integer = 0, blnUnterschied As Boolean = False
             ' Stops at the first entry that differs.
-            Do While blnTemp = False And i < Items.Count
-                blnTemp = CType(Items(i), String) <> stcListeMerker(i)
+            Do While blnUnterschied = False And i < Items.Count
+                blnUnterschied = CType(Items(i), String) <> stcListeMerker(i)
                 i = i + 1
             Loop
-            EinstellungWurdeGeaendert = blnTemp
+            EinstellungWurdeGeaendert = blnUnterschied
         End If
     End Function
     ''' <summary>

@@ -27,7 +27,7 @@ Public Class J_Multianzeige
     ''' Holds the number of visible sub-values. The setter caps it at 3. Every check uses "&gt;
     ''' 0", "&gt; 1" or "&gt; 2", so a negative count behaves like 0.
     ''' </summary>
-    Private intMultianzeige As Integer
+    Private intAnzahlUnterAnzeigen As Integer
     Private blnUbeschriftung_aktiv As Boolean
     Private strGroesse As String
     Private strEinheit As String
@@ -229,13 +229,13 @@ DefaultValue(True)> _
         DefaultValue(0)> _
     Public Property AnzahlUnterAnzeigen() As Integer
         Get
-            Return intMultianzeige
+            Return intAnzahlUnterAnzeigen
         End Get
         Set(ByVal Value As Integer)
             ' Only the upper bound is clamped. Layout and paint both follow immediately via
             ' anpassen, which invalidates the panel.
             If Value > 3 Then Value = 3
-            intMultianzeige = Value
+            intAnzahlUnterAnzeigen = Value
             anpassen()
         End Set
     End Property
@@ -429,14 +429,14 @@ DefaultValue(True)> _
         ' The separator sits at 70 % of the panel height. anpassen puts the top of the
         ' sub-value labels 3 px further down so this 3 px line stays visible.
         intHeigth_uPanel = CInt(Panel.Height * 0.7)
-        If intMultianzeige > 0 Then
+        If intAnzahlUnterAnzeigen > 0 Then
             ' Each sub-value gets an equal share of the width after 3 px per separator.
             ' Example: width 200 with 3 sub-values gives (200 - 9) / 3 = 63.67, which rounds
             ' to 64. This must match the calculation in anpassen.
-            intWidth_uPanel = CInt((Panel.Width - intMultianzeige * 3) / intMultianzeige)
+            intWidth_uPanel = CInt((Panel.Width - intAnzahlUnterAnzeigen * 3) / intAnzahlUnterAnzeigen)
 
             e.Graphics.DrawLine(newPen, 0, intHeigth_uPanel, Panel.Width, intHeigth_uPanel)
-            For i = 1 To intMultianzeige - 1
+            For i = 1 To intAnzahlUnterAnzeigen - 1
                 ' The vertical separators fall between the sub-value columns. For the 64 px
                 ' example they are at x = 64 and x = 131, running from the horizontal line to
                 ' the bottom.
@@ -465,8 +465,8 @@ DefaultValue(True)> _
 
         ' With no sub-values the width stays 0. The sub-value labels are then hidden further
         ' down, so their size does not matter.
-        If intMultianzeige > 0 Then
-            intWidth_uPanel = CInt((Panel.Width - intMultianzeige * 3) / intMultianzeige)
+        If intAnzahlUnterAnzeigen > 0 Then
+            intWidth_uPanel = CInt((Panel.Width - intAnzahlUnterAnzeigen * 3) / intAnzahlUnterAnzeigen)
         End If
         ' Example: height 100 gives 70 + 3 = 73. The sub-value labels start at 72 and are 27
         ' px high, with a font size of 27 * 0.35 = 9.45.
@@ -498,17 +498,17 @@ DefaultValue(True)> _
         Font("Arial", fontheigth, System.Drawing.FontStyle.Bold)
 
         ' Label n is shown only when the count is at least n.
-        If intMultianzeige > 0 Then
+        If intAnzahlUnterAnzeigen > 0 Then
             lblUwert1.Visible = True
         Else
             lblUwert1.Visible = False
         End If
-        If intMultianzeige > 1 Then
+        If intAnzahlUnterAnzeigen > 1 Then
             lblUwert2.Visible = True
         Else
             lblUwert2.Visible = False
         End If
-        If intMultianzeige > 2 Then
+        If intAnzahlUnterAnzeigen > 2 Then
             lblUwert3.Visible = True
         Else
             lblUwert3.Visible = False
@@ -542,17 +542,17 @@ DefaultValue(True)> _
         ' Headings follow the same count rule as the values, but only while
         ' UnterBeschriftungAktiv is set.
         If blnUbeschriftung_aktiv Then
-            If intMultianzeige > 0 Then
+            If intAnzahlUnterAnzeigen > 0 Then
                 lblUbeschriftung1.Visible = True
             Else
                 lblUbeschriftung1.Visible = False
             End If
-            If intMultianzeige > 1 Then
+            If intAnzahlUnterAnzeigen > 1 Then
                 lblUbeschriftung2.Visible = True
             Else
                 lblUbeschriftung2.Visible = False
             End If
-            If intMultianzeige > 2 Then
+            If intAnzahlUnterAnzeigen > 2 Then
                 lblUbeschriftung3.Visible = True
             Else
                 lblUbeschriftung3.Visible = False

@@ -132,14 +132,14 @@ Imports System.ComponentModel
             Dim pE As New System.ComponentModel.CancelEventArgs
             RaiseEvent VorLadeKomponente(Me, Verwaltung, pE)
             If Not pE.Cancel Then
-                Dim Temp As String
-                Temp = ""
-                ' Temp receives the stored text; StandardWert goes along as text in the same
+                Dim strWert As String
+                strWert = ""
+                ' strWert receives the stored text; StandardWert goes along as text in the same
                 ' "True"/"False" form that SpeichereEinstellungen writes.
-                Verwaltung.LeseWertAusInt(Temp, blnStandardWert.ToString, "")
+                Verwaltung.LeseWertAusInt(strWert, blnStandardWert.ToString, "")
                 ' CBool turns the "True"/"False" text written by SpeichereEinstellungen back into
                 ' a Boolean.
-                Checked = CBool(Temp)
+                Checked = CBool(strWert)
                 ' NachLadeKomponente is raised only when the load was not canceled.
                 RaiseEvent NachLadeKomponente(Me, Verwaltung)
             End If
@@ -158,12 +158,12 @@ Imports System.ComponentModel
     '-----------------------------------------------------------------------------------
     Friend Function SetupWurdeGeaendert(ByVal Verwaltung As J_Verwaltung) As Boolean Implements J_Objekt.SetupWurdeGeaendert
         If blnSpeichern Then
-            Dim Temp As String
-            Temp = ""
-            Verwaltung.LeseWertAusInt(Temp, blnStandardWert.ToString, "")
+            Dim strWert As String
+            strWert = ""
+            Verwaltung.LeseWertAusInt(strWert, blnStandardWert.ToString, "")
             ' Compares against the stored text without changing Checked. Returns False when
             ' Speichern is off.
-            SetupWurdeGeaendert = CBool(IIf(Checked = CBool(Temp), False, True))
+            SetupWurdeGeaendert = CBool(IIf(Checked = CBool(strWert), False, True))
         Else
         End If
     End Function

@@ -88,12 +88,12 @@ Public Class J_TextBox
                     ' Each line after the first still begins with the Lf from CrLf, and
                     ' Substring(1) drops it. Example: "ab" & vbCrLf & "cd" splits to "ab" and
                     ' Lf+"cd", stored as Text0 = "ab" and Text1 = "cd".
-                    Dim Text() As String = Me.Text.Split(ControlChars.Cr)
-                    Text(0) = "a" & Text(0)
+                    Dim strZeilen() As String = Me.Text.Split(ControlChars.Cr)
+                    strZeilen(0) = "a" & strZeilen(0)
                     Dim l As Integer
-                    For l = 0 To Text.Length - 1
+                    For l = 0 To strZeilen.Length - 1
 
-                        Verwaltung.FuegeWertAnInt(Text(l).Substring(1), "Text" & CStr(l))
+                        Verwaltung.FuegeWertAnInt(strZeilen(l).Substring(1), "Text" & CStr(l))
                     Next
                 Else
                     Verwaltung.FuegeWertAnInt(Me.Text, "")
