@@ -441,7 +441,7 @@ Public Class J_MultiStateTreeView
                 For i = 0 To arrPfadTemp.Count - 1
                     If arrPfadTemp(i).ToString <> arrPathMerker(i).ToString Then
                         EinstellungWurdeGeaendert = True
-                        GoTo DieFunktionSpringt
+                        GoTo Ende
                     End If
                 Next
                 arrPfadTemp.Clear()
@@ -452,7 +452,7 @@ Public Class J_MultiStateTreeView
                     For i = 0 To arrPfadTemp.Count - 1
                         If arrPfadTemp(i).ToString <> arrPathCheckedMerker(i).ToString Then
                             EinstellungWurdeGeaendert = True
-                            GoTo DieFunktionSpringt
+                            GoTo Ende
                         End If
                     Next
                     arrPfadTemp.Clear()
@@ -463,7 +463,7 @@ Public Class J_MultiStateTreeView
                         For i = 0 To arrPfadTemp.Count - 1
                             If arrPfadTemp(i).ToString <> arrExpandedMerker(i).ToString Then
                                 EinstellungWurdeGeaendert = True
-                                GoTo DieFunktionSpringt
+                                GoTo Ende
                             End If
                         Next
                     End If
@@ -472,7 +472,7 @@ Public Class J_MultiStateTreeView
         End If
 ' Reached by GoTo after the result was set to True, or by falling through, which leaves the
 ' implicit result False.
-DieFunktionSpringt:
+Ende:
     End Function
 
     Private Function J_Objekt_EinstellungWurdeGeaendert() As Boolean Implements J_Objekt.EinstellungWurdeGeaendert
@@ -505,7 +505,7 @@ DieFunktionSpringt:
                         For j = 0 To tempPathSplitArray.Length - 1
                             If Me.NodeOfPath(tempPathSplitString) Is Nothing Then
                                 SetupWurdeGeaendert = True
-                                GoTo WasHierMachenNoetig2
+                                GoTo Ende
                             End If
                             If j < tempPathSplitArray.Length - 1 Then tempPathSplitString += "\" & tempPathSplitArray(j + 1)
 
@@ -523,7 +523,7 @@ DieFunktionSpringt:
                 If Rets Then
                     If Not (Me.NodeOfPath(tempPath) Is Nothing) AndAlso Not (Me.NodeOfPath(tempPath).Checked) Then
                         SetupWurdeGeaendert = True
-                        GoTo WasHierMachenNoetig2
+                        GoTo Ende
                     End If
                 End If
                 Rets = Verwaltung.LeseWertAusInt(tempPath, "", "CheckedPath" + i.ToString)
@@ -538,7 +538,7 @@ DieFunktionSpringt:
                 If Rets Then
                     If Not (Me.NodeOfPath(tempPath) Is Nothing) AndAlso Not (Me.NodeOfPath(tempPath).IsExpanded) Then
                         SetupWurdeGeaendert = True
-                        GoTo WasHierMachenNoetig2
+                        GoTo Ende
                     End If
                 End If
 
@@ -548,7 +548,7 @@ DieFunktionSpringt:
 
         End If
 
-WasHierMachenNoetig2:
+Ende:
     End Function
     Private Function J_Objekt_SetupWurdeGeaendert(ByVal Verwaltung As J_Verwaltung) As Boolean Implements J_Objekt.SetupWurdeGeaendert
         Return SetupWurdeGeaendert(Verwaltung)

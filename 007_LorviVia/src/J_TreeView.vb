@@ -340,7 +340,7 @@ Public Class J_TreeView
         Dim e As New System.ComponentModel.CancelEventArgs
 
         If blnSpeichern Then
-            Dim blnIch As Boolean
+            Dim blnVorhanden As Boolean
 
             '-----------------------------
             RaiseEvent VorLadeKomponente(Me, Verwaltung, e)
@@ -350,16 +350,16 @@ Public Class J_TreeView
                 If blnBaumstruktur Then
                     ' Path0 is read before clearing. With Baumstruktur on and no Path0 stored, the
                     ' tree ends up empty.
-                    blnIch = Verwaltung.LeseWertAusInt(strPath, "", "Path" & intI.ToString)
+                    blnVorhanden = Verwaltung.LeseWertAusInt(strPath, "", "Path" & intI.ToString)
                     ' Vorhandene Einträge entfernen aber Checkboxen beibehalten!!!
                     Dim Cbmerker As Boolean = Me.CheckBoxes
                     Me.Nodes.Clear()
                     Me.CheckBoxes = Cbmerker
 
-                    While blnIch
+                    While blnVorhanden
                         intI += 1
 
-                        If blnIch Then
+                        If blnVorhanden Then
                             If intI = 1 Then
                                 Dim aNode As TreeNode
                                 ' Name is set equal to the text so that Nodes.Find can locate the
@@ -389,7 +389,7 @@ Public Class J_TreeView
                                 End If
                             Next
                         End If
-                        blnIch = Verwaltung.LeseWertAusInt(strPath, "", "Path" & intI.ToString)
+                        blnVorhanden = Verwaltung.LeseWertAusInt(strPath, "", "Path" & intI.ToString)
                     End While
                     ' Reset needed. The CheckedPath read reuses intI and must start at
                     ' CheckedPath0.
@@ -401,15 +401,15 @@ Public Class J_TreeView
                 clearAllCheckboxes(Me)
 
                 ' Einträge überschreiben
-                blnIch = Verwaltung.LeseWertAusInt(strPath, "", "CheckedPath" & intI.ToString)
-                While blnIch
+                blnVorhanden = Verwaltung.LeseWertAusInt(strPath, "", "CheckedPath" & intI.ToString)
+                While blnVorhanden
                     intI += 1
-                    If blnIch Then
+                    If blnVorhanden Then
                         If Not NodeOfPath(strPath) Is Nothing Then
                             NodeOfPath(strPath).Checked = True
                         End If
                     End If
-                    blnIch = Verwaltung.LeseWertAusInt(strPath, "", "CheckedPath" & intI.ToString)
+                    blnVorhanden = Verwaltung.LeseWertAusInt(strPath, "", "CheckedPath" & intI.ToString)
                 End While
 
                 ' Vorhandene ExpandedPathes einlesen
@@ -418,15 +418,15 @@ Public Class J_TreeView
                 ' reads.
                 intI = 0
                 strPath = ""
-                blnIch = Verwaltung.LeseWertAusInt(strPath, "", "ExpandedPath" & intI.ToString)
-                While blnIch
+                blnVorhanden = Verwaltung.LeseWertAusInt(strPath, "", "ExpandedPath" & intI.ToString)
+                While blnVorhanden
                     intI += 1
-                    If blnIch Then
+                    If blnVorhanden Then
                         If Not NodeOfPath(strPath) Is Nothing Then
                             NodeOfPath(strPath).Expand()
                         End If
                     End If
-                    blnIch = Verwaltung.LeseWertAusInt(strPath, "", "ExpandedPath" & intI.ToString)
+                    blnVorhanden = Verwaltung.LeseWertAusInt(strPath, "", "ExpandedPath" & intI.ToString)
                 End While
 
                 ' Raised only when loading was not cancelled.
@@ -437,18 +437,18 @@ Public Class J_TreeView
             ' Aktuellen Knoten selektieren:
             If blnAuswahlMerker AndAlso Not e.Cancel Then
                 ' Selection is restored only when VorLadeKomponente did not cancel the load.
-                Dim gefunden As String = ""
-                blnIch = Verwaltung.LeseWertAusInt(gefunden, "", "Auswahl")
+                Dim strAuswahl As String = ""
+                blnVorhanden = Verwaltung.LeseWertAusInt(strAuswahl, "", "Auswahl")
                 Dim string_array As String()
-                string_array = gefunden.Split(New Char() {"\"c})
+                string_array = strAuswahl.Split(New Char() {"\"c})
                 For Each strPath As String In string_array
-                    gefunden = strPath
+                    strAuswahl = strPath
                     ' Find matches node names, not FullPath, at any depth. The last segment that
                     ' is found wins. For "A\B\C", the selection ends on the first node named C
                     ' anywhere in the tree, unless the node at the saved path exists (below). An
                     ' empty segment, e.g. no Auswahl key, is not searched.
-                    If gefunden <> "" AndAlso Nodes.Find(gefunden, True).Length > 0 Then
-                        SelectedNode = Nodes.Find(gefunden, True)(0)
+                    If strAuswahl <> "" AndAlso Nodes.Find(strAuswahl, True).Length > 0 Then
+                        SelectedNode = Nodes.Find(strAuswahl, True)(0)
                     End If
                 Next
                 If Not NodeOfPath(String.Join("\", string_array)) Is Nothing Then SelectedNode = NodeOfPath(String.Join("\", string_array))
@@ -529,15 +529,15 @@ ENDE:
     ''' Otherwise the function returns False.
     ''' </summary>
     Friend Function SetupWurdeGeaendert(ByVal Verwaltung As LorviVia.J_Verwaltung) As Boolean Implements J_Objekt.SetupWurdeGeaendert
-        Dim Wert As String = "", blnIch As Boolean
+        Dim Wert As String = "", blnVorhanden As Boolean
         Dim intI As Integer = 0, intI2 As Integer = 0
         If blnSpeichern Then
             ' Baumstruktur auf Aenderung prüfen
             If blnBaumstruktur Then
-                blnIch = Verwaltung.LeseWertAusInt(Wert, "", "Path" & intI.ToString)
-                Do While blnIch
+                blnVorhanden = Verwaltung.LeseWertAusInt(Wert, "", "Path" & intI.ToString)
+                Do While blnVorhanden
                     intI += 1
-                    If blnIch Then
+                    If blnVorhanden Then
                         Dim arrSplit As String()
                         Dim strComparePath As String = ""
                         Dim aNo As TreeNode
@@ -554,34 +554,34 @@ ENDE:
                             End If
                         Next
                     End If
-                    blnIch = Verwaltung.LeseWertAusInt(Wert, "", "Path" & intI.ToString)
+                    blnVorhanden = Verwaltung.LeseWertAusInt(Wert, "", "Path" & intI.ToString)
                 Loop
                 intI = 0
             End If
 
             ' Checked Fulnodes auf Aenderung prüfen
             intI = 0
-            blnIch = Verwaltung.LeseWertAusInt(Wert, "", "CheckedPath" & intI.ToString)
-            Do While blnIch
+            blnVorhanden = Verwaltung.LeseWertAusInt(Wert, "", "CheckedPath" & intI.ToString)
+            Do While blnVorhanden
                 intI += 1
-                If blnIch Then
+                If blnVorhanden Then
                     If Not NodeOfPath(Wert) Is Nothing AndAlso NodeOfPath(Wert).Checked = False Then
                         Return True
                     End If
                 End If
-                blnIch = Verwaltung.LeseWertAusInt(Wert, "", "CheckedPath" & intI.ToString)
+                blnVorhanden = Verwaltung.LeseWertAusInt(Wert, "", "CheckedPath" & intI.ToString)
             Loop
             ' Expanded  Fulnodes auf Aenderung prüfen
             intI = 0
-            blnIch = Verwaltung.LeseWertAusInt(Wert, "", "ExpandedPath" & intI.ToString)
-            Do While blnIch
+            blnVorhanden = Verwaltung.LeseWertAusInt(Wert, "", "ExpandedPath" & intI.ToString)
+            Do While blnVorhanden
                 intI += 1
-                If blnIch Then
+                If blnVorhanden Then
                     If Not NodeOfPath(Wert) Is Nothing AndAlso NodeOfPath(Wert).IsExpanded = False Then
                         Return True
                     End If
                 End If
-                blnIch = Verwaltung.LeseWertAusInt(Wert, "", "ExpandedPath" & intI.ToString)
+                blnVorhanden = Verwaltung.LeseWertAusInt(Wert, "", "ExpandedPath" & intI.ToString)
             Loop
         End If
     End Function
