@@ -205,7 +205,7 @@ Public Class J_CheckedListBox
                 ' no Item0 the list stays empty.
                 Do While Verwaltung.LeseWertAusInt(strItem, "", "Item" & iCounter.ToString)
                     MyBase.Items.Add(strItem)
-                    iCounter += +1
+                    iCounter += 1
                 Loop
             End If
             If IstAuswahlWert(enuSpeichern) Then
@@ -300,13 +300,13 @@ Public Class J_CheckedListBox
     End Function
 
     Private Function IstAuswahlWert(ByVal enuProperty As J_CheckedListBox.Auswahl) As Boolean
-        Return CBool(enuProperty = J_CheckedListBox.Auswahl.Wert Or _
-                     enuProperty = J_CheckedListBox.Auswahl.WertUndListe)
+        Return enuProperty = J_CheckedListBox.Auswahl.Wert Or _
+                     enuProperty = J_CheckedListBox.Auswahl.WertUndListe
     End Function
 
     Private Function IstAuswahlListe(ByVal enuProperty As J_CheckedListBox.Auswahl) As Boolean
-        Return CBool(enuProperty = J_CheckedListBox.Auswahl.Liste Or _
-                     enuProperty = J_CheckedListBox.Auswahl.WertUndListe)
+        Return enuProperty = J_CheckedListBox.Auswahl.Liste Or _
+                     enuProperty = J_CheckedListBox.Auswahl.WertUndListe
     End Function
 
     Private Sub ClearChecked()

@@ -128,7 +128,7 @@ Imports System.Windows.Forms
                 Dim intTempJ As Integer = 0
                 For Each li As ListViewItem In Items
                     ' Item texts are stored under Item plus a running number, starting with Item0.
-                    Verwaltung.FuegeWertAnInt((li.Text), "Item" & intTempI.ToString)
+                    Verwaltung.FuegeWertAnInt(li.Text, "Item" & intTempI.ToString)
                     intTempI = intTempI + 1
                     For Each lsi As ListViewItem.ListViewSubItem In li.SubItems
                         Verwaltung.FuegeWertAnInt(lsi.Text, "Item" & intTempI.ToString & "Subitem" & intTempJ.ToString)

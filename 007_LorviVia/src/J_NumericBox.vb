@@ -550,7 +550,7 @@ Public Class J_NumericBox
                         ' Formatting and parsing again passes the typed value through the display
                         ' format, as on the DoubleWert path. In hex mode the Dec2Hex text is
                         ' written back instead.
-                        If DoubleParser(CType(dblAktWert.ToString(intstrFormat), String), dblAktWert, intstrHexPraefix, intstrHexSuffix, blnHexDarstellung) = True Then
+                        If DoubleParser(dblAktWert.ToString(intstrFormat), dblAktWert, intstrHexPraefix, intstrHexSuffix, blnHexDarstellung) = True Then
                             RaiseEvent AnwenderFehleingabe(Me)
                         End If
                     End If
