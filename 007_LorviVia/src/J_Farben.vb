@@ -65,13 +65,10 @@ Public Class J_Farben
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
 
-        Dim temp_rect As System.Drawing.Rectangle
-
         MyBase.OnPaint(e)
 
         ' The border is drawn only around the colour area left of the button.
-        temp_rect = New Rectangle(0, 0, Me.Width - Me.btnSelect.Width, Me.Height)
-        ControlPaint.DrawBorder3D(e.Graphics, temp_rect, Me.enuRand)
+        ControlPaint.DrawBorder3D(e.Graphics, New Rectangle(0, 0, Me.Width - Me.btnSelect.Width, Me.Height), Me.enuRand)
 
 
     End Sub

@@ -321,9 +321,7 @@ Public Class J_NumericBox
                 ' The format is first tried on the current value. If formatting or parsing throws,
                 ' a message appears and both format fields keep their old values.
                 Try
-                    Dim s As String
-                    s = dblAktWert.ToString(Wert)
-                    DoubleParser(s, dblTemp, "", "", False)
+                    DoubleParser(dblAktWert.ToString(Wert), dblTemp, "", "", False)
                     strFormat = Wert
                     intstrFormat = Wert '######
                     darstellenZahl(enmupdateAusloeser.Format)

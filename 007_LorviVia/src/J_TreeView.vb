@@ -203,8 +203,7 @@ Public Class J_TreeView
                     ' The first stored path is a root, so it is added whole. The segment loop then
                     ' finds it and adds nothing.
                     If intI = 1 Then
-                        Dim aNode As TreeNode
-                        aNode = Me.Nodes.Add(strPath)
+                        Me.Nodes.Add(strPath)
                     End If
                     Dim arrSplit As String()
                     Dim strComparePath As String = ""
@@ -361,10 +360,9 @@ Public Class J_TreeView
 
                         If blnVorhanden Then
                             If intI = 1 Then
-                                Dim aNode As TreeNode
                                 ' Name is set equal to the text so that Nodes.Find can locate the
                                 ' node when the selection is restored below.
-                                aNode = Me.Nodes.Add(strPath, strPath)
+                                Me.Nodes.Add(strPath, strPath)
                             End If
                             Dim arrSplit As String()
                             Dim strComparePath As String = ""
@@ -540,10 +538,8 @@ ENDE:
                     If blnVorhanden Then
                         Dim arrSplit As String()
                         Dim strComparePath As String = ""
-                        Dim aNo As TreeNode
                         arrSplit = Split(Wert, "\")
                         strComparePath = arrSplit(0)
-                        aNo = Nothing
                         For intI2 = 0 To arrSplit.Length - 1
                             If NodeOfPath(strComparePath) Is Nothing Then
                                 ' Any missing prefix of a stored path means the structure changed.
