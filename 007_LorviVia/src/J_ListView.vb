@@ -124,15 +124,15 @@ Imports System.Windows.Forms
             ' A handler of VorSpeichereKomponente can set Cancel to skip writing.
             If e.Cancel = False Then
 
-                Dim intTempI As Integer = 0
-                Dim intTempJ As Integer = 0
+                Dim intItemNr As Integer = 0
+                Dim intSubitemNr As Integer = 0
                 For Each li As ListViewItem In Items
                     ' Item texts are stored under Item plus a running number, starting with Item0.
-                    Verwaltung.FuegeWertAnInt(li.Text, "Item" & intTempI.ToString)
-                    intTempI = intTempI + 1
+                    Verwaltung.FuegeWertAnInt(li.Text, "Item" & intItemNr.ToString)
+                    intItemNr = intItemNr + 1
                     For Each lsi As ListViewItem.ListViewSubItem In li.SubItems
-                        Verwaltung.FuegeWertAnInt(lsi.Text, "Item" & intTempI.ToString & "Subitem" & intTempJ.ToString)
-                        intTempJ = intTempJ + 1
+                        Verwaltung.FuegeWertAnInt(lsi.Text, "Item" & intItemNr.ToString & "Subitem" & intSubitemNr.ToString)
+                        intSubitemNr = intSubitemNr + 1
                     Next
 
                 Next
@@ -147,26 +147,26 @@ Imports System.Windows.Forms
             RaiseEvent VorLadeKomponente(Me, Verwaltung, e)
             ' A handler of VorLadeKomponente can set Cancel to skip loading.
             If e.Cancel = False Then
-                Dim intTempI As Integer = 0
-                Dim intTempJ As Integer = 0
-                Dim strSchluessel As String = ""
+                Dim intItemNr As Integer = 0
+                Dim intSubitemNr As Integer = 0
+                Dim strItemText As String = ""
                 Dim strWert As String = ""
                 Items.Clear()
                 ' Reading starts at Item0, and loading stops at the first missing Item key.
-                Dim blnWert As Boolean = Verwaltung.LeseWertAusInt(strSchluessel, "", "Item" & intTempI.ToString)
-                Do While blnWert
+                Dim blnItemVorhanden As Boolean = Verwaltung.LeseWertAusInt(strItemText, "", "Item" & intItemNr.ToString)
+                Do While blnItemVorhanden
                     Dim li As New ListViewItem
-                    li.Text = strSchluessel
-                    intTempI = intTempI + 1
-                    blnWert = Verwaltung.LeseWertAusInt(strSchluessel, "", "Item" & intTempI.ToString)
-                    intTempJ = intTempJ + 1
-                    Dim blnWert2 As Boolean = Verwaltung.LeseWertAusInt(strWert, "", "Item" & intTempI.ToString & "Subitem" & intTempJ.ToString)
-                    Do While blnWert2
+                    li.Text = strItemText
+                    intItemNr = intItemNr + 1
+                    blnItemVorhanden = Verwaltung.LeseWertAusInt(strItemText, "", "Item" & intItemNr.ToString)
+                    intSubitemNr = intSubitemNr + 1
+                    Dim blnSubitemVorhanden As Boolean = Verwaltung.LeseWertAusInt(strWert, "", "Item" & intItemNr.ToString & "Subitem" & intSubitemNr.ToString)
+                    Do While blnSubitemVorhanden
                         Dim lsi As New ListViewItem.ListViewSubItem
                         lsi.Text = strWert
                         li.SubItems.Add(lsi)
-                        intTempJ = intTempJ + 1
-                        blnWert2 = Verwaltung.LeseWertAusInt(strWert, "", "Item" & intTempI.ToString & "Subitem" & intTempJ.ToString)
+                        intSubitemNr = intSubitemNr + 1
+                        blnSubitemVorhanden = Verwaltung.LeseWertAusInt(strWert, "", "Item" & intItemNr.ToString & "Subitem" & intSubitemNr.ToString)
                     Loop
                     Items.Add(li)
                 Loop
@@ -198,21 +198,21 @@ Imports System.Windows.Forms
     ''' </summary>
     Friend Function SetupWurdeGeaendert(ByVal Verwaltung As LorviVia.J_Verwaltung) As Boolean Implements J_Objekt.SetupWurdeGeaendert
         If blnSpeichern Then
-            Dim intTempI As Integer = 0, intTempJ As Integer = 0, intSub As Integer
+            Dim intItemNr As Integer = 0, intSubitemNr As Integer = 0, intSub As Integer
             Dim strWert As String = ""
-            Do While Verwaltung.LeseWertAusInt(strWert, "", "Item" & intTempI.ToString)
-                If intTempI >= Items.Count OrElse strWert <> Items(intTempI).Text Then Return True
-                intTempI = intTempI + 1
-                intTempJ = intTempJ + 1
+            Do While Verwaltung.LeseWertAusInt(strWert, "", "Item" & intItemNr.ToString)
+                If intItemNr >= Items.Count OrElse strWert <> Items(intItemNr).Text Then Return True
+                intItemNr = intItemNr + 1
+                intSubitemNr = intSubitemNr + 1
                 intSub = 1
-                Do While Verwaltung.LeseWertAusInt(strWert, "", "Item" & intTempI.ToString & "Subitem" & intTempJ.ToString)
-                    If intSub >= Items(intTempI - 1).SubItems.Count OrElse strWert <> Items(intTempI - 1).SubItems(intSub).Text Then Return True
+                Do While Verwaltung.LeseWertAusInt(strWert, "", "Item" & intItemNr.ToString & "Subitem" & intSubitemNr.ToString)
+                    If intSub >= Items(intItemNr - 1).SubItems.Count OrElse strWert <> Items(intItemNr - 1).SubItems(intSub).Text Then Return True
                     intSub = intSub + 1
-                    intTempJ = intTempJ + 1
+                    intSubitemNr = intSubitemNr + 1
                 Loop
-                If intSub <> Items(intTempI - 1).SubItems.Count Then Return True
+                If intSub <> Items(intItemNr - 1).SubItems.Count Then Return True
             Loop
-            If Items.Count <> intTempI Then Return True
+            If Items.Count <> intItemNr Then Return True
         End If
 
     End Function
