@@ -163,13 +163,13 @@ Namespace Driver
     Public Shared ReadOnly Property ConfiguredDevices() As Collection(Of Integer)
       Get
         Dim result As New List(Of Integer)
-        Dim deviceno As Integer
+        Dim deviceCount As Integer
         ' First call passes Nothing to get only the count. The second call fills an array of that
         ' size. With a count of 0, the array is empty and an empty collection is returned.
-        Driver.NativeMethods.GetKnownDeviceno(Nothing, deviceno)
+        Driver.NativeMethods.GetKnownDeviceno(Nothing, deviceCount)
 
-        Dim deviceNumbers(deviceno - 1) As Short
-        Driver.NativeMethods.GetKnownDeviceno(deviceNumbers, deviceno)
+        Dim deviceNumbers(deviceCount - 1) As Short
+        Driver.NativeMethods.GetKnownDeviceno(deviceNumbers, deviceCount)
 
         For Each i As Short In deviceNumbers
           result.Add(i)
@@ -309,11 +309,11 @@ Namespace Driver
   Public ReadOnly Property ProcessorType() As ProcessorType
       Get
         Dim retProcessorType As Integer
-        Dim retProcessorVersion As Integer
+        Dim errorCode As Integer
         ' The out value is treated as an error code: any nonzero value throws before the type is
         ' mapped.
-        retProcessorType = _NativeMethods.GetProcessorType(retProcessorVersion)
-        If retProcessorVersion <> 0 Then Throw New AlreViaSystemException(retProcessorVersion)
+        retProcessorType = _NativeMethods.GetProcessorType(errorCode)
+        If errorCode <> 0 Then Throw New AlreViaSystemException(errorCode)
 
         ' A raw code with no mapping throws rather than falling back to a default type.
         Select Case retProcessorType
@@ -370,8 +370,8 @@ Then
 
     ' Opening and closing the file makes a missing or unreadable file fail here with a .NET IO
     ' exception before anything is sent to the device.
-    Dim fs2 As FileStream = File.Open(fileName, FileMode.Open, FileAccess.Read)
-    fs2.Close()
+    Dim bootFile As FileStream = File.Open(fileName, FileMode.Open, FileAccess.Read)
+    bootFile.Close()
 
 
       Dim retValue As Integer
@@ -633,7 +633,7 @@ Then
     <EditorBrowsableAttribute(EditorBrowsableState.Never)> _
     <Browsable(False)> _
     Public Sub Peek(ByVal address As Integer, ByVal count As Integer, ByVal pcArray() As Integer, ByVal pcArrayIndex As Integer)
-      Dim retValue As Integer
+      Dim errorCode As Integer
 
       ' Bounds of pcArray are checked against pcArrayIndex and count before the native call. A
       ' Nothing pcArray fails on .Length first. Address 0 is accepted.
@@ -641,8 +641,8 @@ Then
       If err IsNot Nothing Then Throw err
       If address < 0 Then Throw New ArgumentOutOfRangeException("address", "address must not be negative.")
 
-      _NativeMethods.GetMemoryDSP(address, count, pcArray, pcArrayIndex, retValue)
-      If retValue <> 0 Then Throw New AlreViaSystemException(retValue)
+      _NativeMethods.GetMemoryDSP(address, count, pcArray, pcArrayIndex, errorCode)
+      If errorCode <> 0 Then Throw New AlreViaSystemException(errorCode)
 
     End Sub
 
@@ -666,13 +666,13 @@ Then
     <EditorBrowsableAttribute(EditorBrowsableState.Never)> _
     <Browsable(False)> _
     Public Function PeekPar(ByVal index As Integer) As Integer
-      Dim retValue As Integer
+      Dim errorCode As Integer
       Dim returnValue As Integer
 
       ' The index is not range-checked here. Only the native error code decides whether this
       ' throws.
-      returnValue = _NativeMethods.GetPar(index, retValue)
-      If retValue <> 0 Then Throw New AlreViaSystemException(retValue)
+      returnValue = _NativeMethods.GetPar(index, errorCode)
+      If errorCode <> 0 Then Throw New AlreViaSystemException(errorCode)
 
       Return returnValue
 
@@ -685,11 +685,11 @@ Then
     <EditorBrowsableAttribute(EditorBrowsableState.Never)> _
     <Browsable(False)> _
     Public Sub PokePar(ByVal index As Integer, ByVal value As Integer)
-      Dim retValue As Integer
+      Dim errorCode As Integer
 
       ' NativeMethods returns the same instance as _NativeMethods.
-      NativeMethods.SetPar(index, value, retValue)
-      If retValue <> 0 Then Throw New AlreViaSystemException(retValue)
+      NativeMethods.SetPar(index, value, errorCode)
+      If errorCode <> 0 Then Throw New AlreViaSystemException(errorCode)
 
     End Sub
 
