@@ -112,7 +112,7 @@ Public Module Tools
     Friend Function CheckProcessNumber(ByVal processNumber As Integer) As Exception
         If _UseExtendedValues Then
             ' Extended mode accepts every number from 1 to 16.
-            If (processNumber < 1 Or processNumber > 16) Then
+            If (processNumber < 1 Or processNumber > Process.MaxIndex) Then
                 Return New ArgumentOutOfRangeException("processNumber", String.Format(CultureInfo.CurrentCulture, "Index must be between 1 and {0}.", Process.MaxIndex))
             End If
         Else
@@ -176,16 +176,16 @@ Public Module Tools
     ''' Non-string values are returned through ToString.
     ''' </summary>
     Private Function TryGetRegistryValue(ByVal Path As String, ByVal name As String) As String
-        Dim tk As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Path)
-        If tk Is Nothing Then
+        Dim key As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Path)
+        If key Is Nothing Then
             Return Nothing
         End If
-        Dim result As Object = tk.GetValue(name)
+        Dim result As Object = key.GetValue(name)
         If result Is Nothing Then
-            tk.Close()
+            key.Close()
             Return Nothing
         End If
-        tk.Close()
+        key.Close()
         Return result.ToString
     End Function
     Friend Function GetRegistryValue(ByVal Path As String, ByVal name As String) As String
