@@ -22,8 +22,7 @@ Public Class TimeSpan
             ' "/" divides as Double and CLng rounds to whole 100 ns ticks. For example, 3 timer
             ' ticks at 40,000,000 per second give 0.75, stored as 1 tick (100 ns). A zero
             ' ticks-per-second value yields infinity, and CLng then throws OverflowException.
-            Dim pd As New System.TimeSpan(CLng(10000000L * _TimerTicks / _TimerTicksPerSecond))
-            Return pd
+            Return New System.TimeSpan(CLng(System.TimeSpan.TicksPerSecond * _TimerTicks / _TimerTicksPerSecond))
         End Get
     End Property
     ''' <summary>
