@@ -69,7 +69,7 @@ Namespace Driver
     ''' <summary>
     ''' Unique identifier representing the location of the AlreVia-Information in the registry.
     ''' </summary>
-    Private Const RegistryPath As String = ("Software\" & ("Pelrolin Meßtechnik GmbH" & ("\" & ("AlreVia" & "\" & "Directory"))))
+    Private Const RegistryPath As String = "Software\Pelrolin Meßtechnik GmbH\AlreVia\Directory"
 
     Private _Disposed As Boolean = False
 
