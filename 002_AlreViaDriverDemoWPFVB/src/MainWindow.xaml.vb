@@ -55,7 +55,7 @@ Public Class MainWindow
             ' The device number is read at click time, so each boot targets the device selected in
             ' the box at that moment.
             AlreViaSystem1.DeviceNumber = DeviceComboBox1.DeviceNumber
-            AlreViaSystem1.Boot(CType(6, ProcessorType))
+            AlreViaSystem1.Boot(ProcessorType.T11)
 
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)
@@ -69,7 +69,7 @@ Public Class MainWindow
         Dim AlreViaTest As New AlreVia.Driver.AlreViaSystem(1)
 
         Try
-            AlreViaTest.Boot(CType(6, ProcessorType))
+            AlreViaTest.Boot(ProcessorType.T11)
 
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)
