@@ -340,13 +340,13 @@ Namespace Driver
   <Browsable(False)> _
   Public ReadOnly Property Workload() As Integer
       Get
-        Dim ret As Integer
+        Dim errorCode As Integer
         Dim retValue As Integer
 
         ' Any nonzero error code throws, so a workload value is returned only when the native call
         ' reports success.
-        retValue = _NativeMethods.GetWorkload(0, ret)
-        If ret <> 0 Then Throw New AlreViaSystemException(ret)
+        retValue = _NativeMethods.GetWorkload(0, errorCode)
+        If errorCode <> 0 Then Throw New AlreViaSystemException(errorCode)
 
         Return retValue
 
@@ -376,10 +376,10 @@ Then
 
       Dim retValue As Integer
       Const maxSize As Integer = 100000
-      Dim ret As Integer
-      retValue = _NativeMethods.Boot(fileName, maxSize, ret)
+      Dim errorCode As Integer
+      retValue = _NativeMethods.Boot(fileName, maxSize, errorCode)
       ' Only positive error codes throw. Zero and negative values let booting continue.
-      If ret > 0 Then Throw New AlreViaSystemException(ret)
+      If errorCode > 0 Then Throw New AlreViaSystemException(errorCode)
 
       ' A return value above 1000, other than 8000, is passed back as the size for a second boot
       ' of the same file.
@@ -387,9 +387,9 @@ Then
         ' Was not the correct system!
         ' Now the Correct Bootfile has been loaded
 
-        _NativeMethods.Boot(fileName, retValue, ret)
+        _NativeMethods.Boot(fileName, retValue, errorCode)
         ' The return value of this second boot is not used; only its error code is checked.
-        If ret > 0 Then Throw New AlreViaSystemException(ret)
+        If errorCode > 0 Then Throw New AlreViaSystemException(errorCode)
       End If
 
     End Sub
@@ -481,7 +481,7 @@ Then
     ''' <returns>Memory Size in Bytes</returns>
     Public Function GetFreeMemory(ByVal memoryType As MemoryTypes.Type) As Integer
 
-      Dim ret As Integer
+      Dim errorCode As Integer
       Dim retValue As Integer
 
       ' CheckEnum runs first, so an undefined enum value throws before the device is queried.
@@ -495,7 +495,7 @@ Then
           ' memory query.
           Select Case Me.ProcessorType
             Case Driver.ProcessorType.T2, Driver.ProcessorType.T4, Driver.ProcessorType.T5, Driver.ProcessorType.T8
-              retValue = _NativeMethods.GetFreeMemory(ret)
+              retValue = _NativeMethods.GetFreeMemory(errorCode)
             Case Else
               Throw New AlreViaSystemException("Invalid memory type for this Processor.")
           End Select
@@ -507,9 +507,9 @@ Then
               ' The native count is scaled to bytes by a factor that depends on processor and
               ' memory type. For example, 1000 on a T10 PM gives 6000, and 1000 on a T12 CM gives
               ' 1024000.
-              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, ret) * 6
+              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, errorCode) * 6
             Case Driver.ProcessorType.T11
-              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, ret) * 4
+              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, errorCode) * 4
             Case Else
               Throw New AlreViaSystemException("Invalid memory type for this Processor.")
           End Select
@@ -518,7 +518,7 @@ Then
 
           Select Case Me.ProcessorType
             Case Driver.ProcessorType.T11
-              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, ret) * 4
+              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, errorCode) * 4
             Case Else
               Throw New AlreViaSystemException("Invalid memory type for this Processor.")
           End Select
@@ -527,7 +527,7 @@ Then
 
           Select Case Me.ProcessorType
             Case Driver.ProcessorType.T9, Driver.ProcessorType.T10, Driver.ProcessorType.T11
-              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, ret) * 4
+              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, errorCode) * 4
             Case Else
               Throw New AlreViaSystemException("Invalid memory type for this Processor.")
           End Select
@@ -536,7 +536,7 @@ Then
 
           Select Case Me.ProcessorType
             Case Driver.ProcessorType.T12, Driver.ProcessorType.T12_1
-              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, ret) * 1024
+              retValue = _NativeMethods.GetFreeMemoryAll(memoryType, errorCode) * 1024
             Case Else
               Throw New AlreViaSystemException("Invalid memory type for this Processor.")
           End Select
@@ -544,7 +544,7 @@ Then
 
       ' The error code is checked only after the scaled value has been computed. On error that
       ' value is discarded.
-      If ret > 0 Then Throw New AlreViaSystemException(ret)
+      If errorCode > 0 Then Throw New AlreViaSystemException(errorCode)
 
       Return retValue
 
