@@ -206,10 +206,10 @@ Public Class J_frmAlreVia
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this handles VisibleChanged and the naming controls. It rebuilds the
+    ''' This handles VisibleChanged and the naming controls. It rebuilds the
     ''' preview only while the form is visible.
     ''' </summary>
-    Private Sub J_frmAlreVia_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged, J_chbOhneUnit.CheckedChanged, _
+    Private Sub J_frmAlreVia_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged, J_chbOhneUnit.CheckedChanged, _
                                                               J_TbxName.TextChanged, J_TbxName.LostFocus, _
                                                               J_trbKanalunterscheidungNummer.CheckedChanged, J_trbKanalunterscheidungName.CheckedChanged, _
                                                               J_chbMitKanalunterscheidung.CheckedChanged

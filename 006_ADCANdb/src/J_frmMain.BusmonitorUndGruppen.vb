@@ -830,7 +830,7 @@ Partial Public Class J_frmMain
 
     End Sub
 
-    Private Sub MenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAbout.Click
+    Private Sub mnuAbout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAbout.Click
 
         J_InfoBox.ShowDialog(Me)
 

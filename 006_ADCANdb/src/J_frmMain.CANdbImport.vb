@@ -543,7 +543,7 @@ Partial Public Class J_frmMain
     ''' In a Simulink system every signal copies the MessageAktiv of its message, so signals are
     ''' selected message by message.
     ''' </summary>
-    Private Sub DataGrid_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgCANdb.Click
+    Private Sub DataGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgCANdb.Click
 
         If main.frmAlreVia.jcmbAlreViaSystem.Text = "Simulink" Then
             Dim myCANdbRow As DataRow
@@ -586,7 +586,7 @@ Partial Public Class J_frmMain
 
     Private Sub mnuSetupLaden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSetupLaden.Click
         If Setup.LadeEinstellungen("", True) Then
-            ' As at start (BUBU_Load), the grid opens the level that was open when it was saved.
+            ' As at start (J_frmMain_Load), the grid opens the level that was open when it was saved.
             CanDbId = CanDbIdLabel.Text
             UnitId = J_lblUnitID.Text
             MessageId = J_lblMessageID.Text

@@ -16,7 +16,7 @@ Partial Public Class J_frmMain
     ''' Relinking only works with exactly one loaded CANdb, so Rows(0) below is always that
     ''' database.
     ''' </summary>
-    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCANdbLink.Click
+    Private Sub mnuCANdbLink_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCANdbLink.Click
         If myDataSet.Tables("CANdb").Rows.Count <> 1 Then
             MsgBox("It is not possiple to link a CANdb when more than one CANdb in included.")
             Return
@@ -93,7 +93,7 @@ Partial Public Class J_frmMain
         mnuDEC.Checked = True
     End Sub
 
-    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNew.Click
+    Private Sub mnuNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNew.Click
         If MsgBox("Do you want to delete all settings?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Dim i As Int64
             ' The loop bound is read once, so the first row is deleted once for each row that
@@ -269,7 +269,7 @@ Partial Public Class J_frmMain
         arlKommentarSet.Add("'''****************************************************************************")
     End Sub
 
-    Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangeLicense.Click
+    Private Sub mnuChangeLicense_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangeLicense.Click
         Dim frmLic As frmLicenceKey
 
         frmLic = New frmLicenceKey

@@ -93,7 +93,7 @@ Partial Public Class J_frmMain
     End Sub
 
     ''' <summary>
-    ''' Schreibt die aktuellen Ids in ihre Merker, bevor diese gespeichert werden; BUBU_Load liest
+    ''' Schreibt die aktuellen Ids in ihre Merker, bevor diese gespeichert werden; J_frmMain_Load liest
     ''' sie beim Start zurück.
     ''' </summary>
     Private Sub IdLabelsSchreiben(ByVal sender As Object, ByVal Verwaltung As LorviVia.J_Verwaltung, ByVal e As CancelEventArgs) Handles CanDbIdLabel.VorSpeichereKomponente, J_lblUnitID.VorSpeichereKomponente, J_lblMessageID.VorSpeichereKomponente

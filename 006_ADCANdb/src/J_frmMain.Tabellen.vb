@@ -5,7 +5,7 @@ Partial Public Class J_frmMain
     ''' Builds the four linked tables and the selection table, binds them to the grids, then
     ''' restores paths, number format and current ids from the setup file in the start folder.
     ''' </summary>
-    Private Sub BUBU_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub J_frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         InitializeDataGrids()
         Me.Text = "ADcandb - CANdb configurator for AlreVia-Systems         " & Me.Text & strSetupDatei
@@ -192,9 +192,9 @@ Partial Public Class J_frmMain
     End Sub
     ''' <summary>
     ''' Rebuilds all four tables from the setup values. The key names and the row counts must match
-    ''' those written by BUBU_VorSpeichere.
+    ''' those written by Setup_VorSpeichere.
     ''' </summary>
-    Private Sub BUBU_NachLade(ByVal Verwaltung As LorviVia.J_Verwaltung)
+    Private Sub Setup_NachLade(ByVal Verwaltung As LorviVia.J_Verwaltung)
         Dim CANdbNummer As Integer
         Dim Aktiv As Boolean
         Dim Konsistentcheck As Boolean
@@ -265,7 +265,7 @@ Partial Public Class J_frmMain
             Verwaltung.LeseWertAus("Message_DLC" & Satznummer.ToString, DLC, False)
             Verwaltung.LeseWertAus("Message_Id" & Satznummer.ToString, sId, False)
             ' Konsistent, ID_Length and Extendet are stored without a "Message_" prefix; the keys
-            ' must stay exactly as written in BUBU_VorSpeichere.
+            ' must stay exactly as written in Setup_VorSpeichere.
             Verwaltung.LeseWertAus("Konsistent" & Satznummer.ToString, Konsistentcheck, False)
             Verwaltung.LeseWertAus("ID_Length" & Satznummer.ToString, sidlength, False)
             Verwaltung.LeseWertAus("Extendet" & Satznummer.ToString, Extended, False)
@@ -310,9 +310,9 @@ Partial Public Class J_frmMain
     ''' <summary>
     ''' Writes each table as numbered keys plus a row count. The counter advances only for saved
     ''' rows, so the indices run from 0 to count - 1 without gaps, which is what the read loops in
-    ''' BUBU_NachLade expect.
+    ''' Setup_NachLade expect.
     ''' </summary>
-    Private Sub BUBU_VorSpeichere(ByVal Verwaltung As LorviVia.J_Verwaltung)
+    Private Sub Setup_VorSpeichere(ByVal Verwaltung As LorviVia.J_Verwaltung)
         Dim Zeile As DataRow
 
         Dim i As Integer
@@ -368,7 +368,7 @@ Partial Public Class J_frmMain
                 Verwaltung.FuegeWertAn("Signal_SignalAktiv" + i.ToString, CBool(Zeile("SignalAktiv")), False)
                 Verwaltung.FuegeWertAn("Signal_Signalname" + i.ToString, CStr(Zeile("Signalname")), False)
                 Verwaltung.FuegeWertAn("Signal_StartBit" + i.ToString, CInt(Zeile("StartBit")), False)
-                ' The key says Länge while the column is Length; BUBU_NachLade reads the same key.
+                ' The key says Länge while the column is Length; Setup_NachLade reads the same key.
                 Verwaltung.FuegeWertAn("Signal_Länge" + i.ToString, CInt(Zeile("Length")), False)
                 Verwaltung.FuegeWertAn("Signal_internFormat" + i.ToString, CBool(Zeile("internFormat")), False)
                 Verwaltung.FuegeWertAn("Signal_internTyp" + i.ToString, CInt(Zeile("internTyp")), False)

@@ -15,8 +15,8 @@ Partial Public Class J_frmMain
     Sub New()
         ' Dieser Aufruf ist für den Windows Form-Designer erforderlich.
         InitializeComponent()
-        AddHandler Setup.NachLade, AddressOf BUBU_NachLade
-        AddHandler Setup.VorSpeichere, AddressOf BUBU_VorSpeichere
+        AddHandler Setup.NachLade, AddressOf Setup_NachLade
+        AddHandler Setup.VorSpeichere, AddressOf Setup_VorSpeichere
         mnuEinstellungen.MenuItems.Add("Calculation process...", AddressOf mnuCalculationProcess_Click)
     End Sub
 
