@@ -10,8 +10,8 @@ Partial Public Class J_frmMain
 	Friend WithEvents J_lblFormatmerker As LorviVia.J_Label
     Friend WithEvents mnuEinstellungen As System.Windows.Forms.MenuItem
     Friend WithEvents mnuOnlinemodus As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTrennerDatei2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTrennerDatei3 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSetupSpeichernAls As System.Windows.Forms.MenuItem
     Friend WithEvents mnuSetupSpeichern As System.Windows.Forms.MenuItem
 	Friend WithEvents J_lblUnitID As LorviVia.J_Label
@@ -19,5 +19,5 @@ Partial Public Class J_frmMain
 	Friend WithEvents CanDbIdLabel As LorviVia.J_Label
     Friend WithEvents mnuCANdbLink As System.Windows.Forms.MenuItem
     Friend WithEvents mnuNew As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTrennerDatei1 As System.Windows.Forms.MenuItem
 End Class

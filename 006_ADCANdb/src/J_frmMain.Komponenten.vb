@@ -24,20 +24,20 @@ Partial Public Class J_frmMain
         Me.MainMenu1 = New System.Windows.Forms.MainMenu(Me.components)
         Me.mnuDatei = New System.Windows.Forms.MenuItem()
         Me.mnuNew = New System.Windows.Forms.MenuItem()
-        Me.MenuItem7 = New System.Windows.Forms.MenuItem()
+        Me.mnuTrennerDatei1 = New System.Windows.Forms.MenuItem()
         Me.mnuSetupLaden = New System.Windows.Forms.MenuItem()
         Me.mnuSetupSpeichern = New System.Windows.Forms.MenuItem()
         Me.mnuSetupSpeichernAls = New System.Windows.Forms.MenuItem()
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem()
+        Me.mnuTrennerDatei2 = New System.Windows.Forms.MenuItem()
         Me.mnuCANdbLaden = New System.Windows.Forms.MenuItem()
         Me.mnuCANdbUpdaten = New System.Windows.Forms.MenuItem()
         Me.mnuCANdbLink = New System.Windows.Forms.MenuItem()
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem()
+        Me.mnuTrennerDatei3 = New System.Windows.Forms.MenuItem()
         Me.mnuProgrammende = New System.Windows.Forms.MenuItem()
         Me.mnuAnsicht = New System.Windows.Forms.MenuItem()
         Me.mnuCANdb = New System.Windows.Forms.MenuItem()
         Me.mnuAuswahl = New System.Windows.Forms.MenuItem()
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem()
+        Me.mnuTrennerAnsicht = New System.Windows.Forms.MenuItem()
         Me.mnuDEC = New System.Windows.Forms.MenuItem()
         Me.mnuHEX = New System.Windows.Forms.MenuItem()
         Me.mnuGruppe = New System.Windows.Forms.MenuItem()
@@ -52,7 +52,7 @@ Partial Public Class J_frmMain
         Me.mnuOnlinemodus = New System.Windows.Forms.MenuItem()
         Me.mnuErstellen = New System.Windows.Forms.MenuItem()
         Me.mnuOnline = New System.Windows.Forms.MenuItem()
-        Me.MenuItem8 = New System.Windows.Forms.MenuItem()
+        Me.mnuHilfe = New System.Windows.Forms.MenuItem()
         Me.mnuHelp_F1 = New System.Windows.Forms.MenuItem()
         Me.mnuHelp_D = New System.Windows.Forms.MenuItem()
         Me.mnuAbout = New System.Windows.Forms.MenuItem()
@@ -201,12 +201,12 @@ Partial Public Class J_frmMain
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuDatei, Me.mnuAnsicht, Me.mnuGruppe, Me.mnuEinstellungen, Me.mnuErstellen, Me.mnuOnline, Me.MenuItem8})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuDatei, Me.mnuAnsicht, Me.mnuGruppe, Me.mnuEinstellungen, Me.mnuErstellen, Me.mnuOnline, Me.mnuHilfe})
         '
         'mnuDatei
         '
         Me.mnuDatei.Index = 0
-        Me.mnuDatei.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuNew, Me.MenuItem7, Me.mnuSetupLaden, Me.mnuSetupSpeichern, Me.mnuSetupSpeichernAls, Me.MenuItem3, Me.mnuCANdbLaden, Me.mnuCANdbUpdaten, Me.mnuCANdbLink, Me.MenuItem4, Me.mnuProgrammende})
+        Me.mnuDatei.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuNew, Me.mnuTrennerDatei1, Me.mnuSetupLaden, Me.mnuSetupSpeichern, Me.mnuSetupSpeichernAls, Me.mnuTrennerDatei2, Me.mnuCANdbLaden, Me.mnuCANdbUpdaten, Me.mnuCANdbLink, Me.mnuTrennerDatei3, Me.mnuProgrammende})
         Me.mnuDatei.Text = "File"
         '
         'mnuNew
@@ -214,10 +214,10 @@ Partial Public Class J_frmMain
         Me.mnuNew.Index = 0
         Me.mnuNew.Text = "New"
         '
-        'MenuItem7
+        'mnuTrennerDatei1
         '
-        Me.MenuItem7.Index = 1
-        Me.MenuItem7.Text = "-"
+        Me.mnuTrennerDatei1.Index = 1
+        Me.mnuTrennerDatei1.Text = "-"
         '
         'mnuSetupLaden
         '
@@ -235,10 +235,10 @@ Partial Public Class J_frmMain
         Me.mnuSetupSpeichernAls.Index = 4
         Me.mnuSetupSpeichernAls.Text = "Save Setup as..."
         '
-        'MenuItem3
+        'mnuTrennerDatei2
         '
-        Me.MenuItem3.Index = 5
-        Me.MenuItem3.Text = "-"
+        Me.mnuTrennerDatei2.Index = 5
+        Me.mnuTrennerDatei2.Text = "-"
         '
         'mnuCANdbLaden
         '
@@ -257,10 +257,10 @@ Partial Public Class J_frmMain
         Me.mnuCANdbLink.Index = 8
         Me.mnuCANdbLink.Text = "Link to similar CANdb..."
         '
-        'MenuItem4
+        'mnuTrennerDatei3
         '
-        Me.MenuItem4.Index = 9
-        Me.MenuItem4.Text = "-"
+        Me.mnuTrennerDatei3.Index = 9
+        Me.mnuTrennerDatei3.Text = "-"
         '
         'mnuProgrammende
         '
@@ -271,7 +271,7 @@ Partial Public Class J_frmMain
         'mnuAnsicht
         '
         Me.mnuAnsicht.Index = 1
-        Me.mnuAnsicht.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuCANdb, Me.mnuAuswahl, Me.MenuItem2, Me.mnuDEC, Me.mnuHEX})
+        Me.mnuAnsicht.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuCANdb, Me.mnuAuswahl, Me.mnuTrennerAnsicht, Me.mnuDEC, Me.mnuHEX})
         Me.mnuAnsicht.Text = "View"
         '
         'mnuCANdb
@@ -286,10 +286,10 @@ Partial Public Class J_frmMain
         Me.mnuAuswahl.Shortcut = System.Windows.Forms.Shortcut.F3
         Me.mnuAuswahl.Text = "Selected Signals"
         '
-        'MenuItem2
+        'mnuTrennerAnsicht
         '
-        Me.MenuItem2.Index = 2
-        Me.MenuItem2.Text = "-"
+        Me.mnuTrennerAnsicht.Index = 2
+        Me.mnuTrennerAnsicht.Text = "-"
         '
         'mnuDEC
         '
@@ -372,11 +372,11 @@ Partial Public Class J_frmMain
         Me.mnuOnline.Shortcut = System.Windows.Forms.Shortcut.CtrlN
         Me.mnuOnline.Text = "Start bus monitor"
         '
-        'MenuItem8
+        'mnuHilfe
         '
-        Me.MenuItem8.Index = 6
-        Me.MenuItem8.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelp_F1, Me.mnuHelp_D, Me.mnuAbout, Me.mnuChangeLicense})
-        Me.MenuItem8.Text = "Help"
+        Me.mnuHilfe.Index = 6
+        Me.mnuHilfe.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelp_F1, Me.mnuHelp_D, Me.mnuAbout, Me.mnuChangeLicense})
+        Me.mnuHilfe.Text = "Help"
         '
         'mnuHelp_F1
         '

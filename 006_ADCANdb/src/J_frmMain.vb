@@ -71,8 +71,8 @@ Partial Public Class J_frmMain
     Friend WithEvents J_lblCANdbPfadMerker As LorviVia.J_Label
     Friend WithEvents J_chbAnsichtSelection As LorviVia.J_CheckBox
     Friend WithEvents J_chbAnsichtCANdb As LorviVia.J_CheckBox
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTrennerAnsicht As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHilfe As System.Windows.Forms.MenuItem
     Friend WithEvents FolderBrowserDialog As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents J_lblSimulinkPfadMerker As LorviVia.J_Label
     Friend WithEvents mnuChangeLicense As System.Windows.Forms.MenuItem
