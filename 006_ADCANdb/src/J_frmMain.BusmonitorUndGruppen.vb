@@ -477,11 +477,11 @@ Partial Public Class J_frmMain
 
         ' The scope follows the grid level: CanDbId = -1 covers every database, UnitId = -1 one
         ' database, MessageId = -1 one unit, otherwise one message.
-        if cint(CanDbId) = -1 then
+        if CanDbId = -1 then
 
             for each row in myDataset.Tables("CANdb").Rows
                 
-                if cstr(str) = "SignalAktiv" then
+                if str = "SignalAktiv" then
 
                     row("CANdbAktiv") = bln
 
@@ -491,7 +491,7 @@ Partial Public Class J_frmMain
 
                 for each rowUn in myrowUn
 
-                    if cstr(str) = "SignalAktiv" then
+                    if str = "SignalAktiv" then
 
                         rowUn("UnitAktiv") = bln            
 
@@ -501,7 +501,7 @@ Partial Public Class J_frmMain
 
                     for each rowMe in myrowMe
 
-                        if cstr(str) = "SignalAktiv" then
+                        if str = "SignalAktiv" then
 
                             rowMe("MessageAktiv") = bln 
 
@@ -517,11 +517,11 @@ Partial Public Class J_frmMain
                                 ' one with Multiplier 2 is forced to Long.
                                 if rowSig("Multiplier") < 1 then
 
-                                    rowSig(cstr(str)) = cbool(bln)
+                                    rowSig(str) = bln
 
                                 else
 
-                                    rowSig(cstr(str)) = false
+                                    rowSig(str) = false
 
                                 end if
 
@@ -533,19 +533,19 @@ Partial Public Class J_frmMain
 
                                     if blnDesc = true then
 
-                                        rowSig(cstr(str)) = cbool(bln)
+                                        rowSig(str) = bln
 
                                     else
 
                                         ' When check_decimalnumber returns False, the signal is
                                         ' forced to Long rather than left unchanged.
-                                        rowSig(cstr(str)) = false
+                                        rowSig(str) = false
 
                                     end if
 
                                 else
 
-                                    rowSig(cstr(str)) = bln
+                                    rowSig(str) = bln
 
                                 end if
 
@@ -559,13 +559,13 @@ Partial Public Class J_frmMain
 
             next
 
-        elseif CType(UnitId, Integer) = -1 then
+        elseif UnitId = -1 then
 
             myrowUn = myDataset.Tables("CANdb").Rows(intUnitreihe).GetChildRows("CANdbToUnit")
 
             for each rowUn in myrowUn
 
-                if cstr(str) = "SignalAktiv" then
+                if str = "SignalAktiv" then
 
                     rowUn("UnitAktiv") = bln
 
@@ -575,7 +575,7 @@ Partial Public Class J_frmMain
 
                 for each rowMe in myrowMe
 
-                    if cstr(str) = "SignalAktiv" then
+                    if str = "SignalAktiv" then
 
                         rowMe("MessageAktiv") = bln 
 
@@ -589,11 +589,11 @@ Partial Public Class J_frmMain
 
                             if rowSig("Multiplier") < 1 then
 
-                                rowSig(cstr(str)) = cbool(bln)
+                                rowSig(str) = bln
 
                             else
 
-                                rowSig(cstr(str)) = false
+                                rowSig(str) = false
 
                             end if
 
@@ -605,17 +605,17 @@ Partial Public Class J_frmMain
 
                                 if blnDesc = true then
 
-                                    rowSig(cstr(str)) = cbool(bln)
+                                    rowSig(str) = bln
 
                                 else
 
-                                    rowSig(cstr(str)) = false
+                                    rowSig(str) = false
 
                                 end if
 
                             else
 
-                                rowSig(cstr(str)) = bln
+                                rowSig(str) = bln
 
                             end if
 
@@ -627,13 +627,13 @@ Partial Public Class J_frmMain
 
             next
 
-        elseif CType(MessageId, Integer) = -1 then
+        elseif MessageId = -1 then
 
             myrowUn = myDataset.Tables("CANdb").Rows(intUnitreihe).GetChildRows("CANdbToUnit")
 
             ' Below the top level, parent flags are only ever set to True, so selecting a signal
             ' marks its parents active and deselecting leaves them as they were.
-            if cbool(bln) = true and cstr(str) = "SignalAktiv" then
+            if bln = true and str = "SignalAktiv" then
 
                 myrowUn(intMessagereihe)("UnitAktiv") = bln
 
@@ -643,7 +643,7 @@ Partial Public Class J_frmMain
 
             for each rowMe in myrowMe
 
-                if cstr(str) = "SignalAktiv" then
+                if str = "SignalAktiv" then
 
                     rowMe("MessageAktiv") = bln 
 
@@ -657,11 +657,11 @@ Partial Public Class J_frmMain
 
                         if rowSig("Multiplier") < 1 then
 
-                            rowSig(cstr(str)) = cbool(bln)
+                            rowSig(str) = bln
 
                         else
 
-                            rowSig(cstr(str)) = false
+                            rowSig(str) = false
 
                         end if
 
@@ -673,17 +673,17 @@ Partial Public Class J_frmMain
 
                             if blnDesc = true then
 
-                                rowSig(cstr(str)) = cbool(bln)
+                                rowSig(str) = bln
 
                             else
 
-                                rowSig(cstr(str)) = false
+                                rowSig(str) = false
 
                             end if
 
                         else
 
-                            rowSig(cstr(str)) = bln
+                            rowSig(str) = bln
 
                         end if
 
@@ -698,7 +698,7 @@ Partial Public Class J_frmMain
             myrowUn = myDataset.Tables("CANdb").Rows(intUnitreihe).GetChildRows("CANdbToUnit")
             myrowMe = myrowUn(intMessagereihe).GetChildRows("UnitToMessage")
 
-            if cbool(bln) = true and cstr(str) = "SignalAktiv" then
+            if bln = true and str = "SignalAktiv" then
 
                 myDataset.Tables("CANdb").Rows(intUnitreihe)("CandbAktiv") = bln    
                 myrowUn(intMessagereihe)("UnitAktiv") = bln
@@ -714,11 +714,11 @@ Partial Public Class J_frmMain
 
                     if rowSig("Multiplier") < 1 then
 
-                        rowSig(cstr(str)) = cbool(bln)
+                        rowSig(str) = bln
 
                     else
 
-                        rowSig(cstr(str)) = false
+                        rowSig(str) = false
 
                     end if
 
@@ -730,17 +730,17 @@ Partial Public Class J_frmMain
 
                         if blnDesc = true then
 
-                            rowSig(cstr(str)) = cbool(bln)
+                            rowSig(str) = bln
 
                         else
 
-                            rowSig(cstr(str)) = false
+                            rowSig(str) = false
 
                         end if
 
                     else
 
-                        rowSig(cstr(str)) = bln
+                        rowSig(str) = bln
 
                     end if
 
