@@ -17,8 +17,8 @@ Partial Public Class J_frmMain
 
         Dim strMessage As String = ""
         Dim Result As MsgBoxResult
-        Dim Ans As String
-        Dim myFileInfo1 As FileInfo
+        Dim strArgumente As String
+        Dim myErr As FileInfo
         Dim myKompiliererDatei, myBtlDatei, myProcessDatei, myErrDatei, mySystem As String
         Dim myKompilierer As FileInfo
         Dim myBinDatei As FileInfo
@@ -130,10 +130,10 @@ Partial Public Class J_frmMain
                     myBinDatei.Delete()
                 End If
 
-                myFileInfo1 = New FileInfo(myErrDatei)
+                myErr = New FileInfo(myErrDatei)
 
-                If myFileInfo1.Exists Then
-                    myFileInfo1.Delete()
+                If myErr.Exists Then
+                    myErr.Delete()
                 End If
 
                 ' The include file has to be written before the compiler runs, because the
@@ -158,10 +158,10 @@ Partial Public Class J_frmMain
                         mySystem = " /SPII "
                     End If
 
-                    Ans = "/M /LG /" & strProzessor & mySystem & """" & Application.StartupPath & _
+                    strArgumente = "/M /LG /" & strProzessor & mySystem & """" & Application.StartupPath & _
                           "\Intern_msgadmin.BAS"" /ET /O1 /PN1 /PH /PD3000 /V1"
 
-                    Process.Start(myKompiliererDatei, Ans)
+                    Process.Start(myKompiliererDatei, strArgumente)
 
                 Else
 
@@ -172,18 +172,18 @@ Partial Public Class J_frmMain
                 End If
 
                 myBinDatei.Refresh()
-                myFileInfo1.Refresh()
+                myErr.Refresh()
 
                 ' Blocks the UI thread until the compiler writes either the binary or the ERR
                 ' file. The loop only ends when one of the two exists.
-                While Not myBinDatei.Exists And Not myFileInfo1.Exists
+                While Not myBinDatei.Exists And Not myErr.Exists
 
                     myBinDatei.Refresh()
-                    myFileInfo1.Refresh()
+                    myErr.Refresh()
 
                 End While
 
-                If myFileInfo1.Exists Then
+                If myErr.Exists Then
 
                     MsgBox("The compilation of a binary file was not possible. The bus monitor will not be activated.", MsgBoxStyle.OkOnly, "Error")
 
@@ -418,12 +418,12 @@ Partial Public Class J_frmMain
                                                                                                           mnuEnabFloats_decimal.Click, _
                                                                                                           mnuAlleFloat.Click
 
-        Dim bln As Boolean
+        Dim blnWert As Boolean
         Dim blnL1 As Boolean 'Variable um die Option "nur Floats zulassen wenn Multiplier <1" abzuhandeln
         Dim blnDec As Boolean 'Variable um die Option "nur Floats zulassen wenn decimalnumber" abzuhandeln
 
         Dim blnDesc As Boolean = False
-        Dim str As String = ""
+        Dim strSpalte As String = ""
         Dim row As DataRow
         Dim rowUn As DataRow
         Dim rowMe As DataRow
@@ -436,42 +436,42 @@ Partial Public Class J_frmMain
         ' silently turns its click into a no-op here.
         If CType(sender, System.Windows.Forms.MenuItem).Text = "Select all Signals" Then
 
-            bln = True
-            ' str is the signal column that gets written: SignalAktiv for selection, Float for the
+            blnWert = True
+            ' strSpalte is the signal column that gets written: SignalAktiv for selection, Float for the
             ' data type (True = Float, False = Long).
-            str = "SignalAktiv"
+            strSpalte = "SignalAktiv"
 
         End If
         If CType(sender, System.Windows.Forms.MenuItem).Text = "Deselect all Signals" Then
 
-            bln = False
-            str = "SignalAktiv"
+            blnWert = False
+            strSpalte = "SignalAktiv"
 
         End If
         If CType(sender, System.Windows.Forms.MenuItem).Text = "Set all data types Float" Then
 
-            bln = True
-            str = "Float"
+            blnWert = True
+            strSpalte = "Float"
 
         End If
         If CType(sender, System.Windows.Forms.MenuItem).Text = "Set all data types Long" Then
 
-            bln = False
-            str = "Float"
+            blnWert = False
+            strSpalte = "Float"
 
         End If
         If CType(sender, System.Windows.Forms.MenuItem).Text = "Enable Floats if Multiplier < 1" Then
 
             blnL1 = True
-            bln = True
-            str = "Float"
+            blnWert = True
+            strSpalte = "Float"
 
         End If
         If CType(sender, System.Windows.Forms.MenuItem).Text = "Enable Floats if decimal number" Then
 
             blnDec = True
-            bln = True
-            str = "Float"
+            blnWert = True
+            strSpalte = "Float"
 
         End If
 
@@ -481,9 +481,9 @@ Partial Public Class J_frmMain
 
             for each row in myDataset.Tables("CANdb").Rows
                 
-                if str = "SignalAktiv" then
+                if strSpalte = "SignalAktiv" then
 
-                    row("CANdbAktiv") = bln
+                    row("CANdbAktiv") = blnWert
 
                 end if
 
@@ -491,9 +491,9 @@ Partial Public Class J_frmMain
 
                 for each rowUn in myrowUn
 
-                    if str = "SignalAktiv" then
+                    if strSpalte = "SignalAktiv" then
 
-                        rowUn("UnitAktiv") = bln            
+                        rowUn("UnitAktiv") = blnWert            
 
                     end if
 
@@ -501,9 +501,9 @@ Partial Public Class J_frmMain
 
                     for each rowMe in myrowMe
 
-                        if str = "SignalAktiv" then
+                        if strSpalte = "SignalAktiv" then
 
-                            rowMe("MessageAktiv") = bln 
+                            rowMe("MessageAktiv") = blnWert 
 
                         end if
 
@@ -517,11 +517,11 @@ Partial Public Class J_frmMain
                                 ' one with Multiplier 2 is forced to Long.
                                 if rowSig("Multiplier") < 1 then
 
-                                    rowSig(str) = bln
+                                    rowSig(strSpalte) = blnWert
 
                                 else
 
-                                    rowSig(str) = false
+                                    rowSig(strSpalte) = false
 
                                 end if
 
@@ -533,19 +533,19 @@ Partial Public Class J_frmMain
 
                                     if blnDesc = true then
 
-                                        rowSig(str) = bln
+                                        rowSig(strSpalte) = blnWert
 
                                     else
 
                                         ' When check_decimalnumber returns False, the signal is
                                         ' forced to Long rather than left unchanged.
-                                        rowSig(str) = false
+                                        rowSig(strSpalte) = false
 
                                     end if
 
                                 else
 
-                                    rowSig(str) = bln
+                                    rowSig(strSpalte) = blnWert
 
                                 end if
 
@@ -565,9 +565,9 @@ Partial Public Class J_frmMain
 
             for each rowUn in myrowUn
 
-                if str = "SignalAktiv" then
+                if strSpalte = "SignalAktiv" then
 
-                    rowUn("UnitAktiv") = bln
+                    rowUn("UnitAktiv") = blnWert
 
                 end if
 
@@ -575,9 +575,9 @@ Partial Public Class J_frmMain
 
                 for each rowMe in myrowMe
 
-                    if str = "SignalAktiv" then
+                    if strSpalte = "SignalAktiv" then
 
-                        rowMe("MessageAktiv") = bln 
+                        rowMe("MessageAktiv") = blnWert 
 
                     end if
 
@@ -589,11 +589,11 @@ Partial Public Class J_frmMain
 
                             if rowSig("Multiplier") < 1 then
 
-                                rowSig(str) = bln
+                                rowSig(strSpalte) = blnWert
 
                             else
 
-                                rowSig(str) = false
+                                rowSig(strSpalte) = false
 
                             end if
 
@@ -605,17 +605,17 @@ Partial Public Class J_frmMain
 
                                 if blnDesc = true then
 
-                                    rowSig(str) = bln
+                                    rowSig(strSpalte) = blnWert
 
                                 else
 
-                                    rowSig(str) = false
+                                    rowSig(strSpalte) = false
 
                                 end if
 
                             else
 
-                                rowSig(str) = bln
+                                rowSig(strSpalte) = blnWert
 
                             end if
 
@@ -633,9 +633,9 @@ Partial Public Class J_frmMain
 
             ' Below the top level, parent flags are only ever set to True, so selecting a signal
             ' marks its parents active and deselecting leaves them as they were.
-            if bln = true and str = "SignalAktiv" then
+            if blnWert = true and strSpalte = "SignalAktiv" then
 
-                myrowUn(intMessagereihe)("UnitAktiv") = bln
+                myrowUn(intMessagereihe)("UnitAktiv") = blnWert
 
             end if
 
@@ -643,9 +643,9 @@ Partial Public Class J_frmMain
 
             for each rowMe in myrowMe
 
-                if str = "SignalAktiv" then
+                if strSpalte = "SignalAktiv" then
 
-                    rowMe("MessageAktiv") = bln 
+                    rowMe("MessageAktiv") = blnWert 
 
                 end if
 
@@ -657,11 +657,11 @@ Partial Public Class J_frmMain
 
                         if rowSig("Multiplier") < 1 then
 
-                            rowSig(str) = bln
+                            rowSig(strSpalte) = blnWert
 
                         else
 
-                            rowSig(str) = false
+                            rowSig(strSpalte) = false
 
                         end if
 
@@ -673,17 +673,17 @@ Partial Public Class J_frmMain
 
                             if blnDesc = true then
 
-                                rowSig(str) = bln
+                                rowSig(strSpalte) = blnWert
 
                             else
 
-                                rowSig(str) = false
+                                rowSig(strSpalte) = false
 
                             end if
 
                         else
 
-                            rowSig(str) = bln
+                            rowSig(strSpalte) = blnWert
 
                         end if
 
@@ -698,11 +698,11 @@ Partial Public Class J_frmMain
             myrowUn = myDataset.Tables("CANdb").Rows(intUnitreihe).GetChildRows("CANdbToUnit")
             myrowMe = myrowUn(intMessagereihe).GetChildRows("UnitToMessage")
 
-            if bln = true and str = "SignalAktiv" then
+            if blnWert = true and strSpalte = "SignalAktiv" then
 
-                myDataset.Tables("CANdb").Rows(intUnitreihe)("CandbAktiv") = bln    
-                myrowUn(intMessagereihe)("UnitAktiv") = bln
-                myrowMe(intSignalreihe)("MessageAktiv") = bln
+                myDataset.Tables("CANdb").Rows(intUnitreihe)("CandbAktiv") = blnWert    
+                myrowUn(intMessagereihe)("UnitAktiv") = blnWert
+                myrowMe(intSignalreihe)("MessageAktiv") = blnWert
 
             end if
 
@@ -714,11 +714,11 @@ Partial Public Class J_frmMain
 
                     if rowSig("Multiplier") < 1 then
 
-                        rowSig(str) = bln
+                        rowSig(strSpalte) = blnWert
 
                     else
 
-                        rowSig(str) = false
+                        rowSig(strSpalte) = false
 
                     end if
 
@@ -730,17 +730,17 @@ Partial Public Class J_frmMain
 
                         if blnDesc = true then
 
-                            rowSig(str) = bln
+                            rowSig(strSpalte) = blnWert
 
                         else
 
-                            rowSig(str) = false
+                            rowSig(strSpalte) = false
 
                         end if
 
                     else
 
-                        rowSig(str) = bln
+                        rowSig(strSpalte) = blnWert
 
                     end if
 
