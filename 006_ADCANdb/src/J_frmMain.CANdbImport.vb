@@ -15,7 +15,7 @@ Partial Public Class J_frmMain
 #Region "Hilfsfunktionen"
     Private Sub AddMessage(ByVal strMessageName As String, _
                            ByVal intDLC As Integer, _
-                           ByVal intId As String, _
+                           ByVal strId As String, _
                            ByVal ID_Length As String, _
                            ByVal extendet As Boolean, _
                            Optional ByVal blnMessageAktiv As Boolean = False, _
@@ -31,7 +31,7 @@ Partial Public Class J_frmMain
         If nRow.Length = 1 Then
             aktMessageindex = nRow(0)("MessageId")
             nRow(0)("DLC") = intDLC
-            nRow(0)("Id") = intId
+            nRow(0)("Id") = strId
             nRow(0)("MessageVorhanden") = True
             nRow(0)("ID_Length") = ID_Length
         Else
@@ -56,7 +56,7 @@ Partial Public Class J_frmMain
             newRow("Messagename") = strMessageName
             newRow("MessageAktiv") = blnMessageAktiv
             newRow("DLC") = intDLC
-            newRow("Id") = intId
+            newRow("Id") = strId
             newRow("Konsistent") = blnKonsistent
             newRow("MessageVorhanden") = True
             newRow("ID_Length") = ID_Length
@@ -546,15 +546,15 @@ Partial Public Class J_frmMain
     Private Sub DataGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgCANdb.Click
 
         If main.frmAlreVia.jcmbAlreViaSystem.Text = "Simulink" Then
-            Dim myCANdbRow As DataRow
+            Dim myMessageRow As DataRow
             Dim childRowsArray() As DataRow
             Dim childRow As DataRow
             Dim i As Integer
-            For Each myCANdbRow In myDataSet.Tables("Message").Rows
-                childRowsArray = myCANdbRow.GetChildRows("MessageToSignal")
+            For Each myMessageRow In myDataSet.Tables("Message").Rows
+                childRowsArray = myMessageRow.GetChildRows("MessageToSignal")
                 For i = 0 To childRowsArray.Length - 1
                     childRow = childRowsArray(i)
-                    childRow("SignalAktiv") = myCANdbRow("MessageAktiv")
+                    childRow("SignalAktiv") = myMessageRow("MessageAktiv")
                 Next i
             Next
         End If
