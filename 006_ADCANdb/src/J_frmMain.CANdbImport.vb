@@ -398,7 +398,6 @@ Partial Public Class J_frmMain
         For UnitZahler = 0 To Candbfiles(0).arlUnit.Count - 1
             AddUnit(Candbfiles(0).arlUnit(UnitZahler).BusUnitName, False, -1, -1)
             For MsgZahler = 0 To Candbfiles(0).arlUnit(UnitZahler).arlMessage.Count - 1
-                mMsg = New QuellMessage
                 mMsg = Candbfiles(0).arlUnit(UnitZahler).arlMessage(MsgZahler)
 
                 ' Bit 31 of the stored identifier marks an extended frame. For example, &H80000123
@@ -414,7 +413,6 @@ Partial Public Class J_frmMain
                 AddMessage(mMsg.MsgName, mMsg.DataLengthCode, mMsg.VectorId, strIdLength, blnId)
 
                 For SignalZahler = 0 To Candbfiles(0).arlUnit(UnitZahler).arlMessage(MsgZahler).arlSignals.Count - 1
-                    msig = New QuellSignal
                     msig = Candbfiles(0).arlUnit(UnitZahler).arlMessage(MsgZahler).arlSignals(SignalZahler)
 
                     ' A Motorola value of 0 is passed as blninternFormat = True, which AddSignal
@@ -522,7 +520,6 @@ Partial Public Class J_frmMain
         If myHitTest.Column = 0 Or myHitTest.Column = 9 Then
             blnUpdateSelectionmerker = True
 
-            If Not intOldRow = myHitTest.Row Then blnRowChangednmerker = True
             If Not intOldRow = myHitTest.Row Then blnRowChangednmerker = True
             intOldRow = myHitTest.Row
 
