@@ -24,7 +24,7 @@ Partial Public Class J_frmMain
         '*************************
         Dim strthird_index As String = "(module-1) * 2 + can_no]["
         Dim strfirst_index As String = "i,j"
-        Dim strSemicolon As String = ","
+        Dim strKomma As String = ","
         Dim strSeparator As String = ","
         Dim strCanPrefix As String = ""
         Dim strCanName As String = ""
@@ -52,7 +52,7 @@ Partial Public Class J_frmMain
         'Varaiable declaration is depending on the ADwinsystem and the CANmodule selection
         If (frmAlreVia.jcmbAlreViaSystem.Text = "AlreViaPro") Or (frmAlreVia.jcmbAlreViaSystem.Text = "AlreViaPro II") Or (blnOnlinemode And frmOnlineModus.J_CmbAlreViaSystem_BM.Text = "AlreViaPro" Or frmOnlineModus.J_CmbAlreViaSystem_BM.Text = "AlreViaPro II") Then
             strfirst_index = "i,j" 'in index from the second dimension is saved the count of the module, in the third dimension of the line can be read the count of the CANmodule
-            strSemicolon = ","
+            strKomma = ","
             ' strthird_index ends in "][" and follows the opening bracket of the data array. An
             ' access therefore reads as DATA_n[(module-1) * 2 + can_no][Msg + i], so module 3,
             ' channel 2 uses row 6.
@@ -78,7 +78,7 @@ Partial Public Class J_frmMain
         End If
         If (frmAlreVia.jcmbAlreViaSystem.Text = "AlreViaGold" Or frmAlreVia.jcmbAlreViaSystem.Text = "AlreViaGold II") Then
             strfirst_index = "j" 'Dimension one is index for the momentaly used CAN module
-            strSemicolon = ","
+            strKomma = ","
             strthird_index = "can_no][" 'index for can controller, if module is not selectable
             If frmAlreVia.J_rdbcan_noFixed.Checked Then
                 Variablen.strmodulecan_noRumpf = frmAlreVia.J_nmbKanalnummer.IntegerWert.ToString
@@ -92,7 +92,7 @@ Partial Public Class J_frmMain
         ' separator part is empty.
         If frmAlreVia.jcmbAlreViaSystem.Text = "AlreViaLight" Then
             strfirst_index = ""
-            strSemicolon = ""
+            strKomma = ""
             Variablen.strmodulecan_noRumpf = ""
             Variablen.strmodulecan_noHeader = ""
         End If
@@ -266,10 +266,10 @@ Partial Public Class J_frmMain
             Dim alProjekt As New ArrayList
             Dim alBeispiel As New ArrayList
             Dim alCommentSend As New ArrayList
-            Dim alCommentMessagebox As New ArrayList
+            Dim alCommentReceive As New ArrayList
             Dim alCommentTimestamp As New ArrayList
             Dim alCommentInit As New ArrayList
-            Dim alCommentReceive As New ArrayList
+            Dim alCommentRead As New ArrayList
             Dim alCommentWrite As New ArrayList
             Dim alCommentGet As New ArrayList
             Dim alCommentSet As New ArrayList
@@ -377,9 +377,9 @@ Partial Public Class J_frmMain
                 ' and baud rate for every module and channel.
                 alInit.Add(strInitEinzug & strCanPrefix & "init_can(" & strfirst_index & ")")
                 If blnOnlinemode Then
-                    alInit.Add(strInitEinzug & "ret = " & strCanPrefix & "set_can_baudrate(" & strfirst_index & strSemicolon & frmOnlineModus.J_NmbBaudrate.IntegerWert.ToString & ")")
+                    alInit.Add(strInitEinzug & "ret = " & strCanPrefix & "set_can_baudrate(" & strfirst_index & strKomma & frmOnlineModus.J_NmbBaudrate.IntegerWert.ToString & ")")
                 Else
-                    alInit.Add(strInitEinzug & "ret = " & strCanPrefix & "set_can_baudrate(" & strfirst_index & strSemicolon & frmAlreVia.J_NmbBaudrate.IntegerWert.ToString & ")")
+                    alInit.Add(strInitEinzug & "ret = " & strCanPrefix & "set_can_baudrate(" & strfirst_index & strKomma & frmAlreVia.J_NmbBaudrate.IntegerWert.ToString & ")")
                 End If
 
             Else
@@ -393,9 +393,9 @@ Partial Public Class J_frmMain
                 incInitEinzug()
                 alInit.Add(strInitEinzug & strCanPrefix & "init_can(" & Variablen.strmodulecan_noRumpf & ")")
                 If blnOnlinemode Then
-                    alInit.Add(strInitEinzug & "ret = " & strCanPrefix & "set_can_baudrate(" & Variablen.strmodulecan_noRumpf & strSemicolon & frmOnlineModus.J_NmbBaudrate.IntegerWert.ToString & ")")
+                    alInit.Add(strInitEinzug & "ret = " & strCanPrefix & "set_can_baudrate(" & Variablen.strmodulecan_noRumpf & strKomma & frmOnlineModus.J_NmbBaudrate.IntegerWert.ToString & ")")
                 Else
-                    alInit.Add(strInitEinzug & "ret = " & strCanPrefix & "set_can_baudrate(" & Variablen.strmodulecan_noRumpf & strSemicolon & frmAlreVia.J_NmbBaudrate.IntegerWert.ToString & ")")
+                    alInit.Add(strInitEinzug & "ret = " & strCanPrefix & "set_can_baudrate(" & Variablen.strmodulecan_noRumpf & strKomma & frmAlreVia.J_NmbBaudrate.IntegerWert.ToString & ")")
                 End If
             End If
             ' Reset on every run. intAktMessagebox drives the fixed box numbers, and intAktMessage
@@ -456,7 +456,7 @@ Partial Public Class J_frmMain
                                     strMessagename = CStr(MyUnitZeile("Unitname")) & "_" & strMessagename
                                 End If
                                 'Create coments for the code
-                                create_comments(alCommentSend, alCommentTimestamp, alCommentInit, alCommentReceive, alCommentWrite, alCommentGet, alCommentSet, alCommentMessagebox)
+                                create_comments(alCommentSend, alCommentTimestamp, alCommentInit, alCommentRead, alCommentWrite, alCommentGet, alCommentSet, alCommentReceive)
 
                                 ' Counts active messages for sizing the data array and for the
                                 ' Copy_Messages loop, in Simulink mode as well.
@@ -761,7 +761,7 @@ Partial Public Class J_frmMain
 
                                         ' There is no Receive_ in dynamic mode; Copy_Messages
                                         ' fills the data from receive box 15 instead.
-                                        alQuellcode.AddRange(alCommentReceive)
+                                        alQuellcode.AddRange(alCommentRead)
                                         alQuellcode.Add(strEinzug & "FUNCTION Receive_" & strMessagename & "(" & Variablen.strmodulecan_noHeader & Variablen.strTrennungmoduleMessageHeader & Variablen.strReceiveMsgboxHeader & ") AS LONG")
                                         alfunktionen.Add("'" & vbTab & CStr(alQuellcode(alQuellcode.Count - 1)))
                                         incEinzug()
@@ -858,7 +858,7 @@ Partial Public Class J_frmMain
                                         End If
                                     End If
 
-                                    create_comments(alCommentSend, alCommentTimestamp, alCommentInit, alCommentReceive, alCommentWrite, alCommentGet, alCommentSet, alCommentMessagebox)
+                                    create_comments(alCommentSend, alCommentTimestamp, alCommentInit, alCommentRead, alCommentWrite, alCommentGet, alCommentSet, alCommentReceive)
                                     If blnSimulink Then
                                         strSignalname = CStr(MySignalZeile("SignalName"))
                                     End If
@@ -1210,10 +1210,10 @@ Partial Public Class J_frmMain
 
                                         If Not blnSimulink Then
                                             If frmAlreVia.J_rdbcan_noMultible.Checked And Not blnOnlinemode Then
-                                                alQuellcode.AddRange(alCommentReceive)
+                                                alQuellcode.AddRange(alCommentRead)
                                                 alQuellcode.Add(strEinzug & "Function Read_" & strSignalname & "(" & Variablen.strmodulecan_noHeader & ") AS " & strRueckgabe)
                                             Else
-                                                alQuellcode.AddRange(alCommentReceive)
+                                                alQuellcode.AddRange(alCommentRead)
                                                 alQuellcode.Add(strEinzug & "Function Read_" & strSignalname & "() AS " & strRueckgabe)
                                             End If
                                         End If
@@ -1531,14 +1531,14 @@ Partial Public Class J_frmMain
                     ' In multiple mode these lines are emitted inside the FOR loops of Init_all,
                     ' so every module and channel gets its registers reset and box 15 enabled. The
                     ' NEXT lines close those loops.
-                    alInit.Add(strInitEinzug & strCanPrefix & "Set_CAN_REG(" & strfirst_index & strSemicolon & "0CH,0H)")
-                    alInit.Add(strInitEinzug & strCanPrefix & "Set_CAN_REG(" & strfirst_index & strSemicolon & "0DH,0H)")
-                    alInit.Add(strInitEinzug & strCanPrefix & "Set_CAN_REG(" & strfirst_index & strSemicolon & "0EH,0H)")
-                    alInit.Add(strInitEinzug & strCanPrefix & "Set_CAN_REG(" & strfirst_index & strSemicolon & "0FH,0H)")
+                    alInit.Add(strInitEinzug & strCanPrefix & "Set_CAN_REG(" & strfirst_index & strKomma & "0CH,0H)")
+                    alInit.Add(strInitEinzug & strCanPrefix & "Set_CAN_REG(" & strfirst_index & strKomma & "0DH,0H)")
+                    alInit.Add(strInitEinzug & strCanPrefix & "Set_CAN_REG(" & strfirst_index & strKomma & "0EH,0H)")
+                    alInit.Add(strInitEinzug & strCanPrefix & "Set_CAN_REG(" & strfirst_index & strKomma & "0FH,0H)")
                     ' strExtendet still holds the value from the last message handled in the loop,
                     ' so receive box 15 is enabled with that message's ID format. Mixed ID lengths
                     ' are refused for dynamic mode before anything is written.
-                    alInit.Add(strInitEinzug & strCanPrefix & "EN_RECEIVE(" & strfirst_index & strSemicolon & "15,1," & strExtendet & ")")
+                    alInit.Add(strInitEinzug & strCanPrefix & "EN_RECEIVE(" & strfirst_index & strKomma & "15,1," & strExtendet & ")")
                     decInitEinzug()
                     alInit.Add(strInitEinzug & "NEXT j")
                     If (frmAlreVia.jcmbAlreViaSystem.Text = "AlreViaPro") Or (frmAlreVia.jcmbAlreViaSystem.Text = "AlreViaPro II") Then
@@ -1886,7 +1886,7 @@ Partial Public Class J_frmMain
                 Exit Sub
             End If
 
-            Dim str_ADbasic_Arbeitsplatz As String = ""
+            Dim str_Includedateiname As String = ""
             Dim str_ADbasic_projekt As String = ""
             Dim strExtractProjektfilename As String = ""
             Dim str_Projektfile As String = ""
@@ -1930,17 +1930,17 @@ Partial Public Class J_frmMain
                 Do
                     ' Advances the start position until no backslash or slash remains, leaving the bare
                     ' file name: "...\can.inc" becomes "can.inc".
-                    str_ADbasic_Arbeitsplatz = Mid(strFilename, Projektident)
+                    str_Includedateiname = Mid(strFilename, Projektident)
                     inc(Projektident)
-                Loop Until (InStr(str_ADbasic_Arbeitsplatz, "\") = 0 And InStr(str_ADbasic_Arbeitsplatz, "/") = 0)
+                Loop Until (InStr(str_Includedateiname, "\") = 0 And InStr(str_Includedateiname, "/") = 0)
                 ' Cuts at the first dot, so "can.inc" gives "can" and "my.can.inc" gives "my". A
                 ' name without a dot makes the length -1, and Mid throws an ArgumentException.
-                str_ADbasic_projektfilename = Mid(str_ADbasic_Arbeitsplatz, 1, InStr(str_ADbasic_Arbeitsplatz, ".") - 1)
+                str_ADbasic_projektfilename = Mid(str_Includedateiname, 1, InStr(str_Includedateiname, ".") - 1)
 
                 alProjekt.Add("ADbasic Project File 1002000")
                 alProjekt.Add("3")
                 alProjekt.Add("44 0 1 -1 -1 -1 -1 86 50 1856 1038")
-                alProjekt.Add(Chr(34) & ".\" & str_ADbasic_Arbeitsplatz & Chr(34) & " 0 44 0 1 -1 -1 -1 -1 0 0 785 412")
+                alProjekt.Add(Chr(34) & ".\" & str_Includedateiname & Chr(34) & " 0 44 0 1 -1 -1 -1 -1 0 0 785 412")
 
                 Dim strExtractPath As String = System.IO.Path.GetDirectoryName(strFilename)
 
