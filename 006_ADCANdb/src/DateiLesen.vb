@@ -20,7 +20,7 @@ Module DateiLesen
     ''' single Candbfiles entry, grouped by sending node.
     ''' </summary>
     Public Function Lese_CANDb(ByVal filename As String, ByRef DatenStruktur As ArrayList) As Int64
-        Dim intfd As Int64
+        Dim lngNachricht As Int64
         Dim strTemp As String
         Dim mymessage As J_frmMain.QuellMessage
         Dim strBuffer As String
@@ -49,7 +49,7 @@ Module DateiLesen
         ' The counting pass leaves aktuellePosition at the end of the buffer, so it must be reset
         ' before parsing.
         aktuellePosition = 0
-        For intfd = 0 To lngAnzahlNachrichten - 1
+        For lngNachricht = 0 To lngAnzahlNachrichten - 1
 
             strTemp = ADCANdb.Nutzdaten("BO_ ", aktuellePosition, False)
             ' Same test as in GetNumberOfMessages, so the loop runs once per counted message.
@@ -68,9 +68,9 @@ Module DateiLesen
                 End While
             Else
                 ' A skipped entry was never counted, so the loop counter is held back.
-                intfd = intfd - 1
+                lngNachricht = lngNachricht - 1
             End If
-        Next intfd
+        Next lngNachricht
     End Function
 
     Private Function GetNumberOfMessages() As Int64
@@ -120,11 +120,11 @@ Module DateiLesen
         'Die DBC Zeile "SIG_VALTYPE_" hat den folgende String-Format: 
         'SIG_VALTYPE_ <message_id> <signal_name> : <value_of_value_type> 
 
-        Dim mystr As String = "SIG_VALTYPE_ " & message.strId & " " & mysignal.SigName & " "
+        Dim strSuchtext As String = "SIG_VALTYPE_ " & message.strId & " " & mysignal.SigName & " "
 
         Dim wert_type As String
         Dim StartLinie As Int64 = 1
-        wert_type = Nutzdaten(mystr, StartLinie, False)
+        wert_type = Nutzdaten(strSuchtext, StartLinie, False)
         ' Takes the single character two places after the colon, so exactly one space must follow
         ' it.
         If InStr(wert_type, ":") <> 0 Then wert_type = Mid(wert_type, InStr(wert_type, ":") + 2, 1)

@@ -11,15 +11,15 @@ Public Class J_frmOnlinemodus
     Private Sub J_frmOnlinemodus_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         gbOnlineeinstellungen.Visible = main.frmMain.mnuOnline.Visible
 
-        Dim strDeviceNumbers(100) As Short
+        Dim intDeviceNumbers(100) As Short
         Dim intDevices As Integer
 
         J_CmbDevice_BM.Items.Clear()
 
-        intDevices = AlreVia.ScanDevice(strDeviceNumbers)
+        intDevices = AlreVia.ScanDevice(intDeviceNumbers)
         For i As Integer = 0 To intDevices - 1
             ' Device numbers are listed in hex, so 16 appears as "10".
-            J_CmbDevice_BM.Items.Add(Hex(strDeviceNumbers(i)))
+            J_CmbDevice_BM.Items.Add(Hex(intDeviceNumbers(i)))
         Next
 
         Dim blnVorhanden As Boolean = False
@@ -36,7 +36,7 @@ Public Class J_frmOnlinemodus
         End If
 
         If J_CmbDevice_BM.Text = "" And intDevices > 0 Then
-            J_CmbDevice_BM.Text = Hex(strDeviceNumbers(0))
+            J_CmbDevice_BM.Text = Hex(intDeviceNumbers(0))
         End If
     End Sub
 
