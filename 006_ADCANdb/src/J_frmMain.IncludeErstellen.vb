@@ -761,7 +761,7 @@ Partial Public Class J_frmMain
 
                                         ' There is no Receive_ in dynamic mode; Copy_Messages
                                         ' fills the data from receive box 15 instead.
-                                        alQuellcode.AddRange(alCommentRead)
+                                        alQuellcode.AddRange(alCommentReceive)
                                         alQuellcode.Add(strEinzug & "FUNCTION Receive_" & strMessagename & "(" & Variablen.strmodulecan_noHeader & Variablen.strTrennungmoduleMessageHeader & Variablen.strReceiveMsgboxHeader & ") AS LONG")
                                         alfunktionen.Add("'" & vbTab & CStr(alQuellcode(alQuellcode.Count - 1)))
                                         incEinzug()

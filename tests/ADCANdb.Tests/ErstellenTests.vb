@@ -26,6 +26,7 @@ Partial Public Class ProgrammTests
         Optionen("AlreViaPro II", Function() frmAlreVia.J_rtbMessageboxUebergeben)
         Erstellen(datei("can.inc"))
         Assert.Contains("Function Read_Motor_EngineData_EngineSpeed(", File.ReadAllText(datei("can.inc")))
+        Assert.Contains("''' Receiving the message Motor_EngineData from the message box.", File.ReadAllText(datei("can.inc")))
         Assert.Contains("Motor_EngineData_EngineSpeed", File.ReadAllText(datei("can.DEF")))
         Assert.Contains("Signal_Signalname0=EngineSpeed", File.ReadAllText(datei("can.set")))
         Assert.False(File.Exists(datei("can_msgadmin.bas")))
